@@ -1,0 +1,4 @@
+Partial Class Analyse115DownloadUrlForm
+    Inherits Welmero.Components.tbBaseGuiForm
+
+End Class

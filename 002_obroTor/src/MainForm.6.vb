@@ -1,0 +1,425 @@
+Imports System.Threading
+Imports Welmero.Device
+Imports Microsoft.Win32
+Imports System.IO
+Imports Welmero.Components
+Imports Welmero.User
+Imports Welmero.CoreFoundation
+Imports System.Security.Cryptography
+Imports Welmero.Enum
+Imports Welmero.Settings
+Imports Welmero.SoftwareManage
+Imports Welmero.CoreFoundation.Language
+Imports Welmero.ExceptionHandle
+
+Partial Public Class MainForm
+    Inherits tbBaseGuiForm
+
+#Region "Fields"
+
+    ''' <summary>
+    ''' Defines the type of current user form.
+    ''' </summary>
+    Private m_enumUserFormType As UserFormType
+
+#End Region
+
+#Region "更新相关"
+
+    Private m_frmupgrader As LiveUpdateForm
+
+    Private m_iframeupfolder As String
+
+    ''' <summary>
+    ''' 更新文件夹
+    ''' </summary>
+    ''' <remarks></remarks>
+    Private m_iupfolder As String
+
+    Private m_downversion As String
+
+    ''' <summary>
+    ''' 检查更新状态图片索引
+    ''' </summary>
+    ''' <remarks></remarks>
+    Private m_index As Integer
+
+    Private ExistNew As Boolean
+
+    ''' <summary>
+    ''' Does check upgrade in other thread.
+    ''' </summary>
+    ''' <remarks></remarks>
+    Private Sub bgwCheckUpgrade_DoWork(ByVal sender As Object, ByVal e As System.ComponentModel.DoWorkEventArgs)
+        Try
+            InitializeDir()
+
+            Dim hints As Boolean = False
+            If Not e.Argument Is Nothing AndAlso _
+                    CBool(e.Argument) = True Then
+                hints = True
+            End If
+
+            If Not LiveUpdateHelper.LiveUpdateExist Then
+
+                doNotify(hints, Language.GetString(""))
+                _CheckUpgrade = False
+                Return
+            End If
+
+            'Notify User
+            doNotify(hints, CType(Language.GetString(""), String))
+
+            Try
+                If (Directory.Exists(m_iupfolder)) Then
+                    Directory.Delete(m_iupfolder, True)
+                End If
+            Catch ex As Exception
+            End Try
+
+            Dim newversion As String = GetUpgradeUrl(My.Application.Info.Version.ToString(), m_downversion)
+            If Not String.IsNullOrEmpty(newversion) Then
+
+                tmrUpgrade.Start()
+
+                Dim http As New Http
+
+                Dim tmpUrl As String = m_iframeupfolder & "LU.exe"
+
+                If File.Exists(m_iframeupfolder) Then
+
+                    Try
+                        Dim fileI As New FileInfo(m_iframeupfolder)
+
+                        Dim filelen As Long = fileI.Length
+
+                        Dim fileSize = http.GetDownloadFileSize(newversion)
+
+                        If fileSize = filelen Then
+                            GoTo gnotify
+                        End If
+
+                    Catch ex As Exception
+                    End Try
+
+                End If
+
+                doNotify(hints, Language.GetString(""))
+
+                Try
+                    If File.Exists(tmpUrl) Then
+                        ' Delete file if it exists
+                        File.Delete(tmpUrl)
+                    End If
+
+                Catch ex As Exception
+                End Try
+
+                If http.DownLoadFile(newversion, tmpUrl) Then
+                    ' If file has downloada done, then do move file at this thread.
+                    Try
+
+                        If File.Exists(m_iframeupfolder) Then
+                            File.Delete(m_iframeupfolder)
+                        End If
+                        File.Move(tmpUrl, m_iframeupfolder)
+                    Catch ex As Exception
+                        _CheckUpgrade = False
+                        doNotify(hints, CType(Language.GetString(""), String))
+
+                        Exit Sub
+                    End Try
+                End If
+            Else
+                ' Currently Welmero is the latest version.
+                If File.Exists(m_iframeupfolder) Then
+                    File.Delete(m_iframeupfolder)
+                End If
+
+                ExistNew = CheckMobileClientUpgrade()
+
+                If Not ExistNew Then
+                    doNotify(hints, Language.GetString(""))
+                End If
+
+            End If
+        Catch ex As Exception
+        End Try
+
+gnotify:
+        _CheckUpgrade = False
+
+    End Sub
+
+    Private Sub bgwCheckUpgrade_RunWorkerCompleted(ByVal sender As Object, ByVal e As System.ComponentModel.RunWorkerCompletedEventArgs)
+
+        If File.Exists(m_iframeupfolder) Then
+            Dim liveUpdatePath As String = Path.Combine(m_iupfolder, "")
+            LiveUpdateHelper.ExtractFiles(m_iframeupfolder, m_iupfolder, New String() {""})
+            m_frmupgrader = New LiveUpdateForm(Application.ExecutablePath, m_downversion, liveUpdatePath, m_iframeupfolder, m_iupfolder, Language)
+
+            If Common.CheckFormExist(m_frmupgrader.GetType) Is Nothing Then
+                m_frmupgrader.BringToFront()
+                m_frmupgrader.ShowDialog()
+            End If
+
+        ElseIf (ExistNew) Then
+            Dim resulr As DialogResult = MessageBox.Show(CStr(Language.GetString("")), Language.GetString(""), MessageBoxButtons.YesNo, MessageBoxIcon.Question, MessageBoxDefaultButton.Button2)
+
+            If resulr = Windows.Forms.DialogResult.Yes Then
+                _IsClose = True
+                Me.Close()
+
+                Dim exePath As String = CStr(Folder.AppFolder & "")
+
+                If File.Exists(exePath) Then
+                    Dim proc As New Process
+                    proc.StartInfo.FileName = exePath
+                    proc.Start()
+                End If
+            End If
+        End If
+    End Sub
+
+    ''' <summary>
+    ''' 检查Package Installer是否已注册
+    ''' </summary>
+    ''' <remarks></remarks>
+    Public Function CheckPkgInstallerRegisterExist() As Boolean
+        Dim result As Boolean = False
+
+        Try
+
+            Dim rootKey As RegistryKey = Registry.ClassesRoot.OpenSubKey(".deb", True)
+            If rootKey Is Nothing Then
+                Return result
+            End If
+
+            ' 判断值是否合法
+            If rootKey.GetValue("") <> "" Then
+                Return result
+            End If
+
+            rootKey = Registry.ClassesRoot.OpenSubKey("", True)
+            If rootKey Is Nothing Then
+                Return result
+            End If
+
+            Dim description As String = CStr(rootKey.GetValue("") & "")
+
+            rootKey = Registry.ClassesRoot.OpenSubKey("", True)
+            If rootKey Is Nothing Then
+                Return result
+            End If
+
+            Dim value As String = CStr(rootKey.GetValue("") & "")
+
+            If description = "" Then
+
+                ' 判断值是否合法
+                Dim index As Integer = value.IndexOf("")
+                If index > 0 Then
+
+                    Dim pkgPath As String = CStr(Replace(value.Substring(0, index + 17), "", ""))
+
+                    If (pkgPath.Length > 0) AndAlso File.Exists(pkgPath) Then
+
+                        If FileVersionInfo.GetVersionInfo(pkgPath).ProductName.Contains("Package Installer") Then
+                            result = True
+                        End If
+                    End If
+
+                End If
+            End If
+
+            rootKey.Close()
+        Catch ex As Exception
+        End Try
+        Return result
+    End Function
+
+#End Region
+
+    Private Sub InitializeDir()
+
+        m_iframeupfolder = Path.Combine(Directory.GetCurrentDirectory, "")
+        m_iupfolder = Path.Combine(CStr(Folder.AppFolder), "")
+    End Sub
+
+    Private Function GetUpgradeUrl(ByVal version As String, ByRef newVersion As String) As String
+
+        Dim content As String
+        Dim downUrl As String = ""
+
+        Dim url As String = ""
+        content = Common.GetContentStringFromUrl(url & version, System.Text.Encoding.UTF8, 40000)
+
+        If content.StartsWith("OK") Then
+            newVersion = content.Substring(2, 5)
+            downUrl = content.Substring(10)
+            Return downUrl
+        End If
+
+        Return downUrl
+    End Function
+
+    ''' <summary>
+    ''' Starts LiveUpdate if it exists.
+    ''' </summary>
+    ''' <remarks></remarks>
+    Private Sub StartLiveUpdate()
+
+        Dim liveUpdate_tmp As String
+
+        liveUpdate_tmp = Path.Combine(My.Application.Info.DirectoryPath, "")
+
+        InitializeDir()
+
+        If Not File.Exists(m_iframeupfolder) Then
+            Exit Sub
+        End If
+
+        Try
+
+            If Directory.Exists(m_iupfolder) Then
+                Directory.Delete(m_iupfolder, True)
+            End If
+        Catch ex As Exception
+        End Try
+
+        If File.Exists(liveUpdate_tmp) Then
+
+            Try
+                File.Delete(liveUpdate_tmp)
+            Catch ex As Exception
+            End Try
+
+            Try
+                File.Delete(m_iframeupfolder)
+            Catch ex As Exception
+            End Try
+
+        Else
+
+            LiveUpdateHelper.StartLiveUpdateExe(m_iframeupfolder, m_iupfolder, CStr(GetParentProcess()), "")
+
+        End If
+
+    End Sub
+
+    ''' <summary>
+    ''' 是否显示，上传，下载等消息
+    ''' </summary>
+    ''' <param name="hints">是否显示提示</param>
+    ''' <param name="text"></param>
+    ''' <remarks></remarks>
+    Private Sub doNotify(ByVal hints As Boolean, ByVal text As String)
+        If (hints) Then
+            SetMainBalloonTipText(text, 3)
+        End If
+    End Sub
+
+    Public Sub SetMainBalloonTipText(ByVal strText As String, Optional ByVal timeOut As Int32 = 0)
+
+        Try
+
+            If String.IsNullOrEmpty(strText) Then
+
+                Exit Sub
+            End If
+
+            Dim mainNotify As NotifyIcon = mNotifyIcon
+
+            mainNotify.BalloonTipIcon = ToolTipIcon.None
+            mainNotify.BalloonTipText = strText
+            mainNotify.ShowBalloonTip(If(timeOut > 0, timeOut * 1000, 2000))
+            mainNotify = Nothing
+        Catch ex As Exception
+        End Try
+    End Sub
+
+#Region "更新后刷新状态"
+
+    Private Sub tmrUpgrade_Tick(ByVal sender As Object, ByVal e As EventArgs) Handles tmrUpgrade.Tick
+        If _CheckUpgrade Then
+            If m_index = 1 Then
+                mNotifyIcon.Icon = My.Resources.welmero_check1
+                m_index = 2
+            ElseIf m_index = 2 Then
+                mNotifyIcon.Icon = My.Resources.welmero_check2
+                m_index = 3
+            ElseIf m_index = 3 Then
+                mNotifyIcon.Icon = My.Resources.welmero_check3
+                m_index = 4
+            ElseIf m_index = 4 Then
+                mNotifyIcon.Icon = My.Resources.welmero_check4
+                m_index = 1
+            End If
+        Else
+            mNotifyIcon.Icon = My.Resources.notifyicon
+            tmrUpgrade.Stop()
+        End If
+    End Sub
+
+#End Region
+
+#Region "显示用户管理的列表中某个用户的文件分享数据"
+
+    Private m_DeviceFiles As Dictionary(Of String, frmFile)
+
+    Private m_iPhoneDevice As iPhoneDevice
+
+    ''' <summary>
+    ''' 显示某个用户的文件分享数据
+    ''' </summary>
+    ''' <param name="device">设备</param>
+    ''' <remarks></remarks>
+    Public Sub ShowFileSharingByDevice(ByVal device As iPhoneDevice)
+        Try
+
+            ShowFileSharing(True)
+
+            m_iPhoneDevice = device
+
+            Dim loadFileIphone As frmFile = GetShowFileInstance(m_iPhoneDevice)
+            If m_enumUserFormType = UserFormType.FileSharingForm Then
+                If Not loadFileIphone.Visible Then
+                    loadFileIphone.Show()
+                End If
+
+                ShowForm(loadFileIphone)
+            End If
+
+        Catch ex As Exception
+            Common.LogException(ex.ToString())
+        End Try
+
+    End Sub
+
+#End Region
+
+    Private Function GetShowFileInstance(ByVal device As iPhoneDevice) As frmFile
+        Dim loadFileIphone As frmFile = Nothing
+
+        If m_DeviceFiles.ContainsKey(device.Identifier) Then
+            loadFileIphone = m_DeviceFiles.Item(device.Identifier)
+        End If
+
+        If loadFileIphone IsNot Nothing Then
+            Return loadFileIphone
+        End If
+
+        loadFileIphone = New frmFile(Language, device, FileFormType.FileSharing, Me, _deviceManager)
+        loadFileIphone.Name = device.Identifier
+        loadFileIphone.MdiParent = Me
+        m_DeviceFiles.Add(device.Identifier, loadFileIphone)
+
+        Return loadFileIphone
+
+    End Function
+
+#Region "控件"
+
+#End Region
+
+End Class

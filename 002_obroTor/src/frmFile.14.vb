@@ -1,0 +1,294 @@
+Imports System.Threading
+Imports Welmero.Components
+Imports Welmero.CoreFoundation
+Imports Welmero.Device
+
+Partial Public Class frmFile
+    Inherits frmFileBase
+
+#Region "私有成员"
+    Private vdgyqJSxC0 As Boolean
+    Private fm As tbListView
+    Private SOCyYYg483 As String
+    Private deXyAlvElU As String
+#End Region
+
+#Region "方法"
+    Private Function CheckAllowDrop() As Boolean
+        Dim result As Boolean = True
+        Dim path As String = String.Empty
+        ' With no selected node, AllowDrop keeps its current value and True is returned.
+        If Me.tvwLeft.SelectedNode Is Nothing Then
+            Return result
+        End If
+        If path <> Me.SOCyYYg483 Then
+            Me.fm.AllowDrop = True
+            Return result
+        End If
+        Me.fm.AllowDrop = False
+        result = False
+        Return result
+    End Function
+
+    ''' <summary>
+    ''' Text before the first separator counts as an app prefix only if the separator is past
+    ''' index 0 and the prefix is a known key. Replace then swaps every occurrence of that
+    ''' prefix, not only the leading one.
+    ''' </summary>
+    Private Function GetDisplayName(ByVal value As String) As String
+        Dim result As String = value
+        Dim num As Integer = value.IndexOf(JhiYglI4I7yhfue2Gvm.nSfOSjIwVjNc9r1ByQF.bXX3GKFu8(18848))
+        If num <= 0 Then
+            Return result
+        End If
+        Dim text As String = value.Substring(0, num)
+        If Not Me.r8dytqHAD2.ContainsKey(text) Then
+            Return result
+        End If
+        result = result.Replace(text, JhiYglI4I7yhfue2Gvm.nSfOSjIwVjNc9r1ByQF.bXX3GKFu8(18854))
+        Return result
+    End Function
+
+    ''' <summary>
+    ''' Climbs from the node toward the root and returns the first name that is a key of
+    ''' r8dytqHAD2. Reaching the node named SOCyYYg483, or passing the root, yields an empty
+    ''' string, so such nodes belong to no app.
+    ''' </summary>
+    Private Function GetNodeIdentifier(ByVal node As TreeNode) As String
+        Dim mName As String = node.Name
+        Dim nodeCurrent As TreeNode = node
+        Do
+            If nodeCurrent.Tag IsNot Nothing AndAlso TypeOf nodeCurrent.Tag Is TreeNodeType Then
+                ' A node whose TreeNodeType tag equals 17 holds a FileSharingType name rather
+                ' than an identifier, so it is translated through KC1yrRxpdX before the
+                ' lookup.
+                If CInt(nodeCurrent.Tag) = 17 Then
+                    mName = Me.GetFileSharingTypeName(mName)
+                End If
+            End If
+            If Me.r8dytqHAD2.ContainsKey(mName) Then
+                Return mName
+            End If
+            If mName = Me.SOCyYYg483 Then
+                mName = ""
+                Return mName
+            End If
+            nodeCurrent = nodeCurrent.Parent
+            If nodeCurrent Is Nothing Then
+                mName = ""
+                Return mName
+            End If
+            mName = nodeCurrent.Name
+        Loop
+    End Function
+
+    ''' <summary>
+    ''' Types are matched by their ToString text. An empty string comes back when no type
+    ''' matches.
+    ''' </summary>
+    Private Function GetFileSharingTypeName(ByVal dev As String) As String
+        Dim result As String = ""
+        For Each fsType As FileSharingType In Me.KC1yrRxpdX.Keys
+            If dev = fsType.ToString() Then
+                result = Me.KC1yrRxpdX(fsType)
+                Exit For
+            End If
+        Next
+        Return result
+    End Function
+
+    ''' <summary>
+    ''' Returns early when no app is found or the app has not changed, so the file-sharing
+    ''' connection is reopened only when the app changes.
+    ''' </summary>
+    Private Sub SelectFileSharingApp(ByVal node As TreeNode)
+        Dim mIdentifier As String = Me.GetNodeIdentifier(node)
+        If mIdentifier.Length <= 0 Then
+            Return
+        End If
+        If Me.deXyAlvElU = mIdentifier Then
+            Return
+        End If
+        Me.deXyAlvElU = mIdentifier
+        Me.miTunesFileSharingAfc = Me.mDevice.GetAfcByFileSharing(Me.deXyAlvElU, HouseArrestType.Documents)
+    End Sub
+
+    ''' <summary>
+    ''' Runs on the UI thread because it touches the ImageLists. Images are keyed by Identifier,
+    ''' and existing keys are skipped, so repeated calls add only icons not yet present.
+    ''' </summary>
+    Private Sub LoadAppIcons()
+        If Me.InvokeRequired Then
+            Me.Invoke(New ThreadStart(AddressOf Me.LoadAppIcons))
+            Return
+        End If
+        If Me.r8dytqHAD2 Is Nothing Then
+            Return
+        End If
+        If Me.r8dytqHAD2.Count <= 0 Then
+            Return
+        End If
+        For Each fileSharingPackageInfo As FileSharingPackageInfo In Me.r8dytqHAD2.Values
+            If fileSharingPackageInfo.AppIcon IsNot Nothing AndAlso Not Me.fk.Images.ContainsKey(fileSharingPackageInfo.Identifier) Then
+                Me.fk.Images.Add(fileSharingPackageInfo.Identifier, fileSharingPackageInfo.AppIcon)
+            End If
+            If fileSharingPackageInfo.AppSmallIcon IsNot Nothing AndAlso Not Me.fl.Images.ContainsKey(fileSharingPackageInfo.Identifier) Then
+                Me.fl.Images.Add(fileSharingPackageInfo.Identifier, fileSharingPackageInfo.AppSmallIcon)
+            End If
+        Next
+    End Sub
+
+    ''' <summary>
+    ''' Invoke blocks until the list has been cleared on the UI thread.
+    ''' </summary>
+    Private Sub ClearFileList()
+        If Me.InvokeRequired Then
+            Me.Invoke(New ThreadStart(AddressOf Me.ClearFileList))
+        Else
+            Dim lvw As ListView = Me.GetCurrentListView()
+            lvw.Items.Clear()
+        End If
+    End Sub
+
+    ''' <summary>
+    ''' The indexer throws if fo has no entry in KC1yrRxpdX. Keys are unique, so at most one
+    ''' package matches, and Nothing is returned when none does.
+    ''' </summary>
+    Private Function GetCurrentPackageInfo() As FileSharingPackageInfo
+        Dim result As FileSharingPackageInfo = Nothing
+        Dim text As String = Me.KC1yrRxpdX(Me.fo)
+        For Each key As String In Me.r8dytqHAD2.Keys
+            If key = text Then
+                result = Me.r8dytqHAD2(key)
+            End If
+        Next
+        Return result
+    End Function
+
+    ''' <summary>
+    ''' The prefix test is case-sensitive because it runs before ToLower. The later suffix and
+    ''' substring tests see the lowercased identifier.
+    ''' </summary>
+    Private Function IsSupportedApp(ByVal bundleId As String) As Boolean
+        Dim result As Boolean = False
+        If Not bundleId.StartsWith(JhiYglI4I7yhfue2Gvm.nSfOSjIwVjNc9r1ByQF.bXX3GKFu8(18878)) Then
+            Return False
+        End If
+        result = False
+        bundleId = bundleId.ToLower()
+        If bundleId.EndsWith(JhiYglI4I7yhfue2Gvm.nSfOSjIwVjNc9r1ByQF.bXX3GKFu8(18884)) OrElse
+           bundleId.Contains(JhiYglI4I7yhfue2Gvm.nSfOSjIwVjNc9r1ByQF.bXX3GKFu8(18896)) OrElse
+           bundleId.EndsWith(JhiYglI4I7yhfue2Gvm.nSfOSjIwVjNc9r1ByQF.bXX3GKFu8(18908)) OrElse
+           bundleId.EndsWith(JhiYglI4I7yhfue2Gvm.nSfOSjIwVjNc9r1ByQF.bXX3GKFu8(18922)) OrElse
+           bundleId.Contains(JhiYglI4I7yhfue2Gvm.nSfOSjIwVjNc9r1ByQF.bXX3GKFu8(18934)) OrElse
+           bundleId.EndsWith(JhiYglI4I7yhfue2Gvm.nSfOSjIwVjNc9r1ByQF.bXX3GKFu8(18946)) Then
+            result = True
+        End If
+        Return result
+    End Function
+
+    ''' <summary>
+    ''' The same order applies here: a case-sensitive prefix test first, then tests on the
+    ''' lowercased identifier.
+    ''' </summary>
+    Private Function IsFilteredApp(ByVal bundleId As String) As Boolean
+        Dim result As Boolean = False
+        If Not bundleId.StartsWith(JhiYglI4I7yhfue2Gvm.nSfOSjIwVjNc9r1ByQF.bXX3GKFu8(18958)) Then
+            Return False
+        End If
+        result = False
+        bundleId = bundleId.ToLower()
+        If bundleId.EndsWith(JhiYglI4I7yhfue2Gvm.nSfOSjIwVjNc9r1ByQF.bXX3GKFu8(18964)) OrElse
+           bundleId.Contains(JhiYglI4I7yhfue2Gvm.nSfOSjIwVjNc9r1ByQF.bXX3GKFu8(18980)) OrElse
+           bundleId.Contains(JhiYglI4I7yhfue2Gvm.nSfOSjIwVjNc9r1ByQF.bXX3GKFu8(19000)) OrElse
+           bundleId.EndsWith(JhiYglI4I7yhfue2Gvm.nSfOSjIwVjNc9r1ByQF.bXX3GKFu8(19012)) OrElse
+           bundleId.EndsWith(JhiYglI4I7yhfue2Gvm.nSfOSjIwVjNc9r1ByQF.bXX3GKFu8(19024)) OrElse
+           bundleId.EndsWith(JhiYglI4I7yhfue2Gvm.nSfOSjIwVjNc9r1ByQF.bXX3GKFu8(19036)) OrElse
+           bundleId.Contains(JhiYglI4I7yhfue2Gvm.nSfOSjIwVjNc9r1ByQF.bXX3GKFu8(19048)) OrElse
+           bundleId.EndsWith(JhiYglI4I7yhfue2Gvm.nSfOSjIwVjNc9r1ByQF.bXX3GKFu8(19058)) OrElse
+           bundleId.EndsWith(JhiYglI4I7yhfue2Gvm.nSfOSjIwVjNc9r1ByQF.bXX3GKFu8(19068)) OrElse
+           bundleId.Contains(JhiYglI4I7yhfue2Gvm.nSfOSjIwVjNc9r1ByQF.bXX3GKFu8(19078)) OrElse
+           bundleId.EndsWith(JhiYglI4I7yhfue2Gvm.nSfOSjIwVjNc9r1ByQF.bXX3GKFu8(19086)) OrElse
+           bundleId.EndsWith(JhiYglI4I7yhfue2Gvm.nSfOSjIwVjNc9r1ByQF.bXX3GKFu8(19094)) OrElse
+           bundleId.EndsWith(JhiYglI4I7yhfue2Gvm.nSfOSjIwVjNc9r1ByQF.bXX3GKFu8(19102)) OrElse
+           bundleId.EndsWith(JhiYglI4I7yhfue2Gvm.nSfOSjIwVjNc9r1ByQF.bXX3GKFu8(19112)) OrElse
+           bundleId.Contains(JhiYglI4I7yhfue2Gvm.nSfOSjIwVjNc9r1ByQF.bXX3GKFu8(19124)) Then
+            result = True
+        End If
+        Return result
+    End Function
+
+    Public Overrides Function IsLargeIcon() As Boolean
+        Return Me.OR9yXtb6tH = View.LargeIcon
+    End Function
+
+    Private Function GotoPath(ByVal path As String) As Boolean
+        Dim result As Boolean = False
+        Try
+            Dim afcHandle As IntPtr = Me.GetAfcHandle()
+            ' Find with searchAllChildren matches node names across the whole tree. Exactly
+            ' one match selects that node and skips every later step.
+            Dim arrNodes As TreeNode() = Me.tvwLeft.Nodes.Find(path, True)
+            If arrNodes.Length = 1 Then
+                Me.tvwLeft.SelectedNode = arrNodes(0)
+                Return result
+            End If
+
+            If Me.tvwLeft IsNot Nothing Then
+                If Me.tvwLeft.SelectedNode IsNot Nothing Then
+                    If path = Me.tvwLeft.SelectedNode.Name Then
+                        Return False
+                    End If
+                End If
+            End If
+
+            ' A path that is not a directory on the device shows a modal message built from
+            ' the path and leaves the tree where it is.
+            If Not Me.mDevice.IsDirectory(afcHandle, path) Then
+                Dim frmMessage As New MessageForm(Me.Language, MessageInfoType.OK, String.Format(JhiYglI4I7yhfue2Gvm.nSfOSjIwVjNc9r1ByQF.bXX3GKFu8(19138), path), False)
+                frmMessage.ShowDialog(Me)
+                Return False
+            End If
+
+            If Me.mTreeNodeType <> TreeNodeType.FileSharing Then
+                If Me.mDevice.Exists(afcHandle, path) AndAlso Not path.StartsWith(JhiYglI4I7yhfue2Gvm.nSfOSjIwVjNc9r1ByQF.bXX3GKFu8(19168)) Then
+                    Return result
+                End If
+            End If
+
+            If Me.tvwLeft.SelectedNode.Name = JhiYglI4I7yhfue2Gvm.nSfOSjIwVjNc9r1ByQF.bXX3GKFu8(19174) Then
+                result = Me.OpenFolder(path)
+                Return result
+            End If
+
+            ' Only direct children of the selected node are searched. With no match, the path
+            ' is opened as a folder instead.
+            Dim arrFound As TreeNode() = Me.tvwLeft.SelectedNode.Nodes.Find(path, False)
+            If arrFound.Length = 0 Then
+                result = Me.OpenFolder(path)
+                Return result
+            End If
+
+            Dim nodeFound As TreeNode = Me.FindNode(arrFound, path)
+            If nodeFound Is Nothing Then
+                Return False
+            End If
+
+            Dim nodeSelected As TreeNode = Me.tvwLeft.SelectedNode
+            ' The flag is false only while this Expand call runs and is set back right after,
+            ' so code reading it can tell this expansion came from here.
+            If Not nodeSelected.IsExpanded Then
+                Me.vdgyqJSxC0 = False
+                nodeSelected.Expand()
+                Me.vdgyqJSxC0 = True
+            End If
+            nodeFound.EnsureVisible()
+            Me.tvwLeft.SelectedNode = nodeFound
+            result = True
+        Catch ex As Exception
+        End Try
+        Return result
+    End Function
+#End Region
+
+End Class

@@ -1,0 +1,4 @@
+Partial Class frmFile
+    Inherits obroTor.frmFileBase
+
+End Class
