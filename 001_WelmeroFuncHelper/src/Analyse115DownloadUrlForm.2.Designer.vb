@@ -74,7 +74,7 @@ Partial Class Analyse115DownloadUrlForm
         '
         'picSearching
         '
-        Me.picSearching.Image = My.Resources.Resources.searching
+        Me.picSearching.Image = My.Resources.Resources.h_gif_searching
         Me.picSearching.Location = New System.Drawing.Point(3, 3)
         Me.picSearching.Name = "picSearching"
         Me.picSearching.Size = New System.Drawing.Size(181, 50)

@@ -193,7 +193,7 @@ Partial Public Class Analyse115DownloadUrlForm
         If _hasCompleteHandler Then
             handler = _completeHandler
             If handler IsNot Nothing Then
-                handler.Invoke(Me, MultiThreadDownloadItem)
+                handler.Invoke(Me, _analyseUrl)
             End If
         End If
     End Sub

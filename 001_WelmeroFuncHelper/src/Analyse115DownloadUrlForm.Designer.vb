@@ -18,11 +18,11 @@ Partial Public Class Analyse115DownloadUrlForm
     Friend WithEvents txtAccount As System.Windows.Forms.TextBox
     Friend WithEvents txtPwd As System.Windows.Forms.TextBox
     Friend WithEvents lblAccount As System.Windows.Forms.Label
-    Friend WithEvents PasswordLabel As System.Windows.Forms.Label
+    Friend WithEvents lblPwd As System.Windows.Forms.Label
     Friend WithEvents lklRegister As System.Windows.Forms.LinkLabel
     Friend WithEvents chkAutoRemind As System.Windows.Forms.CheckBox
     Friend WithEvents lblError As System.Windows.Forms.Label
-    Friend WithEvents Go115Link As System.Windows.Forms.LinkLabel
+    Friend WithEvents llblGo115 As System.Windows.Forms.LinkLabel
     Friend WithEvents wbNavigate As Welmero.Components.tbWebBrowser
     Friend WithEvents pnlCode As Welmero.Components.tbPanel
     Friend WithEvents lblCheckCode As System.Windows.Forms.Label

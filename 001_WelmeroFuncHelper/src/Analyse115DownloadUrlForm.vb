@@ -69,7 +69,7 @@ Partial Public Class Analyse115DownloadUrlForm
                 Me.chkAutoRemind.Visible = True
                 Me.lblError.Text = ""
                 Me.txtAccount.Text = ""
-                Me.txtPassword.Text = ""
+                Me.txtPwd.Text = ""
 
                 ' Only the stored account name is prefilled; the password box stays empty.
                 Dim account As KeyValuePair(Of String, String) = IniSettingCommon.GetUser115Account()
@@ -84,14 +84,14 @@ Partial Public Class Analyse115DownloadUrlForm
                 Catch ex As Exception
                 End Try
 
-                Me.Go115Link.Visible = True
+                Me.llblGo115.Visible = True
             Case View.Analyse
                 Me.pnlLogin.Visible = False
                 Me.pnlMain.Visible = True
                 Me.pnlCode.Visible = False
                 Me.btnGoToUrl.Text = Language.GetString("")
                 Me.chkAutoRemind.Visible = False
-                Me.Go115Link.Visible = False
+                Me.llblGo115.Visible = False
             Case View.VerifyGetCode
                 Me.pnlLogin.Visible = False
                 Me.pnlMain.Visible = False
@@ -99,7 +99,7 @@ Partial Public Class Analyse115DownloadUrlForm
                 Me.btnGoToUrl.Text = Language.GetString("验证")
                 Me.chkAutoRemind.Visible = False
                 ' The site link is hidden when a caller is waiting for the result.
-                Me.Go115Link.Visible = Not _hasCompleteHandler
+                Me.llblGo115.Visible = Not _hasCompleteHandler
                 Me.picCheckCode.Visible = False
                 Me.lblInfoCheckCode.Visible = True
                 ' Stays disabled until the code image is shown; the VerifyHaveCode view
@@ -115,7 +115,7 @@ Partial Public Class Analyse115DownloadUrlForm
                 Me.pnlCode.Visible = True
                 Me.btnGoToUrl.Text = Language.GetString("")
                 Me.chkAutoRemind.Visible = False
-                Me.Go115Link.Visible = Not _hasCompleteHandler
+                Me.llblGo115.Visible = Not _hasCompleteHandler
                 Me.picCheckCode.Visible = True
                 Me.lblInfoCheckCode.Visible = False
                 Me.btnGoToUrl.Enabled = True

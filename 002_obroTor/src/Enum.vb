@@ -35,11 +35,16 @@ Public Enum ProgressAction
     Completed
     Delete
     DownloadApp
+    ProgressDoing
+    ProgressRemove
+    ProgressChecking
+    ProgressSearching
+    ProgressSyncing
 End Enum
 
 ''' <summary>
 ''' Each member is a distinct power of two, so values can be combined with Or and tested with
-''' And. A new member needs the next unused bit, 512.
+''' And. A new member needs the next unused bit, 8192.
 ''' </summary>
 Public Enum FileSharingType
     MyWord = 1
@@ -51,6 +56,11 @@ Public Enum FileSharingType
     MyCartoonBook = 64
     tbTui = 128
     UserVideo = 256
+    MyMusic = 512
+    MyPicture = 1024
+    DataCaDemonstration = 2048
+    DataExploitInsure = 4096
+    Unknown = 0
 End Enum
 
 ''' <summary>
@@ -121,6 +131,12 @@ Public Enum TreeNodeType
     Video
     Common
     FileSystem
+    Computer
+    CameraRoll
+    MultiMedia
+    FileTransfer
+    NavigationBack
+    Cloud
 End Enum
 
 ''' <summary>
@@ -132,4 +148,6 @@ Public Enum FileOperate
     CopyNew = 3
     Skip = 4
     Cancel = 5
+    NewFolder = 6
+    Rename = 7
 End Enum

@@ -222,7 +222,7 @@ Partial Public Class MainForm
 
     Private Sub ts_tridacna_Click(ByVal sender As Object, ByVal e As System.EventArgs)
 
-        Dim strSearchKeyWord As String = CStr(txtKeys.Text).Trim
+        Dim strSearchKeyWord As String = CStr(txtSearchOut.Text).Trim
 
         SearchByString(strSearchKeyWord)
 
@@ -318,7 +318,7 @@ Partial Public Class MainForm
             If Not PendingDownloadQueue.Contains(e) Then
                 PendingDownloadQueue.Enqueue(e)
 
-                Dim row As DataGridViewRow = GetRowByFilePath(e.ItemInfo.FilePath)
+                Dim row As DataGridViewRow = GetDownloadRowByFilePath(e.ItemInfo.FilePath)
                 SetDownloadRowStatus(row, Status.DownloadWaiting, e.ItemInfo.Progress, "", "", "")
             End If
 
@@ -327,7 +327,7 @@ Partial Public Class MainForm
 
             Dim nextItem As MultiThreadDownloadItem = PendingDownloadQueue.Dequeue()
 
-            StartDownloadNow(e)
+            StartDownload(e)
 
         Catch ex As Exception
 

@@ -93,7 +93,7 @@ Partial Public Class MainForm
         For Each dt As DataGridViewRow In Me.dataGridView1.Rows
             UnSuccedCell = dt.Cells("install_Status")
             If UnSuccedCell.DispalyStatus = Status.InstallSucceed OrElse UnSuccedCell.DispalyStatus = Status.InstallFailed Then
-                SetRowStatus(dt, Status.Complete, -1, "", "", "")
+                SetDownloadRowStatus(dt, Status.Complete, -1, "", "", "")
             End If
         Next
     End Sub
@@ -106,7 +106,7 @@ Partial Public Class MainForm
             Exit Sub
         End If
 
-        row = GetRowByFilePath(filepath)
+        row = GetDownloadRowByFilePath(filepath)
         If row Is Nothing Then
             Exit Sub
         End If
@@ -120,7 +120,7 @@ Partial Public Class MainForm
             Exit Sub
         End If
 
-        SetInstallButtonState(InstallState.UnSucceed, row.Cells("DataGridViewButtonCellInstall_task"), row, "")
+        SetInstallState(InstallState.UnSucceed, row.Cells("DataGridViewButtonCellInstall_task"), row, "")
     End Sub
 
     Private Sub onProgressChanged(ByVal filepath As String, ByVal p As InstallState, ByVal leftTime As String, ByVal state As String)
@@ -132,14 +132,14 @@ Partial Public Class MainForm
         End If
 
         If File.Exists(filepath) Then
-            row = GetRowByFilePath(filepath)
+            row = GetDownloadRowByFilePath(filepath)
             If row Is Nothing Then
                 Exit Sub
             End If
             If row.Cells("install_Device").Value Is Nothing Then
                 Exit Sub
             End If
-            SetInstallButtonState(p, row.Cells("DataGridViewButtonCellInstall_task"), row, leftTime)
+            SetInstallState(p, row.Cells("DataGridViewButtonCellInstall_task"), row, leftTime)
         End If
     End Sub
 

@@ -1157,7 +1157,7 @@ Partial Public Class MainForm
         Me.btnNewTaskCenter.tbBadgeNumber = 0
         Me.btnNewTaskCenter.tbBadgeNumberOffset = New System.Drawing.Point(0, 0)
         Me.btnNewTaskCenter.tbIconHoldPlace = True
-        Me.btnNewTaskCenter.tbIconImage = My.Resources.icon_add
+        Me.btnNewTaskCenter.tbIconImage = My.Resources.button_addtask_icon
         Me.btnNewTaskCenter.tbIconImageAlign = System.Drawing.ContentAlignment.MiddleLeft
         Me.btnNewTaskCenter.tbIconImageState = Welmero.Components.ImageState.OneState
         Me.btnNewTaskCenter.tbIconMore = False
@@ -1258,7 +1258,7 @@ Partial Public Class MainForm
         'picLoading
         '
         Me.picLoading.Anchor = System.Windows.Forms.AnchorStyles.Top
-        Me.picLoading.Image = My.Resources.gif_loading
+        Me.picLoading.Image = My.Resources.loading
         Me.picLoading.Location = New System.Drawing.Point(159, 161)
         Me.picLoading.Name = ""
         Me.picLoading.Size = New System.Drawing.Size(32, 32)

@@ -91,8 +91,8 @@ Partial Public Class MainForm
         Try
             ' Detaching before attaching keeps a single ConnectionChanged subscription, however
             ' many times Connect is raised.
-            RemoveHandler _deviceManager.ConnectionChanged, AddressOf _deviceManager_ConnectionChanged
-            AddHandler _deviceManager.ConnectionChanged, AddressOf _deviceManager_ConnectionChanged
+            RemoveHandler _deviceManager.ConnectionChanged, AddressOf OnDeviceConnectionChanged
+            AddHandler _deviceManager.ConnectionChanged, AddressOf OnDeviceConnectionChanged
             If _deviceManager IsNot Nothing Then
                 _deviceManager.StartListen()
             End If

@@ -107,7 +107,7 @@ Partial Public Class MainForm
     Private Sub btn_CurrentPastClick(ByVal sender As Object, ByVal e As EventArgs)
         If Not m_isLoadFeature Then
             m_isLoadFeature = True
-            wbFeature.Navigate("")
+            wbsRecommend.Navigate("")
         End If
         m_state = PageState.Feature
         ResetDeviceStatus()
@@ -173,7 +173,7 @@ Partial Public Class MainForm
                 ' registered keeps its existing helper and handlers.
                 If Not _dicInstallHelper.ContainsKey(e.Device.Identifier) Then
                     helper = New iPhoneInstallHelper(e.Device)
-                    AddInstallHelperHandler(helper)
+                    AttachInstallHelperEvents(helper)
                     _dicInstallHelper.Add(e.Device.Identifier, helper)
                     ' The grid exists only after the software page has been opened. Until then,
                     ' new helpers are kept only in the dictionary.
@@ -186,7 +186,7 @@ Partial Public Class MainForm
                 ' target. Later devices leave the selection as it is.
                 If m_downloadDeviceChange Is Nothing Then
                     btnSelectDeviceDownload.tbButtonText = GetDeviceShortName(e.Device.ProductType, btnSelectDeviceDownload.Font)
-                    btnSelectDeviceDownload.tbIconImage = GetDeviceImage(e.Device)
+                    btnSelectDeviceDownload.tbIconImage = GetDeviceIcon(e.Device)
                     m_downloadDeviceChange = e.Device
                 End If
 
@@ -284,7 +284,7 @@ Partial Public Class MainForm
             If _deviceManager.ConnectedDevices.Count = 1 Then
                 strUrl = String.Format("", _deviceManager.ConnectedDevices(0).ProductType, _deviceManager.ConnectedDevices(0).ProductVersion)
             End If
-            wbJailbreak.Navigate(strUrl)
+            wbsJailbreak.Navigate(strUrl)
         End If
     End Sub
 

@@ -89,7 +89,7 @@ Partial Public Class MainForm
         If Me.InvokeRequired Then
             Me.Invoke(New OnPackageAddHandler(AddressOf OnPackageAdd), New Object() {package})
         Else
-            AddPackageToList(package)
+            AddPackage(package)
         End If
 
     End Sub

@@ -72,7 +72,7 @@ Partial Public Class MainForm
         installHelper = _dicInstallHelper(_curDevice.Identifier)
 
         listAppFilePath = New List(Of FileSharingPackageInfo)
-        listSelectAppRow = grid.SelectedRows
+        listSelectAppRow = grid.SelectedRows.Cast(Of DataGridViewRow).ToList()
         tempRow = Nothing
 
         ' SelectedRows follows selection order, not display order. This sort orders rows by grid

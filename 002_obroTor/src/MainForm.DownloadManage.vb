@@ -63,7 +63,7 @@ Partial Public Class MainForm
     Private Sub UpdateDgDownloadItem(ByVal e As MultiThreadDownloadItem, Optional ByVal g As Integer = -1)
 
         Dim Item As MultiThreadDownloadItemInfo = e.ItemInfo
-        Dim m_iconImage As Image = My.Resources.DefaultIcon
+        Dim m_iconImage As Image = My.Resources.software_default
 
         Dim m_progress As Integer
         Dim m_speed As String
@@ -171,7 +171,7 @@ Partial Public Class MainForm
 
         End If
 
-        LoadDownloadProgressBar(dgDownload.Rows(rowindex), m_status, m_progress, "", "", row_status)
+        SetDownloadRowStatus(dgDownload.Rows(rowindex), m_status, m_progress, "", "", row_status)
 
         Dim btn = DirectCast(dgDownload.Rows(rowindex).Cells("dgdnlcol_action"), tbDataGridViewButtonCellEX)
         btn.tbButtonState = ButtonState.Delete
@@ -205,17 +205,17 @@ Partial Public Class MainForm
                         ico = My.Resources.Download
                         m_status = Status.Download
 
-                        LoadDownloadProgressBar(row, m_status, item.ItemInfo.Progress, "", "", "")
+                        SetDownloadRowStatus(row, m_status, item.ItemInfo.Progress, "", "", "")
 
 
                     ElseIf _DownManage.WaitingList.Contains(e) Then
                         ico = My.Resources.Waiting
                         m_status = Status.DownloadWaiting
 
-                        LoadDownloadProgressBar(row, m_status, item.ItemInfo.Progress, "", "", "")
+                        SetDownloadRowStatus(row, m_status, item.ItemInfo.Progress, "", "", "")
 
                     Else
-                        LoadDownloadProgressBar(row, m_status, -1, "", "", "")
+                        SetDownloadRowStatus(row, m_status, -1, "", "", "")
                     End If
                     ' Stops at the first match, so each TaskID is expected to have one row.
                     Exit Sub

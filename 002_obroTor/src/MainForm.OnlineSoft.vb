@@ -18,10 +18,6 @@ Partial Public Class MainForm
     ''' </summary>
     Private _CanInstallQueue As Queue(Of KeyValuePair(Of MultiThreadDownloadItem, FileSharingPackageInfo))
 
-    <DllImport("WINMM.dll", EntryPoint:="PlaySoundA", CallingConvention:=CallingConvention.Cdecl)>
-    Private Shared Function PlaySound(ByVal pszSound As String, ByVal hmod As IntPtr, ByVal fdwSound As UInteger) As IntPtr
-    End Function
-
     Private Sub _DownManage_BeginDownload(ByVal e As Object, ByVal g As CoreFoundation.MultiThreadDownloadEventArgs)
         If Me.InvokeRequired Then
             ' Download events arrive on worker threads, but grid rows may only be touched on the
@@ -46,7 +42,7 @@ Partial Public Class MainForm
                             & IIf(g.CurrentLength <= 0, "", Utility.FormatFileSize(g.ResourceSize))
 
                         ' A negative time left shows as an empty cell instead of a time.
-                        UpdateTaskStatus(row, Status.Download, g.Progress, Utility.FormatFileSize(g.Speed) & "/S", _
+                        SetDownloadRowStatus(row, Status.Download, g.Progress, Utility.FormatFileSize(g.Speed) & "/S", _
                                          CStr(IIf(g.LeftTime < 0, "", SecondToTime(CInt(g.LeftTime)))), "")
                         Me._SoftDataGridView.ResumeLayout()
                         Exit For
@@ -78,9 +74,9 @@ Partial Public Class MainForm
                         If g.Cancel Then
                             'Cancel
                             If Me._DownManage.WaitingList.Contains(rowItem) Then
-                                UpdateTaskStatus(row, Status.DownloadWaiting, g.Progress, "", "", "")
+                                SetDownloadRowStatus(row, Status.DownloadWaiting, g.Progress, "", "", "")
                             Else
-                                UpdateTaskStatus(row, Status.Pause, g.Progress, "", "", "")
+                                SetDownloadRowStatus(row, Status.Pause, g.Progress, "", "", "")
                             End If
                         Else
                             ' A download counts as finished only when the size is known (above
@@ -129,7 +125,7 @@ Partial Public Class MainForm
                                 Me._SoftDataGridView.SuspendLayout()
                                 Dim rrow As DataGridViewRow = row
                                 rrow.Cells("colstatus").Value = rowItem.ItemInfo.Name & "[" & IIf(g.CurrentLength <= 0, "", Utility.FormatFileSize(g.ResourceSize))
-                                UpdateTaskStatus(rrow, Status.Complete, -1, "", "", strErr)
+                                SetDownloadRowStatus(rrow, Status.Complete, -1, "", "", strErr)
                                 rrow = Nothing
                                 Me._SoftDataGridView.ResumeLayout()
                                 Dim bolSoundValue As Boolean = IniSetting.GetSoundValue
@@ -199,9 +195,9 @@ Partial Public Class MainForm
                                 Me._SoftDataGridView.SuspendLayout()
                                 Dim rrow As DataGridViewRow = row
                                 If Not g.ExceptionCancle Then
-                                    UpdateTaskStatus(rrow, Status.Fail, g.Progress, "", "", "")
+                                    SetDownloadRowStatus(rrow, Status.Fail, g.Progress, "", "", "")
                                 Else
-                                    UpdateTaskStatus(rrow, Status.Pause, g.Progress, "", "", "")
+                                    SetDownloadRowStatus(rrow, Status.Pause, g.Progress, "", "", "")
                                 End If
                                 rrow = Nothing
                                 Me._SoftDataGridView.ResumeLayout()

@@ -9,6 +9,24 @@ Partial Public Class SetForm
     ''' </summary>
     Friend WithEvents btn_close As tbButton
     Friend WithEvents lblTitle As System.Windows.Forms.Label
+    Friend WithEvents chkAutoInstall As Welmero.Components.tbCheckBox
+    Friend WithEvents chkSound As Welmero.Components.tbCheckBox
+    Friend WithEvents chkForm As Welmero.Components.tbCheckBox
+    Friend WithEvents chkClipboard As Welmero.Components.tbCheckBox
+    Friend WithEvents chkBHOTag As Welmero.Components.tbCheckBox
+    Friend WithEvents chkBHOSwitch As Welmero.Components.tbCheckBox
+    Friend WithEvents chkRemember As Welmero.Components.tbCheckBox
+    Friend WithEvents chkLinkIPA As Welmero.Components.tbCheckBox
+    Friend WithEvents rdbMini As Welmero.Components.tbRadioButton
+    Friend WithEvents rdbExist As Welmero.Components.tbRadioButton
+    Friend WithEvents PictureBox1 As System.Windows.Forms.PictureBox
+    Friend WithEvents PictureBox2 As System.Windows.Forms.PictureBox
+    Friend WithEvents PictureBox3 As System.Windows.Forms.PictureBox
+    Friend WithEvents PictureBox4 As System.Windows.Forms.PictureBox
+    Friend WithEvents picSplitLeft As System.Windows.Forms.PictureBox
+    Friend WithEvents lblCommon As System.Windows.Forms.Label
+    Friend WithEvents Label2 As System.Windows.Forms.Label
+    Friend WithEvents lblBrowser As System.Windows.Forms.Label
 
     ''' <summary>
     ''' The three radio buttons match the three tabs described for the dialog: basic settings,

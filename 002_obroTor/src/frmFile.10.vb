@@ -196,7 +196,7 @@ Partial Public Class frmFile
                 Dim lstfolder As New List(Of TreeNode)
                 Dim filelist As New List(Of ListViewItem)
                 Dim fileListDoc As New List(Of ListViewItem)
-                Dim afcHandle As IntPtr = GetAfcHandle(treeNodeType)
+                Dim afcHandle As IntPtr = GetAfcHandleByType(treeNodeType)
                 Dim path As String = param.Path
 
                 ' The form's own node type can override the handle or path chosen from the node's

@@ -150,7 +150,7 @@ Partial Public Class frmFile
                     ' is set, no later call adds them, even if that pass skipped them through
                     ' bl_SkipNode.
                     If Not mPackageNodesAdded Then
-                        node_FileSharing = AddFileSharingNode(package.Identifier, package.Name, TreeNodeType.FileSharing)
+                        node_FileSharing = CreateTreeNode(package.Identifier, package.Name, TreeNodeType.FileSharing)
                         If node_FileSharing IsNot Nothing Then
                             node.Nodes.Add(node_FileSharing)
                         End If

@@ -114,7 +114,7 @@ Partial Public Class frmFile
                 If device.DeviceName.Length = 0 Then
                     Continue For
                 End If
-                Dim da As New ToolStripMenuItem(device.DeviceName, mMainForm.GetDeviceImage(device), AddressOf tbFileSharingDeviceSubItemClick)
+                Dim da As New ToolStripMenuItem(device.DeviceName, mMainForm.GetDeviceIcon(device), AddressOf tbFileSharingDeviceSubItemClick)
                 da.Tag = device
                 Me.menuFileSharing.Items.AddRange(New System.Windows.Forms.ToolStripItem() {da})
             Next

@@ -121,6 +121,17 @@ Namespace My.Resources
                 End If
                 Return CType(resourceDict("h_gif_searching"),System.Drawing.Bitmap)
             End Get
+        End Property        
+        '''<summary>
+        '''  查找 System.Drawing.Bitmap 类型的本地化资源。
+        '''</summary>
+        Friend ReadOnly Property btn_site_4() As System.Drawing.Bitmap
+            Get
+                If Not (resourceDict.ContainsKey("btn_site_4")) Then
+                    resourceDict.Add("btn_site_4", ResourceManager.GetObject("btn_site_4", resourceCulture))
+                End If
+                Return CType(resourceDict("btn_site_4"),System.Drawing.Bitmap)
+            End Get
         End Property
     End Module
 End Namespace

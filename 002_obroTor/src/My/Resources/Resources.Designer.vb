@@ -1171,5 +1171,29 @@ Namespace My.Resources
                 Return CType(resourceDict("Waiting"),System.Drawing.Bitmap)
             End Get
         End Property
+       
+        '''<summary>
+        '''  Looks up a localized resource of type System.Drawing.Bitmap.
+        '''</summary>
+        Friend ReadOnly Property logo() As System.Drawing.Bitmap
+            Get
+                If Not resourceDict.ContainsKey("logo") Then
+                    resourceDict.Add("logo", ResourceManager.GetObject("logo", resourceCulture))
+                End If
+                Return CType(resourceDict("logo"),System.Drawing.Bitmap)
+            End Get
+        End Property
+        
+        '''<summary>
+        '''  Looks up a localized resource of type System.Drawing.Bitmap.
+        '''</summary>
+        Friend ReadOnly Property logo_hover() As System.Drawing.Bitmap
+            Get
+                If Not resourceDict.ContainsKey("logo_hover") Then
+                    resourceDict.Add("logo_hover", ResourceManager.GetObject("logo_hover", resourceCulture))
+                End If
+                Return CType(resourceDict("logo_hover"),System.Drawing.Bitmap)
+            End Get
+        End Property
     End Module
 End Namespace

@@ -1,0 +1,6 @@
+Public Delegate Sub CompleteAsyncAnalyseUrlHandler(sender As Object, item As Object)
+Public Delegate Function GetPageHtmlHandler(bIsExpectedResult As Boolean) As String
+Public Delegate Function GetRegCodePicCallback(ByRef webBrowser As WebBrowser, imgID As String, imgSrc As String, imgAlt As String) As Image
+Public Delegate Sub NavigateCallback(url As String)
+Public Delegate Function PicIndexCallback(ByRef webBrowser As WebBrowser, ByRef imgSrc As String, ByRef imgAlt As String) As Integer
+Public Delegate Sub ViewChangedHandler(targetView As Analyse115DownloadUrlForm.View)

@@ -1,0 +1,3 @@
+Public Enum FileLoadType
+    Pic
+End Enum

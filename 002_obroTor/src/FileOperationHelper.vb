@@ -1,0 +1,2 @@
+Public Class FileOperationHelper
+End Class

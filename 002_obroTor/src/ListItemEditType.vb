@@ -1,0 +1,4 @@
+Public Enum ListItemEditType
+    NewFolder
+    Rename
+End Enum

@@ -1,0 +1,3 @@
+Public Enum MainFormType
+    Simple
+End Enum

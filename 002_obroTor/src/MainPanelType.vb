@@ -1,0 +1,3 @@
+Public Enum MainPanelType
+    Applications
+End Enum

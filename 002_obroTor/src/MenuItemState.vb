@@ -1,0 +1,5 @@
+Public Enum MenuItemState
+    SoftName
+    Account
+    Type
+End Enum

@@ -1,0 +1,3 @@
+Public Enum PageKey
+    Location
+End Enum

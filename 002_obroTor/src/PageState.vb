@@ -1,0 +1,7 @@
+Public Enum PageState
+    Soft
+    Download
+    Jailbreak
+    FileSharing
+    Feature
+End Enum

@@ -1,0 +1,3 @@
+Public Enum UserFormType
+    FileSharingForm
+End Enum

@@ -1,0 +1,2 @@
+Public Class WpV2RLWBmQBO3JDpnF
+End Class

@@ -1,0 +1,302 @@
+Public Class frmFileBase
+    Inherits Welmero.Components.tbBaseGuiForm
+    Public Overridable Sub UpdateThumbnailOther(objListView As Object)
+    End Sub
+    Public Overridable Function GetAfcHandle() As IntPtr
+        Return Nothing
+    End Function
+    Public Overridable Function IsLargeIcon() As Boolean
+        Return Nothing
+    End Function
+    Public Overridable Sub ShowProgress(strFile As String, longFinish As Long, longTotal As Long, action As Welmero.Device.ProgressAction)
+    End Sub
+    Public Overridable Sub AddItemToListView(lvw As ListView, itemList As List(Of ListViewItem), Optional blnCheckExist As Boolean = False)
+    End Sub
+    Public Overridable Sub UpdateTranslateStatus(blnEnable As Boolean)
+    End Sub
+    Public Overridable Function GetCurrentListView() As ListView
+        Return Nothing
+    End Function
+    Public mDevice As Welmero.Device.iPhoneDevice
+    Public mDeviceHelper As Object
+    Public mListView As Welmero.Components.tbListView
+    Public mTreeNodeType As TreeNodeType
+    Public mfrmType As FileFormType
+    Public miTunesFileSharingAfc As IntPtr
+    Public miTunesRingtonesPath As String
+    Public mCurrentSelectPath As String
+    Public mIsDownload As Boolean
+    Public mIsUpload As Boolean
+    Public mCancel As Boolean
+    Public mDataObject As System.Windows.Forms.DataObject
+    Public mCurrentItem As System.Windows.Forms.ListViewItem
+    Public mDownloadFiles As List(Of String)
+    Public mfrmHeadFront As System.Windows.Forms.Control
+    Public sSearchNotFound As String
+    Public CopyPaste As Boolean
+    Public WithEvents lblTitle As System.Windows.Forms.Label
+    Public WithEvents lvwCenter As System.Windows.Forms.ListView
+    Public WithEvents lvwDetail As System.Windows.Forms.ListView
+    Public WithEvents lvwFile As System.Windows.Forms.ListView
+    Public WithEvents imlDeviceSmall As System.Windows.Forms.ImageList
+    Public WithEvents imlDeviceLarge As System.Windows.Forms.ImageList
+    Public WithEvents imlViewSmall As System.Windows.Forms.ImageList
+    Public WithEvents imlViewLarge As System.Windows.Forms.ImageList
+    Public WithEvents blblFile As System.Windows.Forms.Label
+    Public WithEvents pgbFileDownload As System.Windows.Forms.Control
+    Public WithEvents TableLayoutPanelRight As System.Windows.Forms.TableLayoutPanel
+    Public WithEvents uploadContextMenu As System.Windows.Forms.ContextMenuStrip
+    Public WithEvents pnlFile As System.Windows.Forms.Panel
+    Public WithEvents CopyToPasteStripMenuItem As System.Windows.Forms.ToolStripMenuItem
+    Public WithEvents tsmiShareToPxlStore As System.Windows.Forms.ToolStripMenuItem
+    Public WithEvents tvwFileSystem As System.Windows.Forms.TreeView
+    Public WithEvents tvwFolder As System.Windows.Forms.TreeView
+    Public iPath As Welmero.Device.iPhonePath
+    Public WithEvents lvwRight As System.Windows.Forms.ListView
+    Public Sub OpenOrCloseFolder(type As TreeNodeType, node As TreeNode)
+    End Sub
+    Public Sub LoadTreeNode(type As TreeNodeType, node As TreeNode)
+    End Sub
+    Public Function FileTransferGetAppPath(path As String) As String
+        Return Nothing
+    End Function
+    Public Function CheckPackageCopyFromPC() As Boolean
+        Return Nothing
+    End Function
+    Public Function CheckCurrentPackage() As Boolean
+        Return Nothing
+    End Function
+    Public Function GetCurrentPackage() As Object
+        Return Nothing
+    End Function
+    Public Function CheckCopyFromPC() As Boolean
+        Return Nothing
+    End Function
+    Public Function CheckAddToMyFavorite() As Boolean
+        Return Nothing
+    End Function
+    Public Sub TreeViewNodeClear(node As TreeNode)
+    End Sub
+    Public Sub ControlStatusChangedCall()
+    End Sub
+    Public Sub FullControlRefresh()
+    End Sub
+    Public Function GetAppDisplayName(path As String, ByRef fileName As String, ByRef fileNameTemp As String, loadDetail As Boolean) As Boolean
+        Return Nothing
+    End Function
+    Public Sub UpdateListViewItemInfo(item As ListViewItem, path As String, fileNameTemp As String)
+    End Sub
+    Public Function CreateListviewItem(text As String, key As String, subItems As String(), path As String) As ListViewItem
+        Return Nothing
+    End Function
+    Public Function CreateListviewItem(fs As Object, info As Welmero.Device.iPhoneFileInfo, bigIcon As Boolean, a3 As Boolean, a4 As Boolean, a5 As String) As ListViewItem
+        Return Nothing
+    End Function
+    Public Function GetOtherFilesText() As String
+        Return Nothing
+    End Function
+    Public Function IsThumbnail(name As String) As Boolean
+        Return Nothing
+    End Function
+    Public Function GetNodeType(node As TreeNode) As TreeNodeType
+        Return Nothing
+    End Function
+    Public Sub ResetView()
+    End Sub
+    Public Sub LoadJTunes()
+    End Sub
+    Public Sub LoadUpzip()
+    End Sub
+    Public Sub ShowLoadWait()
+    End Sub
+    Public Sub LoadNode(para As Object)
+    End Sub
+    Public Sub ChangeCommon()
+    End Sub
+    Public Sub Load_FileSystem()
+    End Sub
+    Public Sub UpdateCurrentPath(path As String)
+    End Sub
+    Public Sub UpdateListViewItemCount(count As Integer)
+    End Sub
+    Public Sub PrepareFolderNode(node As TreeNode)
+    End Sub
+    Public Sub RefreshView(node As TreeNode, a1 As Boolean, a2 As Object)
+    End Sub
+    Public Sub SetEmptyState(isEmpty As Boolean)
+    End Sub
+    Public Sub SetListViewStatus(package As Welmero.CoreFoundation.FileSharingPackageInfo, a1 As Object)
+    End Sub
+    Public Sub LoadNoAppPnl()
+    End Sub
+    Public Sub CreateTreeView()
+    End Sub
+    Public Function CreateTreeView(type As TreeNodeType, small As ImageList, large As ImageList, a3 As Object, a4 As Boolean) As Welmero.Components.tbListView
+        Return Nothing
+    End Function
+    Public Sub LoadFileSystemIDevice(b As Boolean)
+    End Sub
+    Public Function GetPackageIdentifierByTreePath(path As String) As String
+        Return Nothing
+    End Function
+    Public Sub SetLeftSelectedItem(node As TreeNode, originalSender As Object, isFromDevice As Boolean)
+    End Sub
+    Public Sub SetManageToolBar(name As String)
+    End Sub
+    Public Sub ShowSelectedNode(node As TreeNode, a1 As Boolean, a2 As Boolean)
+    End Sub
+    Public Sub SelectFileSharingNode(node As TreeNode)
+    End Sub
+    Public Function GetTypeByPath(node As TreeNode) As TreeNodeType
+        Return Nothing
+    End Function
+    Public Sub lvw_DoubleClick(sender As Object, e As EventArgs)
+    End Sub
+    Public Function GetSharingFilePath(text As String) As String
+        Return Nothing
+    End Function
+    Public Sub SetToolButtonState(lvw As ListView)
+    End Sub
+    Public Function CanRenameFileSharing() As Boolean
+        Return Nothing
+    End Function
+    Public Sub UpdateData(node As TreeNode, a1 As Boolean, a2 As Boolean)
+    End Sub
+    Public Function GetUnderLineValue(path As String, key As String) As String
+        Return Nothing
+    End Function
+    Public Function GetExtension(name As String, isLarge As Boolean, isFolder As Boolean) As Object
+        Return Nothing
+    End Function
+    Public Sub OnFileDeleted(e As Welmero.Device.FileDeleteEventArgs)
+    End Sub
+    Public Sub ShowInfo(text As String)
+    End Sub
+    Public Sub UploadToPhoneThread(files As Object)
+    End Sub
+    Public Sub CreateFolder()
+    End Sub
+    Public Sub BeginEditTVWNode()
+    End Sub
+    Public Sub OpenFileInFinder()
+    End Sub
+    Public Sub ReloadTVWFolder()
+    End Sub
+    Public Sub tvwLeftFileCopyToPC()
+    End Sub
+    Public Sub OpenFolder()
+    End Sub
+    Public Function OpenFolder(path As String) As Boolean
+        Return Nothing
+    End Function
+    Public Sub UploadToPhone()
+    End Sub
+    Public Sub DoSearchUp()
+    End Sub
+    Public Sub DoSearchDown()
+    End Sub
+    Public Sub DoGoToPrev()
+    End Sub
+    Public Shared Function IsSharedFilePath(path As String) As Boolean
+        Return Nothing
+    End Function
+    Public Function show2Btn(path As String) As Boolean
+        Return Nothing
+    End Function
+    Public Function CheckShareToPxlStore() As Boolean
+        Return Nothing
+    End Function
+    Public Function CheckSingleSelected() As Boolean
+        Return Nothing
+    End Function
+    Public Function CheckSelected() As Boolean
+        Return Nothing
+    End Function
+    Public Sub LoadFileSharingIcons()
+    End Sub
+    Public Sub InitContextMenus()
+    End Sub
+    Public Sub LoadFileSharingApps()
+    End Sub
+    Public Sub StartLoadThread()
+    End Sub
+    Public Sub SetupListViewColumns(lvw As ListView)
+    End Sub
+    Public Sub Refresh_btn()
+    End Sub
+    Public Sub DoCommand()
+    End Sub
+    Public Sub ShowExportContactMenu()
+    End Sub
+    Public Sub UploadFolder()
+    End Sub
+    Public Sub CopySdFile()
+    End Sub
+    Public Sub DoAction()
+    End Sub
+    Public Sub CloseFileInfo(folderPath As String)
+    End Sub
+    Public Sub ShowEditBox(item As ListViewItem)
+    End Sub
+    Public Sub DownLoadToPC(folder As String, files As Object, fileName As String, a3 As Boolean, a4 As Boolean, a5 As Object)
+    End Sub
+    Public Sub AddAlias(a0 As String, a1 As String)
+    End Sub
+    Public Sub AddChildNode(parent As TreeNode, node As TreeNode)
+    End Sub
+    Public Function CreateFolderNode(path As String, name As String, type As TreeNodeType) As TreeNode
+        Return Nothing
+    End Function
+    Public Function CheckFileSharingEnable() As Boolean
+        Return Nothing
+    End Function
+    Public Sub ClearListView(lvw As ListView)
+    End Sub
+    Public Sub ClearStatusLabelItems()
+    End Sub
+    Public Sub DelRecycle(state As Object)
+    End Sub
+    Public Sub EnterFolder(path As String)
+    End Sub
+    Public Function FindNode(arr As Object, path As String) As TreeNode
+        Return Nothing
+    End Function
+    Public Function GetValidPath(path As String) As String
+        Return Nothing
+    End Function
+    Public Property HasSelectedItem As Boolean
+    Public Sub InfoOper()
+    End Sub
+    Public Sub InitFileView()
+    End Sub
+    Public Sub InitPlacesMenu()
+    End Sub
+    Public Sub InitTitleBar()
+    End Sub
+    Public Sub InitTreeNode(node As TreeNode)
+    End Sub
+    Public Sub OnRootNodesLoaded()
+    End Sub
+    Public Sub OpenFavoriteFolder(path As String)
+    End Sub
+    Public Sub ProcDocumentFile(type As TreeNodeType, node As TreeNode)
+    End Sub
+    Public Sub ProcMediaFile(type As TreeNodeType, node As TreeNode)
+    End Sub
+    Public Sub RefreshTitle(count As Integer)
+    End Sub
+    Public Sub RefreshTree()
+    End Sub
+    Public Sub SelectFileFinished(node As TreeNode, a1 As Boolean, a2 As Boolean)
+    End Sub
+    Public Sub SetLoadingState(b As Boolean)
+    End Sub
+    Public Sub SetUploadStatus(b As Boolean)
+    End Sub
+    Public Sub StartShowImage(lvw As ListView)
+    End Sub
+    Public Sub UpdateTreeNodeAsync(node As TreeNode, a1 As Boolean, hasChildNode As Boolean)
+    End Sub
+    Public Sub btnAbrot_Click(sender As Object, e As EventArgs)
+    End Sub
+End Class

@@ -1,0 +1,7 @@
+Namespace Welmero.Components
+    Public Class AboutForm
+        Inherits tbBaseGuiForm
+        Public Sub New()
+        End Sub
+    End Class
+End Namespace

@@ -1,0 +1,5 @@
+Namespace Welmero.Components
+    Public Enum DataType
+        [String]
+    End Enum
+End Namespace

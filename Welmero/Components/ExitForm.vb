@@ -1,0 +1,8 @@
+Namespace Welmero.Components
+    Public Class ExitForm
+        Inherits tbBaseGuiForm
+        Public Shared Function CheckClosingFromSetting(language As Welmero.CoreFoundation.LanguageInterface) As Object
+            Return Nothing
+        End Function
+    End Class
+End Namespace

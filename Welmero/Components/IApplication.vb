@@ -1,0 +1,4 @@
+Namespace Welmero.Components
+    Public Interface IApplication
+    End Interface
+End Namespace

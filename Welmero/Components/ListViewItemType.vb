@@ -1,0 +1,5 @@
+Namespace Welmero.Components
+    Public Enum ListViewItemType
+        Folder
+    End Enum
+End Namespace

@@ -1,0 +1,6 @@
+Namespace Welmero.Components
+    Public Enum tbBorderStyle
+        FixedSingle
+        InsideFill
+    End Enum
+End Namespace

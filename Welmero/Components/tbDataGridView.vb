@@ -1,0 +1,15 @@
+Namespace Welmero.Components
+    Public Class tbDataGridView
+        Inherits System.Windows.Forms.DataGridView
+        Public Sub SetCurrentRow(a0 As Integer)
+        End Sub
+        Public Property tbMouseHoverResponse As Boolean
+        Public Shared Property columnKey_Button As String
+        Public Shared Property columnKey_Operate As String
+        Public Shared Property columnKey_AppName As String
+        Public Shared Property columnKey_Name As String
+        Public Shared Property columnKey_AppType As String
+        Public Sub New()
+        End Sub
+    End Class
+End Namespace

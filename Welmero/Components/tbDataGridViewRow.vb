@@ -1,0 +1,6 @@
+Namespace Welmero.Components
+    Public Class tbDataGridViewRow
+        Inherits System.Windows.Forms.DataGridViewRow
+        Public Property IsSelected As Boolean
+    End Class
+End Namespace

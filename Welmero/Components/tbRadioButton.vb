@@ -1,0 +1,39 @@
+Namespace Welmero.Components
+    Public Class tbRadioButton
+        Inherits System.Windows.Forms.RadioButton
+        Public Property ForeColor_Checked As System.Drawing.Color
+        Public Property tbAdriftIconWhenHover As Boolean
+        Public Property tbAutoSize As Boolean
+        Public Property tbBadgeNumber As Integer
+        Public Property tbBadgeNumberOffset As System.Drawing.Point
+        Public Property tbIconCheckedImage As System.Drawing.Image
+        Public Property tbIconCheckedImageState As Welmero.Components.ImageState
+        Public Property tbIconCheckedMouseDown As System.Drawing.Image
+        Public Property tbIconCheckedMouseHover As System.Drawing.Image
+        Public Property tbIconCheckedMouseLeave As System.Drawing.Image
+        Public Property tbIconHoldPlace As Boolean
+        Public Property tbIconImageAlign As System.Drawing.ContentAlignment
+        Public Property tbIconPlaceText As Integer
+        Public Property tbIconUnCheckedImage As System.Drawing.Image
+        Public Property tbIconUnCheckedImageState As Welmero.Components.ImageState
+        Public Property tbIconUnCheckedMouseDown As System.Drawing.Image
+        Public Property tbIconUnCheckedMouseHover As System.Drawing.Image
+        Public Property tbIconUnCheckedMouseLeave As System.Drawing.Image
+        Public Property tbImageBackground As System.Drawing.Image
+        Public Property tbImageBackgroundState As Welmero.Components.ImageState
+        Public Property tbImageCheckedMouseDown As System.Drawing.Image
+        Public Property tbImageCheckedMouseHover As System.Drawing.Image
+        Public Property tbImageCheckedMouseLeave As System.Drawing.Image
+        Public Property tbImageUnCheckedMouseDown As System.Drawing.Image
+        Public Property tbImageUnCheckedMouseHover As System.Drawing.Image
+        Public Property tbImageUnCheckedMouseLeave As System.Drawing.Image
+        Public Property tbShadow As Boolean
+        Public Property tbShadowColor As System.Drawing.Color
+        Public Property tbShadowOffset As System.Drawing.Point
+        Public Property tbSpace As Integer
+        Public Property tbSplit As String
+        Public Property tbToolTip As String
+        Public Sub New()
+        End Sub
+    End Class
+End Namespace

@@ -1,0 +1,8 @@
+Namespace Welmero.Components
+    Public Enum tbTextFormat
+        None
+        Normal
+        TypeNumber
+        TypeString
+    End Enum
+End Namespace

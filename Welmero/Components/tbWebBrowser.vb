@@ -1,0 +1,7 @@
+Namespace Welmero.Components
+    Public Class tbWebBrowser
+        Inherits tbWebBrowserEx
+        Public Sub New()
+        End Sub
+    End Class
+End Namespace

@@ -1,0 +1,5 @@
+Namespace Welmero.CoreFoundation
+    Public Class ApplicationBase
+        Public Shared Property Directory As String
+    End Class
+End Namespace

@@ -1,0 +1,7 @@
+Namespace Welmero.CoreFoundation
+    Public Class Config
+        Public Shared Function BgColors(index As Integer) As Object
+            Return Nothing
+        End Function
+    End Class
+End Namespace

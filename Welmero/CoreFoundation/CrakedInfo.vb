@@ -1,0 +1,6 @@
+Namespace Welmero.CoreFoundation
+    Public Enum CrakedInfo
+        None
+        Unknown
+    End Enum
+End Namespace

@@ -1,0 +1,18 @@
+Namespace Welmero.CoreFoundation
+    Public Class FileSharingPackageInfo
+        Inherits PackageInfo
+        Public Property PinyinSort As String
+        Public Property PackagePath As String
+        Public Property CrackedInfo As CrakedInfo
+        Public Function GetCrakedStatus(a0 As Boolean) As CrakedInfo
+            Return Nothing
+        End Function
+        Public Property AppIcon As System.Drawing.Image
+        Public Property AppIconOriginal As System.Drawing.Image
+        Public Property Pathinfo As String
+        Public Property AppSmallIcon As System.Drawing.Image
+        Public Property Placeholder As Object
+        Public Property OriginalImage As System.Drawing.Image
+        Public Property GetDefaultImageName As String
+    End Class
+End Namespace

@@ -1,0 +1,4 @@
+Namespace Welmero.CoreFoundation
+    Public Interface IJsonType
+    End Interface
+End Namespace

@@ -1,0 +1,15 @@
+Namespace Welmero.CoreFoundation
+    Public Class IniSetting
+        Public Shared Function GetiTunesFolder() As String
+            Return Nothing
+        End Function
+        Public Shared Function GetOpenPkgInstaller() As Boolean
+            Return Nothing
+        End Function
+        Public Shared Property GetSoundValue As Boolean
+        Public Shared Property GetFormValue As Boolean
+        Public Shared Function GetAutoInstallValue() As Boolean
+            Return Nothing
+        End Function
+    End Class
+End Namespace

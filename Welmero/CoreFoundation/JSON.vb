@@ -1,0 +1,7 @@
+Namespace Welmero.CoreFoundation
+    Public Class JSON
+        Public Shared Function parse(a0 As String) As JsonObject
+            Return Nothing
+        End Function
+    End Class
+End Namespace

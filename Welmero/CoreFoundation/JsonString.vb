@@ -1,0 +1,6 @@
+Namespace Welmero.CoreFoundation
+    Public Class JsonString
+        Implements IJsonType
+        Public Property Value As String
+    End Class
+End Namespace

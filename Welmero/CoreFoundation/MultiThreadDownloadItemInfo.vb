@@ -1,0 +1,28 @@
+Namespace Welmero.CoreFoundation
+    Public Class MultiThreadDownloadItemInfo
+        Public Property ListUrl As List(Of KeyValuePair(Of String, String))
+        Public Property Identifier As String
+        Public Property Version As String
+        Public Property LoadId As String
+        Public Property UrlId As String
+        Public Property IsSingleThread As Boolean
+        Public Property Cookies As Dictionary(Of String, String)
+        Public Property SourceUrl As String
+        Public Property SavePath As String
+        Public Property Type As ResourceType
+        Public Property [Class] As ResourceClass
+        Public Property Category As String
+        Public Property Source As TaskSource
+        Public Property Url As String
+        Public Property Name As String
+        Public Property ResourceSize As Long
+        Public Property Progress As Integer
+        Public Property Status As TaskState
+        Public Property TaskID As Long
+        Public Property FilePath As String
+        Public Property TempPath As String
+        Public Property ReceiveSize As Long
+        Public Sub New()
+        End Sub
+    End Class
+End Namespace

@@ -1,0 +1,7 @@
+Namespace Welmero.CoreFoundation
+    Public Class PinYinClass
+        Public Shared Function MakePinYin(text As String, options As PinYinOptions) As String
+            Return Nothing
+        End Function
+    End Class
+End Namespace

@@ -1,0 +1,6 @@
+Namespace Welmero.CoreFoundation
+    Public Enum PinYinOptions
+        [Default]
+        FirstLetterOnly
+    End Enum
+End Namespace

@@ -1,0 +1,7 @@
+Namespace Welmero.CoreFoundation
+    Public Class PinYinUtil
+        Public Shared Function ToPinYin(text As String, options As PinYinOptions) As String
+            Return Nothing
+        End Function
+    End Class
+End Namespace

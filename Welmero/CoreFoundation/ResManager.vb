@@ -1,0 +1,5 @@
+Namespace Welmero.CoreFoundation
+    Public Class ResManager
+        Public Shared Property Language As Object
+    End Class
+End Namespace

@@ -1,0 +1,6 @@
+Namespace Welmero.CoreFoundation
+    Public Enum ResourceClass
+        XAP
+        Software
+    End Enum
+End Namespace

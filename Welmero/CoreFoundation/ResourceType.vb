@@ -1,0 +1,6 @@
+Namespace Welmero.CoreFoundation
+    Public Enum ResourceType
+        Any
+        Software
+    End Enum
+End Namespace

@@ -1,0 +1,5 @@
+Namespace Welmero.CoreFoundation
+    Public Class Setting
+        Public Shared Property GetBackColor As String
+    End Class
+End Namespace

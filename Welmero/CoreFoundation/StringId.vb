@@ -1,0 +1,7 @@
+Namespace Welmero.CoreFoundation
+    Public Enum StringId
+        StrMsgClearDownloadInfo
+        StrAlreadyAdd
+        StrNoDeviceDetect
+    End Enum
+End Namespace

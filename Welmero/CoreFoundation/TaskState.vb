@@ -1,0 +1,8 @@
+Namespace Welmero.CoreFoundation
+    Public Enum TaskState
+        Waiting
+        Downloading
+        Completed
+        Fail
+    End Enum
+End Namespace

@@ -1,0 +1,9 @@
+Namespace Welmero.CoreFoundation
+    Public Class UrlArgs
+        Public Sub New(url As String)
+        End Sub
+        Public Property MainUrl As String
+        Public Sub New()
+        End Sub
+    End Class
+End Namespace

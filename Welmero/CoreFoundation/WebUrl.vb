@@ -1,0 +1,6 @@
+Namespace Welmero.CoreFoundation
+    Public Class WebUrl
+        Public Shared Property AutoInstallInBBSUrl As String
+        Public Shared Property InstallFailDescriptionUrl As String
+    End Class
+End Namespace

@@ -1,0 +1,7 @@
+Namespace Welmero.CoreFoundation
+    Public Class iPhonePNG
+        Public Shared Function ImageFromFile(path As String) As System.Drawing.Image
+            Return Nothing
+        End Function
+    End Class
+End Namespace

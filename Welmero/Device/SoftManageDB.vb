@@ -1,0 +1,4 @@
+Namespace Welmero.Device
+    Public Class SoftManageDB
+    End Class
+End Namespace

@@ -1,0 +1,6 @@
+Namespace Welmero.Device
+    Public Enum ApplicationType
+        Any
+        FileSharing
+    End Enum
+End Namespace

@@ -1,0 +1,7 @@
+Namespace Welmero.Device
+    Public Class ConnectionChangedEventArgs
+        Inherits System.EventArgs
+        Public Property Action As DeviceAction
+        Public Property Device As iPhoneDevice
+    End Class
+End Namespace

@@ -1,0 +1,6 @@
+Namespace Welmero.Device
+    Public Enum DeviceAction
+        Connected
+        Disconnected
+    End Enum
+End Namespace

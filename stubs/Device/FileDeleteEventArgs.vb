@@ -1,0 +1,7 @@
+Namespace Welmero.Device
+    Public Class FileDeleteEventArgs
+        Inherits System.EventArgs
+        Public Property FilePath As String
+        Public Property Cancel As Boolean
+    End Class
+End Namespace

@@ -1,0 +1,3 @@
+Namespace Welmero.Device
+    Public Delegate Sub FileDeleteHandler(e As FileDeleteEventArgs)
+End Namespace

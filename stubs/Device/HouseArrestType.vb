@@ -1,0 +1,6 @@
+Namespace Welmero.Device
+    Public Enum HouseArrestType
+        VendContainer
+        Documents
+    End Enum
+End Namespace

@@ -1,0 +1,7 @@
+Namespace Welmero.Device
+    Public Class InstallApplicationCompletedEventArgs
+        Inherits System.EventArgs
+        Public Property Info As Welmero.CoreFoundation.FileSharingPackageInfo
+        Public Property UDID As String
+    End Class
+End Namespace

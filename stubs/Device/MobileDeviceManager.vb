@@ -1,0 +1,8 @@
+Namespace Welmero.Device
+    Public Class MobileDeviceManager
+        Public Property ConnectedDevices As List(Of iPhoneDevice)
+        Public Event ConnectionChanged As EventHandler(Of ConnectionChangedEventArgs)
+        Public Sub StartListen()
+        End Sub
+    End Class
+End Namespace
