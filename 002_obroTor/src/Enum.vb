@@ -151,3 +151,42 @@ Public Enum FileOperate
     NewFolder = 6
     Rename = 7
 End Enum
+
+Public Enum FileLoadType
+    Pic
+End Enum
+
+Public Enum ListItemEditType
+    NewFolder
+    Rename
+End Enum
+
+Public Enum MainFormType
+    Simple
+End Enum
+
+Public Enum MainPanelType
+    Applications
+End Enum
+
+Public Enum MenuItemState
+    SoftName
+    Account
+    Type
+End Enum
+
+Public Enum PageKey
+    Location
+End Enum
+
+Public Enum PageState
+    Soft
+    Download
+    Jailbreak
+    FileSharing
+    Feature
+End Enum
+
+Public Enum UserFormType
+    FileSharingForm
+End Enum

@@ -1,5 +1,5 @@
 Namespace Welmero.Components
-    Public Class AboutForm
+    Partial Public Class AboutForm
         Inherits tbBaseGuiForm
         Public Sub New()
         End Sub

@@ -1,5 +1,5 @@
 Namespace Welmero.Components
-    Public Class DownloadNotifyForm
+    Partial Public Class DownloadNotifyForm
         Inherits tbBaseGuiForm
         Public Sub New(owner As System.Windows.Forms.Form, language As Welmero.CoreFoundation.LanguageInterface, name As String, size As String, icon As System.Drawing.Image)
         End Sub

@@ -1,5 +1,5 @@
 Namespace Welmero.Components
-    Public Class ExitForm
+    Partial Public Class ExitForm
         Inherits tbBaseGuiForm
         Public Shared Function CheckClosingFromSetting(language As Welmero.CoreFoundation.LanguageInterface) As Object
             Return Nothing

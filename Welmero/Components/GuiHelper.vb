@@ -1,5 +1,5 @@
 Namespace Welmero.Components
-    Public Class GuiHelper
+    Partial Public Class GuiHelper
         Public Shared Function GetMouseStateImage(img As System.Drawing.Image, a1 As Integer, a2 As Integer) As System.Drawing.Image
             Return Nothing
         End Function

@@ -1,5 +1,5 @@
 Namespace Welmero.Components
-    Public Class LiveUpdateForm
+    Partial Public Class LiveUpdateForm
         Inherits tbBaseGuiForm
         Public Sub New(exePath As String, version As String, liveUpdatePath As String, frameFolder As String, upFolder As String, language As Welmero.CoreFoundation.LanguageInterface)
         End Sub

@@ -1,5 +1,5 @@
 Namespace Welmero.Components
-    Public Class iPhoneInstallHelper
+    Partial Public Class iPhoneInstallHelper
         Public Sub New(device As Welmero.Device.iPhoneDevice)
         End Sub
         Public Sub RemoveAbandonApp(app As Welmero.CoreFoundation.FileSharingPackageInfo)

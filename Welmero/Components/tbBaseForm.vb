@@ -2,7 +2,7 @@ Namespace Welmero.Components
     ''' <summary>
     ''' Base of the program's forms: InitControls sets a form's controls up once it is loaded.
     ''' </summary>
-    Public Class tbBaseForm
+    Partial Public Class tbBaseForm
         Inherits System.Windows.Forms.Form
 
         Public Sub InitControls()

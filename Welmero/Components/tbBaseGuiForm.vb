@@ -3,7 +3,7 @@ Namespace Welmero.Components
     ''' Base of the program's skinned forms. InitControls runs when the form loads and
     ''' BeforeFormClose when it is closing; setting its argument to True keeps the form open.
     ''' </summary>
-    Public Class tbBaseGuiForm
+    Partial Public Class tbBaseGuiForm
         Inherits tbBaseForm
 
         Public Property Language As Welmero.CoreFoundation.LanguageInterface

@@ -1,5 +1,5 @@
 Namespace Welmero.Components
-    Public Class tbButton
+    Partial Public Class tbButton
         Inherits System.Windows.Forms.Control
         Public Property BindingForm As Object
         Public Property Selectable As Boolean

@@ -1,5 +1,5 @@
 Namespace Welmero.Components
-    Public Class tbCheckBox
+    Partial Public Class tbCheckBox
         Inherits System.Windows.Forms.CheckBox
         Public Property tbSplit As String
         Public Property tbToolTip As String

@@ -1,5 +1,5 @@
 Namespace Welmero.Components
-    Public Class tbDataGridView
+    Partial Public Class tbDataGridView
         Inherits System.Windows.Forms.DataGridView
         Public Sub SetCurrentRow(a0 As Integer)
         End Sub

@@ -1,5 +1,5 @@
 Namespace Welmero.Components
-    Public Class tbDataGridViewColumn
+    Partial Public Class tbDataGridViewColumn
         Inherits System.Windows.Forms.DataGridViewColumn
         Public Sub tbClone(column As System.Windows.Forms.DataGridViewColumn)
         End Sub

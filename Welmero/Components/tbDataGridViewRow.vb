@@ -1,5 +1,5 @@
 Namespace Welmero.Components
-    Public Class tbDataGridViewRow
+    Partial Public Class tbDataGridViewRow
         Inherits System.Windows.Forms.DataGridViewRow
         Public Property IsSelected As Boolean
     End Class

@@ -1,5 +1,5 @@
 Namespace Welmero.Components
-    Public Class tbDataGridViewStatusCell
+    Partial Public Class tbDataGridViewStatusCell
         Inherits System.Windows.Forms.DataGridViewCell
         Public Property tbStatus As Object
         Public Property tbText As String

@@ -1,5 +1,5 @@
 Namespace Welmero.Components
-    Public Class tbLabel
+    Partial Public Class tbLabel
         Inherits System.Windows.Forms.Label
         Public Property tbAdriftWhenHover As Boolean
         Public Property tbAutoEllipsis As Boolean

@@ -1,5 +1,5 @@
 Namespace Welmero.Components
-    Public Class tbListView
+    Partial Public Class tbListView
         Inherits System.Windows.Forms.ListView
         Public Property ScrollBar As Boolean
         Public Property ResponseIndex As Integer

@@ -1,5 +1,5 @@
 Namespace Welmero.Components
-    Public Class tbPanel
+    Partial Public Class tbPanel
         Inherits System.Windows.Forms.Panel
         Public Property SizeMode As Welmero.Components.tbPanel.tbSizeMode
         Public Property tbBackgroundImage As System.Drawing.Image

@@ -1,5 +1,5 @@
 Namespace Welmero.Components
-    Public Class tbRadioButton
+    Partial Public Class tbRadioButton
         Inherits System.Windows.Forms.RadioButton
         Public Property ForeColor_Checked As System.Drawing.Color
         Public Property tbAdriftIconWhenHover As Boolean

@@ -1,5 +1,5 @@
 Namespace Welmero.Components
-    Public Class tbSearch
+    Partial Public Class tbSearch
         Inherits System.Windows.Forms.Control
         Public Event SearchTypeClick As EventHandler
         Public Property MaxLength As Integer

@@ -1,5 +1,5 @@
 Namespace Welmero.Components
-    Public Class tbTextBox
+    Partial Public Class tbTextBox
         Inherits System.Windows.Forms.Control
         Public Property BorderColor As System.Drawing.Color
         Public Property BorderColorFocus As System.Drawing.Color

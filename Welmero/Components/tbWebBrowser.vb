@@ -1,5 +1,5 @@
 Namespace Welmero.Components
-    Public Class tbWebBrowser
+    Partial Public Class tbWebBrowser
         Inherits tbWebBrowserEx
         Public Sub New()
         End Sub

@@ -1,5 +1,5 @@
 Namespace Welmero.CoreFoundation
-    Public Class ApplicationBase
+    Partial Public Class ApplicationBase
         Public Shared Property Directory As String
     End Class
 End Namespace

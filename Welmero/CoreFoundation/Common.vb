@@ -1,5 +1,5 @@
 Namespace Welmero.CoreFoundation
-    Public Class Common
+    Partial Public Class Common
         Public Shared Sub Log(a0 As Object)
         End Sub
         Public Shared Sub LogException(a0 As Object)

@@ -1,5 +1,5 @@
 Namespace Welmero.CoreFoundation
-    Public Class Config
+    Partial Public Class Config
         Public Shared Function BgColors(index As Integer) As Object
             Return Nothing
         End Function

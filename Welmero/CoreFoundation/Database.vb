@@ -1,5 +1,5 @@
 Namespace Welmero.CoreFoundation
-    Public Class Database
+    Partial Public Class Database
         Public Shared Function Get_InstallTask_PhoneIdentifier_ByFilePath(filePath As String) As List(Of String)
             Return Nothing
         End Function

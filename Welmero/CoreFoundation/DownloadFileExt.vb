@@ -1,5 +1,5 @@
 Namespace Welmero.CoreFoundation
-    Public Class DownloadFileExt
+    Partial Public Class DownloadFileExt
         Public Shared Property IPK As String
         Public Shared Property IPA As String
     End Class

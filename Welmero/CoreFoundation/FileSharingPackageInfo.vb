@@ -1,5 +1,5 @@
 Namespace Welmero.CoreFoundation
-    Public Class FileSharingPackageInfo
+    Partial Public Class FileSharingPackageInfo
         Inherits PackageInfo
         Public Property PinyinSort As String
         Public Property PackagePath As String

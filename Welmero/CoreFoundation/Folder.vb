@@ -1,5 +1,5 @@
 Namespace Welmero.CoreFoundation
-    Public Class Folder
+    Partial Public Class Folder
         Public Shared Property iTunesMobileApplications As String
         Public Shared Property ObroTorFolder As String
         Public Shared Property AppFolder As String

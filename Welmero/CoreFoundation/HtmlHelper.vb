@@ -1,5 +1,5 @@
 Namespace Welmero.CoreFoundation
-    Public Class HtmlHelper
+    Partial Public Class HtmlHelper
         Public Shared Property Get115UserAccount As KeyValuePair(Of String, String)
         Public Shared Function UploadObroTorSoftInstall(a0 As Object) As Boolean
             Return Nothing

@@ -1,5 +1,5 @@
 Namespace Welmero.CoreFoundation
-    Public Class Http
+    Partial Public Class Http
         Public Function DownLoadFile(url As String, file As String) As Boolean
             Return Nothing
         End Function

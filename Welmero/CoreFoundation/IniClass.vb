@@ -1,5 +1,5 @@
 Namespace Welmero.CoreFoundation
-    Public Class IniClass
+    Partial Public Class IniClass
         Public Shared Function GetIniSectionKey(section As String, key As String, iniFile As String) As String
             Return Nothing
         End Function

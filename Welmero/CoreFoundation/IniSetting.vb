@@ -1,5 +1,5 @@
 Namespace Welmero.CoreFoundation
-    Public Class IniSetting
+    Partial Public Class IniSetting
         Public Shared Function GetiTunesFolder() As String
             Return Nothing
         End Function

@@ -1,5 +1,5 @@
 Namespace Welmero.CoreFoundation
-    Public Class IniSettingCommon
+    Partial Public Class IniSettingCommon
         Public Shared Function GetServer115Account() As KeyValuePair(Of String, String)
             Return Nothing
         End Function

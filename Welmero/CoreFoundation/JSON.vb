@@ -1,5 +1,5 @@
 Namespace Welmero.CoreFoundation
-    Public Class JSON
+    Partial Public Class JSON
         Public Shared Function parse(a0 As String) As JsonObject
             Return Nothing
         End Function

@@ -1,5 +1,5 @@
 Namespace Welmero.CoreFoundation
-    Public Class JsonObject
+    Partial Public Class JsonObject
         Inherits Dictionary(Of String, IJsonType)
         Implements IJsonType
     End Class

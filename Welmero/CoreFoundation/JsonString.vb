@@ -1,5 +1,5 @@
 Namespace Welmero.CoreFoundation
-    Public Class JsonString
+    Partial Public Class JsonString
         Implements IJsonType
         Public Property Value As String
     End Class

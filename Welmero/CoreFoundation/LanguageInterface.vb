@@ -1,5 +1,5 @@
 Namespace Welmero.CoreFoundation
-    Public Class LanguageInterface
+    Partial Public Class LanguageInterface
         Public Sub New(resourceLanguage As Object, culture As System.Globalization.CultureInfo)
         End Sub
         Public Function GetString(a0 As String) As String

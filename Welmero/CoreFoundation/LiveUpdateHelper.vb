@@ -1,5 +1,5 @@
 Namespace Welmero.CoreFoundation
-    Public Class LiveUpdateHelper
+    Partial Public Class LiveUpdateHelper
         Public Shared Sub ExtractFiles(frameFolder As String, upFolder As String, files As String())
         End Sub
         Public Shared Sub StartLiveUpdateExe(frameFolder As String, upFolder As String, parentProcess As String, a3 As String)

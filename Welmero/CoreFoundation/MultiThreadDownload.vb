@@ -1,5 +1,5 @@
 Namespace Welmero.CoreFoundation
-    Public Class MultiThreadDownload
+    Partial Public Class MultiThreadDownload
         Public Sub NewTask(info As MultiThreadDownloadItemInfo, uuid As String, isUpdate As Boolean)
         End Sub
         Public Function IsWaitingOrDownloading(item As MultiThreadDownloadItem, b As Object) As Boolean

@@ -1,5 +1,5 @@
 Namespace Welmero.CoreFoundation
-    Public Class MultiThreadDownloadCompletedEventArgs
+    Partial Public Class MultiThreadDownloadCompletedEventArgs
         Inherits System.EventArgs
         Public Property ResourceSize As Long
         Public Property CurrentLength As Long

@@ -1,5 +1,5 @@
 Namespace Welmero.CoreFoundation
-    Public Class MultiThreadDownloadEventArgs
+    Partial Public Class MultiThreadDownloadEventArgs
         Inherits System.EventArgs
         Public Property CurPosition As Long
         Public Property CurrentLength As Long

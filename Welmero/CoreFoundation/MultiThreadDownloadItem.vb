@@ -1,5 +1,5 @@
 Namespace Welmero.CoreFoundation
-    Public Class MultiThreadDownloadItem
+    Partial Public Class MultiThreadDownloadItem
         Public Property ItemInfo As MultiThreadDownloadItemInfo
     End Class
 End Namespace

@@ -1,5 +1,5 @@
 Namespace Welmero.CoreFoundation
-    Public Class MultiThreadDownloadItemInfo
+    Partial Public Class MultiThreadDownloadItemInfo
         Public Property ListUrl As List(Of KeyValuePair(Of String, String))
         Public Property Identifier As String
         Public Property Version As String

@@ -1,5 +1,5 @@
 Namespace Welmero.CoreFoundation
-    Public Class PackageInfo
+    Partial Public Class PackageInfo
         Public Property Version As String
         Public Property Name As String
         Public Property Identifier As String

@@ -1,5 +1,5 @@
 Namespace Welmero.CoreFoundation
-    Public Class PinYinClass
+    Partial Public Class PinYinClass
         Public Shared Function MakePinYin(text As String, options As PinYinOptions) As String
             Return Nothing
         End Function

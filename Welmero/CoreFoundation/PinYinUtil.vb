@@ -1,5 +1,5 @@
 Namespace Welmero.CoreFoundation
-    Public Class PinYinUtil
+    Partial Public Class PinYinUtil
         Public Shared Function ToPinYin(text As String, options As PinYinOptions) As String
             Return Nothing
         End Function

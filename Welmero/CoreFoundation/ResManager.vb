@@ -1,5 +1,5 @@
 Namespace Welmero.CoreFoundation
-    Public Class ResManager
+    Partial Public Class ResManager
         Public Shared Property Language As Object
     End Class
 End Namespace

@@ -1,5 +1,5 @@
 Namespace Welmero.CoreFoundation
-    Public Class Setting
+    Partial Public Class Setting
         Public Shared Property GetBackColor As String
     End Class
 End Namespace

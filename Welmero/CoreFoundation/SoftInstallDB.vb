@@ -1,5 +1,5 @@
 Namespace Welmero.CoreFoundation
-    Public Class SoftInstallDB
+    Partial Public Class SoftInstallDB
         Public Function GetAllSoftInfo() As Object()
             Return Nothing
         End Function

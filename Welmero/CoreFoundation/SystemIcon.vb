@@ -1,5 +1,5 @@
 Namespace Welmero.CoreFoundation
-    Public Class SystemIcon
+    Partial Public Class SystemIcon
         Public Shared Function GetFileIcon(path As String, large As Boolean, isDirectory As Boolean) As System.Drawing.Icon
             Return Nothing
         End Function

@@ -1,5 +1,5 @@
 Namespace Welmero.CoreFoundation
-    Public Class UrlArgs
+    Partial Public Class UrlArgs
         Public Sub New(url As String)
         End Sub
         Public Property MainUrl As String

@@ -1,5 +1,5 @@
 Namespace Welmero.CoreFoundation
-    Public Class Utility
+    Partial Public Class Utility
         Public Shared Sub WaitSeconds(a0 As Single)
         End Sub
         Public Shared Function CheckUrlIsNetDisk(a0 As String) As NetDiskSource

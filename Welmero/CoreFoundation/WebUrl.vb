@@ -1,5 +1,5 @@
 Namespace Welmero.CoreFoundation
-    Public Class WebUrl
+    Partial Public Class WebUrl
         Public Shared Property AutoInstallInBBSUrl As String
         Public Shared Property InstallFailDescriptionUrl As String
     End Class

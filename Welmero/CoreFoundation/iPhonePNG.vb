@@ -1,5 +1,5 @@
 Namespace Welmero.CoreFoundation
-    Public Class iPhonePNG
+    Partial Public Class iPhonePNG
         Public Shared Function ImageFromFile(path As String) As System.Drawing.Image
             Return Nothing
         End Function

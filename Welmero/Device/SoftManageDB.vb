@@ -1,4 +1,4 @@
 Namespace Welmero.Device
-    Public Class SoftManageDB
+    Partial Public Class SoftManageDB
     End Class
 End Namespace

@@ -1,5 +1,5 @@
 Namespace Welmero.Device
-    Public Class ConnectionChangedEventArgs
+    Partial Public Class ConnectionChangedEventArgs
         Inherits System.EventArgs
         Public Property Action As DeviceAction
         Public Property Device As iPhoneDevice

@@ -1,5 +1,5 @@
 Namespace Welmero.Device
-    Public Class FileDeleteEventArgs
+    Partial Public Class FileDeleteEventArgs
         Inherits System.EventArgs
         Public Property FilePath As String
         Public Property Cancel As Boolean

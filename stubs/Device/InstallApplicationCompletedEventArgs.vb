@@ -1,5 +1,5 @@
 Namespace Welmero.Device
-    Public Class InstallApplicationCompletedEventArgs
+    Partial Public Class InstallApplicationCompletedEventArgs
         Inherits System.EventArgs
         Public Property Info As Welmero.CoreFoundation.FileSharingPackageInfo
         Public Property UDID As String

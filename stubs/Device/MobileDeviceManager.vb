@@ -1,5 +1,5 @@
 Namespace Welmero.Device
-    Public Class MobileDeviceManager
+    Partial Public Class MobileDeviceManager
         Public Property ConnectedDevices As List(Of iPhoneDevice)
         Public Event ConnectionChanged As EventHandler(Of ConnectionChangedEventArgs)
         Public Sub StartListen()

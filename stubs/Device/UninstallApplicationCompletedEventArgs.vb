@@ -1,5 +1,5 @@
 Namespace Welmero.Device
-    Public Class UninstallApplicationCompletedEventArgs
+    Partial Public Class UninstallApplicationCompletedEventArgs
         Inherits System.EventArgs
         Public Property Identifier As String
     End Class

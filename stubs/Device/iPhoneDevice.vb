@@ -1,5 +1,5 @@
 Namespace Welmero.Device
-    Public Class iPhoneDevice
+    Partial Public Class iPhoneDevice
         Public Property Identifier As String
         Public Property DeviceName As String
         Public Property ProductType As String

@@ -1,5 +1,5 @@
 Namespace Welmero.Device
-    Public Class iPhoneFileInfo
+    Partial Public Class iPhoneFileInfo
         Public Property isDirectory As Boolean
         Public Property st_mtime As DateTime
         Public Property st_size As Long

@@ -1,5 +1,5 @@
 Namespace Welmero.Device
-    Public Class iPhonePath
+    Partial Public Class iPhonePath
         Public Property FileSharingFolder As String
         Public Property Path As String
         Public Property UserApplictionFolder As String

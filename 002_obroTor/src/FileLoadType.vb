@@ -1,3 +1,0 @@
-Public Enum FileLoadType
-    Pic
-End Enum

@@ -1,4 +1,0 @@
-Public Enum ListItemEditType
-    NewFolder
-    Rename
-End Enum

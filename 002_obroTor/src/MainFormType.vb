@@ -1,3 +1,0 @@
-Public Enum MainFormType
-    Simple
-End Enum

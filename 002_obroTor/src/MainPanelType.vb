@@ -1,3 +1,0 @@
-Public Enum MainPanelType
-    Applications
-End Enum

@@ -1,5 +1,0 @@
-Public Enum MenuItemState
-    SoftName
-    Account
-    Type
-End Enum

@@ -1,3 +1,0 @@
-Public Enum PageKey
-    Location
-End Enum

@@ -1,7 +1,0 @@
-Public Enum PageState
-    Soft
-    Download
-    Jailbreak
-    FileSharing
-    Feature
-End Enum

@@ -1,3 +1,0 @@
-Public Enum UserFormType
-    FileSharingForm
-End Enum

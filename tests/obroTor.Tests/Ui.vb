@@ -1,0 +1,51 @@
+Imports System.Threading
+
+''' <summary>
+''' Runs the program's forms on one thread with a message loop, as the program does, and isolates
+''' the run's data folder (the user's application-data folder) in a fresh folder.
+''' </summary>
+Public Module Ui
+    Private ReadOnly _lock As New Object()
+    Private _host As Form
+    Public ReadOnly Root As String = IO.Path.Combine(IO.Path.GetTempPath(), "obroTor.Tests." & Process.GetCurrentProcess().Id)
+
+    Private Sub EnsureStarted()
+        SyncLock _lock
+            If _host IsNot Nothing Then Return
+            IO.Directory.CreateDirectory(Root)
+            Environment.SetEnvironmentVariable("HOME", Root)
+            Environment.SetEnvironmentVariable("XDG_CONFIG_HOME", IO.Path.Combine(Root, ".config"))
+            Dim ready As New ManualResetEvent(False)
+            Dim t As New Thread(Sub()
+                                    _host = New Form() With {.ShowInTaskbar = False}
+                                    Dim h = _host.Handle
+                                    ready.Set()
+                                    Application.Run()
+                                End Sub)
+            t.IsBackground = True
+            t.SetApartmentState(ApartmentState.STA)
+            t.Start()
+            ready.WaitOne()
+        End SyncLock
+    End Sub
+
+    Public Function Run(Of T)(f As Func(Of T)) As T
+        EnsureStarted()
+        Return CType(_host.Invoke(f), T)
+    End Function
+
+    Public Sub Run(a As Action)
+        EnsureStarted()
+        _host.Invoke(a)
+    End Sub
+
+    ''' <summary>Waits, while the UI thread goes on, until the condition holds on the UI thread.</summary>
+    Public Function WaitUntil(cond As Func(Of Boolean), Optional timeoutMs As Integer = 20000) As Boolean
+        Dim sw = Stopwatch.StartNew()
+        Do
+            If Run(cond) Then Return True
+            If sw.ElapsedMilliseconds > timeoutMs Then Return False
+            Thread.Sleep(50)
+        Loop
+    End Function
+End Module
