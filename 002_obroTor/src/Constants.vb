@@ -1,5 +1,6 @@
 Public Class Constants
-    Public Shared GDOCUMENT_PATH As String
-    Public Shared KE_FILEFAVORITE_LOCAL As String
-    Public Shared KE_FILESEARCH As String
+    ''' <summary>The folder of an app's shared documents, relative to its container.</summary>
+    Public Shared GDOCUMENT_PATH As String = "/Documents"
+    Public Shared KE_FILEFAVORITE_LOCAL As String = "MyFavorite"
+    Public Shared KE_FILESEARCH As String = "FileSearch"
 End Class

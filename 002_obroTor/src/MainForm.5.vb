@@ -81,7 +81,7 @@ Partial Public Class MainForm
         ResetDeviceStatus()
     End Sub
 
-    Private Sub btnSystemBackUpConfirm_OnClick(ByVal sender As Object, ByVal e As EventArgs)
+    Private Sub btnSystemBackUpConfirm_OnClick(ByVal sender As Object, ByVal e As EventArgs) Handles rbtnFileSharing.CheckedChanged
         Dim radio As tbRadioButton = CType(sender, tbRadioButton)
 
         If Not radio.Checked Then
@@ -90,12 +90,14 @@ Partial Public Class MainForm
         m_state = PageState.FileSharing
         ResetDeviceStatus()
 
-        ' The first visit shows the first connected device. Later visits re-show whichever device
-        ' was last selected, if any.
+        ' The first visit shows the first connected device, or the no-device note when there is none.
+        ' Later visits re-show whichever device was last selected, if any.
         If Not m_isSelectBackUp Then
             m_isSelectBackUp = True
             If _deviceManager.ConnectedDevices.Count > 0 Then
                 ShowFileSharingByDevice(_deviceManager.ConnectedDevices(0))
+            Else
+                ShowFileSharing(False)
             End If
         Else
             If m_fileSharingDevice IsNot Nothing Then

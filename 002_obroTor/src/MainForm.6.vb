@@ -365,9 +365,8 @@ gnotify:
 
 #Region "显示用户管理的列表中某个用户的文件分享数据"
 
-    Private m_DeviceFiles As Dictionary(Of String, frmFile)
+    Private m_DeviceFiles As New Dictionary(Of String, frmFile)
 
-    Private m_iPhoneDevice As iPhoneDevice
 
     ''' <summary>
     ''' 显示某个用户的文件分享数据
@@ -379,9 +378,9 @@ gnotify:
 
             ShowFileSharing(True)
 
-            m_iPhoneDevice = device
+            m_fileSharingDevice = device
 
-            Dim loadFileIphone As frmFile = GetShowFileInstance(m_iPhoneDevice)
+            Dim loadFileIphone As frmFile = GetShowFileInstance(m_fileSharingDevice)
             If m_enumUserFormType = UserFormType.FileSharingForm Then
                 If Not loadFileIphone.Visible Then
                     loadFileIphone.Show()

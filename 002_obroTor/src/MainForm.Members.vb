@@ -128,9 +128,6 @@ Partial Public Class MainForm
     Private Sub ClearDeviceInfo(device As iPhoneDevice)
     End Sub
 
-    Private Sub ShowFileSharing(b As Boolean)
-    End Sub
-
     Private Sub ShowNoDevice()
     End Sub
 
@@ -147,12 +144,6 @@ Partial Public Class MainForm
     Private Function GetParentProcess() As Object
         Return Nothing
     End Function
-
-    Private Sub ShowForm(frm As Form)
-    End Sub
-
-    Private Sub ShowFileSharingPage(id As String)
-    End Sub
 
     Private Sub LoadDeviceInfo(device As iPhoneDevice)
     End Sub

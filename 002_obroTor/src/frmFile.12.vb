@@ -68,7 +68,7 @@ Partial Public Class frmFile
                         oldThread.Abort()
                     End If
                 End If
-                mThreadList.Add(nNode, mThread)
+                mThreadList(nNode) = mThread
                 '开启线程
                 mThread.Start(tPara)
         End Select

@@ -109,13 +109,13 @@ Partial Public Class frmFile
 
         LoadNoAppPnl()
 
-        Me.mFileSearchNode = CreateTreeView(
+        Me.mFileSearchNode = CreateListView(
             TreeNodeType.FileSearch,
             ilSmall_FileSearch,
             ilLarge_FileSearch, Nothing, True)
 
         '文件共享节点
-        Me.mListFileSharing = CreateTreeView(
+        Me.mListFileSharing = CreateListView(
             TreeNodeType.FileSharing,
             ilSmall_FS,
             ilLarge_FS, Nothing, True)

@@ -4,7 +4,6 @@ Partial Public Class frmFile
 	Inherits frmFileBase
 
 #Region "private variables"
-	Private mEditType As ListItemEditType
 	''' <summary>
 	''' 是否正在同步拷贝文件
 	''' </summary>
@@ -21,9 +20,9 @@ Partial Public Class frmFile
 		Dim fileDg As New OpenFileDialog()
 		fileDg.FileName = "*.*"
 		If mfrmType = FileFormType.Video Then
-			fileDg.Filter = String.Format("{0}视频文件", "MP4,MOV,M4V")
+			fileDg.Filter = String.Format("{0}视频文件|*.mp4;*.mov;*.m4v", "MP4,MOV,M4V")
 		Else
-			fileDg.Filter = "所有文件"
+			fileDg.Filter = "所有文件|*.*"
 		End If
 		fileDg.Multiselect = True
 		fileDg.Title = "选择要上传文件"
@@ -133,7 +132,7 @@ Partial Public Class frmFile
 
 		listview.Items.Add(item)
 		' Marks the coming label edit as a new folder rather than a rename.
-		mEditType = ListItemEditType.NewFolder
+		mOperate = FileOperate.NewFolder
 		item.BeginEdit()
 	End Sub
 
@@ -147,7 +146,7 @@ Partial Public Class frmFile
 		If listview.SelectedItems.Count > 0 Then
 			' Only the first selected item is renamed.
 			listview.SelectedItems(0).BeginEdit()
-			mEditType = ListItemEditType.Rename
+			mOperate = FileOperate.Rename
 		End If
 	End Sub
 

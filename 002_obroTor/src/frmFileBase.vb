@@ -60,15 +60,6 @@ Public Class frmFileBase
     Public Function FileTransferGetAppPath(path As String) As String
         Return Nothing
     End Function
-    Public Function CheckPackageCopyFromPC() As Boolean
-        Return Nothing
-    End Function
-    Public Function CheckCurrentPackage() As Boolean
-        Return Nothing
-    End Function
-    Public Function GetCurrentPackage() As Object
-        Return Nothing
-    End Function
     Public Function CheckCopyFromPC() As Boolean
         Return Nothing
     End Function
@@ -86,16 +77,7 @@ Public Class frmFileBase
     End Function
     Public Sub UpdateListViewItemInfo(item As ListViewItem, path As String, fileNameTemp As String)
     End Sub
-    Public Function CreateListviewItem(text As String, key As String, subItems As String(), path As String) As ListViewItem
-        Return Nothing
-    End Function
-    Public Function CreateListviewItem(fs As Object, info As Welmero.Device.iPhoneFileInfo, bigIcon As Boolean, a3 As Boolean, a4 As Boolean, a5 As String) As ListViewItem
-        Return Nothing
-    End Function
     Public Function GetOtherFilesText() As String
-        Return Nothing
-    End Function
-    Public Function IsThumbnail(name As String) As Boolean
         Return Nothing
     End Function
     Public Function GetNodeType(node As TreeNode) As TreeNodeType
@@ -115,25 +97,8 @@ Public Class frmFileBase
     End Sub
     Public Sub Load_FileSystem()
     End Sub
-    Public Sub UpdateCurrentPath(path As String)
-    End Sub
-    Public Sub UpdateListViewItemCount(count As Integer)
-    End Sub
-    Public Sub PrepareFolderNode(node As TreeNode)
-    End Sub
-    Public Sub RefreshView(node As TreeNode, a1 As Boolean, a2 As Object)
-    End Sub
-    Public Sub SetEmptyState(isEmpty As Boolean)
-    End Sub
     Public Sub SetListViewStatus(package As Welmero.CoreFoundation.FileSharingPackageInfo, a1 As Object)
     End Sub
-    Public Sub LoadNoAppPnl()
-    End Sub
-    Public Sub CreateTreeView()
-    End Sub
-    Public Function CreateTreeView(type As TreeNodeType, small As ImageList, large As ImageList, a3 As Object, a4 As Boolean) As Welmero.Components.tbListView
-        Return Nothing
-    End Function
     Public Sub LoadFileSystemIDevice(b As Boolean)
     End Sub
     Public Function GetPackageIdentifierByTreePath(path As String) As String
@@ -147,55 +112,7 @@ Public Class frmFileBase
     End Sub
     Public Sub SelectFileSharingNode(node As TreeNode)
     End Sub
-    Public Function GetTypeByPath(node As TreeNode) As TreeNodeType
-        Return Nothing
-    End Function
-    Public Sub lvw_DoubleClick(sender As Object, e As EventArgs)
-    End Sub
-    Public Function GetSharingFilePath(text As String) As String
-        Return Nothing
-    End Function
-    Public Sub SetToolButtonState(lvw As ListView)
-    End Sub
-    Public Function CanRenameFileSharing() As Boolean
-        Return Nothing
-    End Function
     Public Sub UpdateData(node As TreeNode, a1 As Boolean, a2 As Boolean)
-    End Sub
-    Public Function GetUnderLineValue(path As String, key As String) As String
-        Return Nothing
-    End Function
-    Public Function GetExtension(name As String, isLarge As Boolean, isFolder As Boolean) As Object
-        Return Nothing
-    End Function
-    Public Sub OnFileDeleted(e As Welmero.Device.FileDeleteEventArgs)
-    End Sub
-    Public Sub ShowInfo(text As String)
-    End Sub
-    Public Sub UploadToPhoneThread(files As Object)
-    End Sub
-    Public Sub CreateFolder()
-    End Sub
-    Public Sub BeginEditTVWNode()
-    End Sub
-    Public Sub OpenFileInFinder()
-    End Sub
-    Public Sub ReloadTVWFolder()
-    End Sub
-    Public Sub tvwLeftFileCopyToPC()
-    End Sub
-    Public Sub OpenFolder()
-    End Sub
-    Public Function OpenFolder(path As String) As Boolean
-        Return Nothing
-    End Function
-    Public Sub UploadToPhone()
-    End Sub
-    Public Sub DoSearchUp()
-    End Sub
-    Public Sub DoSearchDown()
-    End Sub
-    Public Sub DoGoToPrev()
     End Sub
     Public Shared Function IsSharedFilePath(path As String) As Boolean
         Return Nothing
@@ -206,29 +123,9 @@ Public Class frmFileBase
     Public Function CheckShareToPxlStore() As Boolean
         Return Nothing
     End Function
-    Public Function CheckSingleSelected() As Boolean
-        Return Nothing
-    End Function
-    Public Function CheckSelected() As Boolean
-        Return Nothing
-    End Function
-    Public Sub LoadFileSharingIcons()
-    End Sub
-    Public Sub InitContextMenus()
-    End Sub
-    Public Sub LoadFileSharingApps()
-    End Sub
-    Public Sub StartLoadThread()
-    End Sub
     Public Sub SetupListViewColumns(lvw As ListView)
     End Sub
-    Public Sub Refresh_btn()
-    End Sub
     Public Sub DoCommand()
-    End Sub
-    Public Sub ShowExportContactMenu()
-    End Sub
-    Public Sub UploadFolder()
     End Sub
     Public Sub CopySdFile()
     End Sub
@@ -238,65 +135,38 @@ Public Class frmFileBase
     End Sub
     Public Sub ShowEditBox(item As ListViewItem)
     End Sub
-    Public Sub DownLoadToPC(folder As String, files As Object, fileName As String, a3 As Boolean, a4 As Boolean, a5 As Object)
-    End Sub
     Public Sub AddAlias(a0 As String, a1 As String)
     End Sub
-    Public Sub AddChildNode(parent As TreeNode, node As TreeNode)
-    End Sub
-    Public Function CreateFolderNode(path As String, name As String, type As TreeNodeType) As TreeNode
-        Return Nothing
-    End Function
-    Public Function CheckFileSharingEnable() As Boolean
-        Return Nothing
-    End Function
     Public Sub ClearListView(lvw As ListView)
     End Sub
     Public Sub ClearStatusLabelItems()
     End Sub
     Public Sub DelRecycle(state As Object)
     End Sub
-    Public Sub EnterFolder(path As String)
-    End Sub
     Public Function FindNode(arr As Object, path As String) As TreeNode
         Return Nothing
     End Function
-    Public Function GetValidPath(path As String) As String
-        Return Nothing
-    End Function
-    Public Property HasSelectedItem As Boolean
     Public Sub InfoOper()
     End Sub
-    Public Sub InitFileView()
-    End Sub
     Public Sub InitPlacesMenu()
-    End Sub
-    Public Sub InitTitleBar()
-    End Sub
-    Public Sub InitTreeNode(node As TreeNode)
-    End Sub
-    Public Sub OnRootNodesLoaded()
     End Sub
     Public Sub OpenFavoriteFolder(path As String)
     End Sub
     Public Sub ProcDocumentFile(type As TreeNodeType, node As TreeNode)
     End Sub
-    Public Sub ProcMediaFile(type As TreeNodeType, node As TreeNode)
-    End Sub
-    Public Sub RefreshTitle(count As Integer)
-    End Sub
     Public Sub RefreshTree()
     End Sub
     Public Sub SelectFileFinished(node As TreeNode, a1 As Boolean, a2 As Boolean)
-    End Sub
-    Public Sub SetLoadingState(b As Boolean)
-    End Sub
-    Public Sub SetUploadStatus(b As Boolean)
     End Sub
     Public Sub StartShowImage(lvw As ListView)
     End Sub
     Public Sub UpdateTreeNodeAsync(node As TreeNode, a1 As Boolean, hasChildNode As Boolean)
     End Sub
-    Public Sub btnAbrot_Click(sender As Object, e As EventArgs)
+    Public Function CreateListviewItem(text As String, key As String, subItems As String(), path As String) As ListViewItem
+        Return Nothing
+    End Function
+    Public Sub CreateTreeView()
+    End Sub
+    Public Sub OpenFileInFinder()
     End Sub
 End Class
