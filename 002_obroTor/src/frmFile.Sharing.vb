@@ -36,7 +36,6 @@ Partial Public Class frmFile
         tvwLeft.ImageList.Images.Add("folder", DrawIcon("", True, 16))
         AddHandler tvwLeft.AfterSelect, AddressOf treeView_AfterSelect
         AddHandler mListFileSharing.KeyDown, AddressOf lvw_KeyDown
-        AddHandler mListFileSharing.KeyDown, AddressOf OnLvwKeyDown
     End Sub
 
     Public Sub InitContextMenus()

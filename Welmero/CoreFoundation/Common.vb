@@ -21,12 +21,6 @@ Namespace Welmero.CoreFoundation
         Public Shared Function GetNetDiskSource(a0 As String) As NetDiskSource
             Return Nothing
         End Function
-        Public Shared Function ImageFromFile(a0 As String) As System.Drawing.Image
-            Return Nothing
-        End Function
-        Public Shared Function StringFormat(a0 As String, a1 As Integer, a2 As Boolean) As String
-            Return Nothing
-        End Function
         Public Shared Function ReplaceWinIllegalName(a0 As String) As String
             Return Nothing
         End Function
