@@ -224,12 +224,21 @@ Public Class ApplePackageReader
         watcher2.EnableRaisingEvents = True
         RemoveHandler watcher2.Deleted, AddressOf OnPackageFileDeleted
         AddHandler watcher2.Deleted, AddressOf OnPackageFileDeleted
+        ' A package copied or moved into the folder is added.
+        AddHandler watcher.Created, AddressOf OnPackageFileAdded
+        AddHandler watcher.Changed, AddressOf OnPackageFileAdded
+        AddHandler watcher.Renamed, AddressOf OnPackageFileAdded
+    End Sub
+
+    Private Sub OnPackageFileAdded(ByVal sender As Object, ByVal e As FileSystemEventArgs)
+        Me.AddPackage(PackageInfoReader.GetPackageInfo(e.FullPath))
     End Sub
 
     Private Sub OnPackageFileDeleted(ByVal sender As Object, ByVal e As FileSystemEventArgs)
         Dim info As FileSharingPackageInfo = Nothing
         ' A null result removes nothing.
         info = PackageInfoReader.GetPackageInfo(e.FullPath)
+        If info Is Nothing Then info = Me.Packages.Find(Function(p) p.PackagePath = e.FullPath)
 
         If info IsNot Nothing Then
             info.PackagePath = e.FullPath
@@ -246,8 +255,9 @@ Public Class ApplePackageReader
         ' The folder list is cached in lstDirEx. LoadNewFolders uses it to skip folders the load
         ' already covers, and it is only assigned here.
         If (Me.lstDirEx Is Nothing OrElse Me.lstDirEx.Count = 0) Then
-            ' Lowercased and trimmed of a trailing backslash, so "D:\Soft\" becomes "d:\soft".
-            Dim str As String = IniSettingCommon.GetDownloadSoftFolder().ToLower().TrimEnd({"\"c})
+                ' Trimmed of a trailing backslash, so "D:\Soft\" becomes "D:\Soft"; the case is kept, as
+            ' file systems may tell it apart.
+            Dim str As String = IniSettingCommon.GetDownloadSoftFolder().TrimEnd({"\"c})
             If str.Length > 0 AndAlso Not lstDir.Contains(str) Then
                 lstDir.Add(str)
             End If
@@ -363,9 +373,10 @@ Public Class ApplePackageReader
             For Each folderPath As String In lstDir
                 Try
                     If Directory.Exists(folderPath) Then
-                        ' Only top-level files matching the two patterns are found. A folder that
-                        ' fails is logged and skipped.
-                        lstNewManStoreFolder.AddRange(computer.FileSystem.GetFiles(folderPath, FileIO.SearchOption.SearchTopLevelOnly, JhiYglI4I7yhfue2Gvm.nSfOSjIwVjNc9r1ByQF.bXX3GKFu8(594), JhiYglI4I7yhfue2Gvm.nSfOSjIwVjNc9r1ByQF.bXX3GKFu8(608)))
+                        Me.WatchFolder(folderPath)
+                        ' Only top-level package files are found. A folder that fails is logged and
+                        ' skipped.
+                        lstNewManStoreFolder.AddRange(computer.FileSystem.GetFiles(folderPath, FileIO.SearchOption.SearchTopLevelOnly, "*" & DownloadFileExt.IPA, "*" & DownloadFileExt.IPK))
                     End If
                 Catch ex As Exception
                     Common.Log("加载包裹中获取到的文件夹" + ex.Message)
@@ -463,11 +474,10 @@ Public Class ApplePackageReader
     Private Sub LoadNewFolders(ByVal e As Object)
         Dim packInfo As FileSharingPackageInfo = Nothing
         Try
-            ' Each path is lowercased but not trimmed before the lstDirEx lookup. Folders are
+            ' Each path is looked up in lstDirEx as given, not trimmed. Folders are
             ' watched for deletions even if they do not exist yet, though WatchFolder ignores
             ' missing ones.
             For Each folderPath As String In DirectCast(e, List(Of String))
-                folderPath = folderPath.ToLower()
                 If folderPath.Length > 0 AndAlso Not Me.lstDirEx.Contains(folderPath) Then
                     Me.WatchFolder(folderPath)
                     Dim lstFile As New List(Of String)
@@ -475,7 +485,7 @@ Public Class ApplePackageReader
 
                     Try
                         If Directory.Exists(folderPath) Then
-                            lstFile.AddRange(computer.FileSystem.GetFiles(folderPath, FileIO.SearchOption.SearchTopLevelOnly, JhiYglI4I7yhfue2Gvm.nSfOSjIwVjNc9r1ByQF.bXX3GKFu8(656), JhiYglI4I7yhfue2Gvm.nSfOSjIwVjNc9r1ByQF.bXX3GKFu8(670)))
+                            lstFile.AddRange(computer.FileSystem.GetFiles(folderPath, FileIO.SearchOption.SearchTopLevelOnly, "*" & DownloadFileExt.IPA, "*" & DownloadFileExt.IPK))
                         End If
                     Catch ex As Exception
                         Common.Log("AddNewFolders函数发生错误:" + ex.Message)

@@ -83,7 +83,7 @@ Partial Public Class MainForm
     Private tbSelectDeviceDownload As iPhoneDevice
 
     ' 右键菜单
-    Private Sub BuildMenuSelectDevice(ByVal sender As Object, ByVal e As EventArgs)
+    Private Sub BuildMenuSelectDevice(ByVal sender As Object, ByVal e As EventArgs) Handles btnSelectDeviceDownload.Click
 
         menuSyncToDevice.SuspendLayout()
 
@@ -93,7 +93,7 @@ Partial Public Class MainForm
 
             ' Device entries are listed only when several devices are connected or none has been
             ' picked yet. With one device already picked, the menu opens with no items.
-            If _deviceManager.ConnectedDevices.Count > 1 OrElse tbSelectDeviceDownload Is Nothing Then
+            If _deviceManager.ConnectedDevices.Count > 1 OrElse m_downloadDeviceChange Is Nothing Then
 
                 For Each device As iPhoneDevice In _deviceManager.ConnectedDevices
 
@@ -155,7 +155,7 @@ Partial Public Class MainForm
 
         btnSelectDeviceDownload.tbIconImage = its.Image
 
-        tbSelectDeviceDownload = device
+        m_downloadDeviceChange = device
 
         ' With zero devices the flag keeps its previous value.
         If _deviceManager.ConnectedDevices.Count = 1 Then

@@ -54,6 +54,7 @@ Partial Public Class MainForm
 
 
             Me.Language = New LanguageInterface(ResManager.Language, SysCultrue)
+            InitSoftAndDevices()
 
             CleanFilterDir()
 
@@ -215,11 +216,11 @@ Partial Public Class MainForm
 
         _PackageReader = New ApplePackageReader()
 
-        RemoveHandler _PackageReader.PackageReload, AddressOf _PackageReader_PackageReload
-        AddHandler _PackageReader.PackageReload, AddressOf _PackageReader_PackageReload
+        RemoveHandler _PackageReader.PackageReload, AddressOf OnFileSharingProgress
+        AddHandler _PackageReader.PackageReload, AddressOf OnFileSharingProgress
 
-        RemoveHandler _PackageReader.PackageReloadCompleted, AddressOf _PackageReader_PackageReloadCompleted
-        AddHandler _PackageReader.PackageReloadCompleted, AddressOf _PackageReader_PackageReloadCompleted
+        RemoveHandler _PackageReader.PackageReloadCompleted, AddressOf OnFileSharingComplete
+        AddHandler _PackageReader.PackageReloadCompleted, AddressOf OnFileSharingComplete
 
         RemoveHandler _PackageReader.PackageAdd, AddressOf OnPackageAdd
         AddHandler _PackageReader.PackageAdd, AddressOf OnPackageAdd
@@ -227,10 +228,9 @@ Partial Public Class MainForm
         RemoveHandler _PackageReader.PackageRemoved, AddressOf OnPackageRemoved
         AddHandler _PackageReader.PackageRemoved, AddressOf OnPackageRemoved
 
-        ' When the new reader reports it is not loaded, the whole form initialization runs again.
-        ' That includes the language setup and the command-line install.
+        ' When the new reader reports it is not loaded, it loads the packages.
         If (_PackageReader.IsLoaded = False) Then
-            Me.InitControls()
+            _PackageReader.Load()
         End If
 
     End Sub

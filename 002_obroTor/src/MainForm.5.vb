@@ -185,7 +185,7 @@ Partial Public Class MainForm
                 ' Only the first device to connect while nothing is selected becomes the download
                 ' target. Later devices leave the selection as it is.
                 If m_downloadDeviceChange Is Nothing Then
-                    btnSelectDeviceDownload.tbButtonText = GetDeviceShortName(e.Device.ProductType, btnSelectDeviceDownload.Font)
+                    btnSelectDeviceDownload.tbButtonText = GetDeviceShortName(e.Device.DeviceName, btnSelectDeviceDownload.Font)
                     btnSelectDeviceDownload.tbIconImage = GetDeviceIcon(e.Device)
                     m_downloadDeviceChange = e.Device
                 End If

@@ -13,7 +13,7 @@ Partial Public Class MainForm
     Dim grid As Welmero.Components.tbDataGridView
     Dim _menuItemState As MenuItemState
 
-    Private Sub installApp(ByVal sender As Object, ByVal e As EventArgs)
+    Private Sub installApp(ByVal sender As Object, ByVal e As EventArgs) Handles btnInstall.Click
         Dim ofd As OpenFileDialog
         Dim listPackage As List(Of FileSharingPackageInfo)
         Dim pkinfo As FileSharingPackageInfo
@@ -128,17 +128,17 @@ Partial Public Class MainForm
 
     End Sub
 
-    Private Sub tbSearch_TextChanged(ByVal sender As Object, ByVal e As EventArgs)
+    Private Sub tbSearch_TextChanged(ByVal sender As Object, ByVal e As EventArgs) Handles tbSearch.TextChanged
         SearchFilterShowImpl(tbSearch.Text.Trim)
     End Sub
 
     Private Sub tbSearch_SearchTypeClick(ByVal sender As Object, ByVal e As EventArgs) Handles tbSearch.SearchTypeClick
         Dim m As System.Drawing.Point
         m = New System.Drawing.Point(0, tbSearch.Height)
-        Me.contextMenuStripSearchType.Show(Me.tbSearch, m)
+        Me.munSearch.Show(Me.tbSearch, m)
     End Sub
 
-    Private Sub menuItemSoftName_Click(ByVal sender As Object, ByVal e As EventArgs)
+    Private Sub menuItemSoftName_Click(ByVal sender As Object, ByVal e As EventArgs) Handles menuItemSoftName.Click
         ' These three items act as one choice. Clicking the checked item does nothing, and any
         ' other choice re-filters the current text right away.
         If Me.menuItemSoftName.Checked Then
@@ -152,7 +152,7 @@ Partial Public Class MainForm
         SearchFilterImpl(tbSearch.Text.Trim)
     End Sub
 
-    Private Sub menuItemAccount_Click(ByVal sender As Object, ByVal e As EventArgs)
+    Private Sub menuItemAccount_Click(ByVal sender As Object, ByVal e As EventArgs) Handles menuItemAccount.Click
         If Me.menuItemAccount.Checked Then
             Exit Sub
         End If

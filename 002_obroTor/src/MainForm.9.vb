@@ -117,6 +117,8 @@ Partial Public Class MainForm
             Me.Invoke(New ThreadStart(AddressOf UpdateBtnSelectDeviceText))
 
         Else
+            ' Without a device list shown there is nothing to show on the button.
+            If currentDevice Is Nothing Then Return
             ' A list named "IpodSofwareNum" stands for the page with no usable device; it shows
             ' the device mode instead of a count and returns early.
             If currentDevice.Name = "IpodSofwareNum" Then

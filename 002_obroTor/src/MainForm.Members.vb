@@ -5,9 +5,6 @@ Imports Welmero.Device
 Partial Public Class MainForm
     Inherits Welmero.Components.tbBaseGuiForm
 
-    Friend WithEvents txtOutNum As System.Windows.Forms.TextBox
-    Friend WithEvents contextMenuStripSearchType As System.Windows.Forms.ContextMenuStrip
-    Friend WithEvents txtStatus As System.Windows.Forms.TextBox
     Private [Error] As String
     Private SysLanguageSectinKey As String
     Private SysLanguageKey As String
@@ -64,12 +61,6 @@ Partial Public Class MainForm
     Private Sub lstDownloaded_MouseMove(sender As Object, e As MouseEventArgs)
     End Sub
 
-    Private Sub _PackageReader_PackageReload(package As FileSharingPackageInfo, index As Integer, PackagesCount As Integer)
-    End Sub
-
-    Private Sub _PackageReader_PackageReloadCompleted()
-    End Sub
-
     Private Sub OnTaskAdd(sender As Object, e As EventArgs)
     End Sub
 
@@ -83,15 +74,6 @@ Partial Public Class MainForm
     End Sub
 
     Private Sub OnDownloadItemCompleted(sender As Object, e As EventArgs)
-    End Sub
-
-    Private Sub OnDeleteItemCompleted(sender As Object, e As EventArgs)
-    End Sub
-
-    Private Sub OnInstallStateChanged(sender As Object, e As EventArgs)
-    End Sub
-
-    Private Sub OnInstallFinished(sender As Object, e As EventArgs)
     End Sub
 
     Private Sub REFERENCEMainFormForWpfForm(frm As Form)
@@ -113,28 +95,10 @@ Partial Public Class MainForm
         Return Nothing
     End Function
 
-    Private Sub ResetDeviceStatus()
-    End Sub
-
     Private Sub RefreshPage(state As PageState)
     End Sub
 
-    Private Sub CloseGridView(name As String)
-    End Sub
-
-    Private Sub RemoveDeviceGridView(identifier As String)
-    End Sub
-
-    Private Sub ClearDeviceInfo(device As iPhoneDevice)
-    End Sub
-
     Private Sub ShowFileSharing(b As Boolean)
-    End Sub
-
-    Private Sub ShowNoDevice()
-    End Sub
-
-    Private Sub InitGridView()
     End Sub
 
     Private Sub LoadJailbreakData()
@@ -154,34 +118,12 @@ Partial Public Class MainForm
     Private Sub ShowFileSharingPage(id As String)
     End Sub
 
-    Private Sub LoadDeviceInfo(device As iPhoneDevice)
-    End Sub
-
-    Private Sub LoadPnlSoft()
-    End Sub
-
-    Private Sub RefreshSoftGrid(grid As tbDataGridViewEX)
-    End Sub
-
-    Private Function GetDeviceMode(device As Object) As String
-        Return Nothing
-    End Function
-
-    Private Sub DeleteSoftware(rows As List(Of DataGridViewRow), isComplete As Boolean)
-    End Sub
-
-    Private Sub LoadDeviceSoftware(identifier As String)
-    End Sub
-
     Private Sub UpdateDownloadEmptyTip()
     End Sub
 
     Private Function SecondToTime(seconds As Integer) As String
         Return Nothing
     End Function
-
-    Private Sub UpdateStateChanged(state As InstallState, e As Object, item As Object)
-    End Sub
 
     Private Function GetRealCodeUrl(url As String) As String
         Return Nothing

@@ -160,7 +160,7 @@ Partial Public Class MainForm
                                 End If
                                 If Not pkg Is Nothing Then
                                     Me.AddPackage(pkg)
-                                    If Not Me._Device Is Nothing Then
+                                    If Not Me.m_downloadDeviceChange Is Nothing Then
                                         Dim bolNeedInstall As Boolean = False
                                         If IniSetting.GetAutoInstallValue() Then
                                             bolNeedInstall = True
@@ -181,10 +181,10 @@ Partial Public Class MainForm
                                             ' The indexer throws when no helper exists for this
                                             ' device. That exception is caught and logged below,
                                             ' and any remaining steps are skipped.
-                                            Dim iih As iPhoneInstallHelper = _dicInstallHelper(Me._Device.DeviceIdentifier)
+                                            Dim iih As iPhoneInstallHelper = _dicInstallHelper(Me.m_downloadDeviceChange.DeviceIdentifier)
                                             Dim al As New List(Of FileSharingPackageInfo)
                                             al.Add(pkg)
-                                            row.Cells("colinstall").Tag = Me._Device
+                                            row.Cells("colinstall").Tag = Me.m_downloadDeviceChange
                                             iih.StartToInstallApp(al)
                                         End If
 

@@ -6,9 +6,6 @@ Namespace Welmero.Components
         Public Property tbMouseHoverResponse As Boolean
         Public Shared Property columnKey_Button As String
         Public Shared Property columnKey_Operate As String
-        Public Shared Property columnKey_AppName As String
-        Public Shared Property columnKey_Name As String
-        Public Shared Property columnKey_AppType As String
         Public Sub New()
         End Sub
     End Class

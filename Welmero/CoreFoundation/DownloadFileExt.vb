@@ -1,6 +1,6 @@
 Namespace Welmero.CoreFoundation
     Partial Public Class DownloadFileExt
-        Public Shared Property IPK As String
-        Public Shared Property IPA As String
+        Public Shared Property IPK As String = ".ipk"
+        Public Shared Property IPA As String = ".ipa"
     End Class
 End Namespace

@@ -4,8 +4,9 @@ Namespace Welmero.CoreFoundation
         Public Property PinyinSort As String
         Public Property PackagePath As String
         Public Property CrackedInfo As CrakedInfo
+        ''' <summary>No crack detection exists here; the status already known is given back.</summary>
         Public Function GetCrakedStatus(a0 As Boolean) As CrakedInfo
-            Return Nothing
+            Return CrackedInfo
         End Function
         Public Property AppIcon As System.Drawing.Image
         Public Property AppIconOriginal As System.Drawing.Image

@@ -13,8 +13,5 @@ Namespace Welmero.CoreFoundation
         End Function
         Public Shared Sub RemoveServer115Account()
         End Sub
-        Public Shared Function GetDownloadSoftFolder() As String
-            Return Nothing
-        End Function
     End Class
 End Namespace

@@ -3,13 +3,7 @@ Namespace Welmero.Device
         Public Property Identifier As String
         Public Property DeviceName As String
         Public Property ProductType As String
-        Public Function InstalledApplications(type As ApplicationType, isRefresh As Boolean) As Dictionary(Of String, Welmero.CoreFoundation.FileSharingPackageInfo)
-            Return Nothing
-        End Function
         Public Property DeviceIdentifier As String
-        Public Function GetIconPNGData(identifier As String) As System.Drawing.Image
-            Return Nothing
-        End Function
         Public Property VersionNumber As String
         Public Property Jailbreaked As Boolean
         Public Property InstallCydia As Boolean
@@ -58,9 +52,6 @@ Namespace Welmero.Device
         Public Function GetAfcByFileSharing(Optional identifier As String = Nothing, Optional type As HouseArrestType = Nothing) As IntPtr
             Return Nothing
         End Function
-        Public Function GetApplicationIcon(identifier As String, placeholder As Object) As System.Drawing.Image
-            Return Nothing
-        End Function
         Public Event UninstallApplicationSucceed As EventHandler(Of UninstallApplicationCompletedEventArgs)
         Public Event InstallApplicationSucceed As EventHandler(Of InstallApplicationCompletedEventArgs)
         Public Property SerialNumber As String
@@ -83,9 +74,6 @@ Namespace Welmero.Device
         End Sub
         Public Sub DeleteFile(afcHandle As IntPtr, path As String)
         End Sub
-        Public Function GetAppImage(identifier As String, imageName As String) As System.Drawing.Image
-            Return Nothing
-        End Function
         Public Function HasDirectories(path As String, a1 As String()) As Boolean
             Return Nothing
         End Function
