@@ -1,0 +1,298 @@
+Imports System.IO
+Imports System.IO.Compression
+Imports System.Reflection
+Imports Welmero.Device
+
+''' <summary>The Soft tab, the local packages and the folder device, run through MainForm.</summary>
+Public Class SoftTests
+    Private Shared ReadOnly DeviceRoot As String = Path.Combine(Ui.Root, "devices")
+
+    Shared Sub New()
+        Environment.SetEnvironmentVariable(MobileDeviceManager.DeviceRootVariable, DeviceRoot)
+    End Sub
+
+    ' ---- helpers ----
+    Friend Shared Sub MakeIpa(file As String, id As String, name As String, version As String, Optional plistName As String = "CFBundleDisplayName")
+        If IO.File.Exists(file) Then IO.File.Delete(file)
+        Using zip As ZipArchive = ZipFile.Open(file, ZipArchiveMode.Create)
+            Using w As New StreamWriter(zip.CreateEntry("Payload/" & name & ".app/Info.plist").Open())
+                w.Write("<?xml version=""1.0"" encoding=""UTF-8""?><plist version=""1.0""><dict>" &
+                        "<key>CFBundleIdentifier</key><string>" & id & "</string><key>" & plistName & "</key><string>" & name & "</string>" &
+                        "<key>CFBundleShortVersionString</key><string>" & version & "</string><key>CFBundleVersion</key><string>99</string>" &
+                        "<key>UIFileSharingEnabled</key><true/><key>CFBundleIconFile</key><string>Icon</string></dict></plist>")
+            End Using
+            Using bmp As New Bitmap(8, 8), s As Stream = zip.CreateEntry("Payload/" & name & ".app/Icon.png").Open()
+                bmp.Save(s, Imaging.ImageFormat.Png)
+            End Using
+        End Using
+    End Sub
+
+    Private Shared Function MakeDevice(udid As String, name As String, Optional product As String = "iPhone6,1") As String
+        Dim dir As String = Path.Combine(DeviceRoot, udid)
+        Directory.CreateDirectory(dir)
+        IO.File.WriteAllText(Path.Combine(dir, iPhoneDevice.InfoFileName), "DeviceName=" & name & vbLf & "ProductType=" & product & vbLf & "ProductVersion=7.1")
+        Return dir
+    End Function
+
+    Private Shared Function DownloadFolder() As String
+        Return IniSettingCommon.GetDownloadSoftFolder()
+    End Function
+
+    Private Shared Sub CleanFolders()
+        If Directory.Exists(DeviceRoot) Then Directory.Delete(DeviceRoot, True)
+        For Each f As String In Directory.GetFiles(DownloadFolder())
+            IO.File.Delete(f)
+        Next
+    End Sub
+
+    Friend Shared Function F(o As Object, name As String) As Object
+        Dim t As Type = o.GetType()
+        While t IsNot Nothing
+            Dim fi As FieldInfo = t.GetField(name, BindingFlags.Instance Or BindingFlags.NonPublic Or BindingFlags.Public Or BindingFlags.IgnoreCase)
+            If fi IsNot Nothing Then Return fi.GetValue(o)
+            t = t.BaseType
+        End While
+        Return Nothing
+    End Function
+
+    Friend Shared Function CallM(o As Object, name As String, ParamArray args() As Object) As Object
+        Dim t As Type = o.GetType()
+        While t IsNot Nothing
+            Dim mi As MethodInfo = t.GetMethod(name, BindingFlags.Instance Or BindingFlags.NonPublic Or BindingFlags.Public Or BindingFlags.DeclaredOnly)
+            If mi IsNot Nothing Then Return mi.Invoke(o, args)
+            t = t.BaseType
+        End While
+        Throw New MissingMethodException(name)
+    End Function
+
+    ''' <summary>Creates and shows MainForm as My.Application does, and opens the Soft tab.</summary>
+    Private Shared Function StartForm() As obroTor.MainForm
+        Return Ui.Run(Function()
+                          Dim frm As New obroTor.MainForm()
+                          frm.Show()
+                          ' Until the start runs through InitControls on this branch (the lead's part),
+                          ' the soft/device start it holds is run here.
+                          If frm._deviceManager Is Nothing Then CallM(frm, "InitSoftAndDevices")
+                          CType(F(frm, "rbtnSoft"), RadioButton).Checked = True
+                          Return frm
+                      End Function)
+    End Function
+
+    Private Shared Sub CloseForm(frm As obroTor.MainForm)
+        frm._deviceManager.StopListen()
+        Ui.Run(Sub() frm.Dispose())
+    End Sub
+
+    Private Shared Function Grid(frm As obroTor.MainForm) As obroTor.tbDataGridViewEX
+        Return CType(F(frm, "m_sftDLGridView"), obroTor.tbDataGridViewEX)
+    End Function
+
+    Private Shared Function Names(g As DataGridView) As String
+        Return Ui.Run(Function() String.Join(",", g.Rows.Cast(Of DataGridViewRow).Where(Function(r) r.Visible).Select(Function(r) CStr(r.Cells("colName").Value)).OrderBy(Function(n) n)))
+    End Function
+
+    ' ---- jobs ----
+    <Fact>
+    Public Sub Job1_SoftTabListsPackagesOfTheDownloadFolderAndFollowsIt()
+        CleanFolders()
+        MakeIpa(Path.Combine(DownloadFolder(), "Alpha.ipa"), "com.test.alpha", "Alpha", "1.0")
+        MakeIpa(Path.Combine(DownloadFolder(), "Beta.IPA.ipa"), "com.test.beta", "Beta", "2.0")
+        IO.File.WriteAllText(Path.Combine(DownloadFolder(), "Broken.ipa"), "not a zip")
+        Dim frm = StartForm()
+        Try
+            Assert.True(Ui.WaitUntil(Function() Names(Grid(frm)) = "Alpha,Beta"))
+            Assert.Equal("Software(2)", Ui.Run(Function() CType(F(frm, "lblSoftNum"), Label).Text))
+            Assert.Equal("2.0", Ui.Run(Function() CStr(Grid(frm).Rows.Cast(Of DataGridViewRow).First(Function(r) CStr(r.Cells("colName").Value) = "Beta").Cells("colVersion").Value)))
+            Assert.NotNull(Ui.Run(Function() Grid(frm).Rows(0).Cells("colImage").Value))
+            MakeIpa(Path.Combine(DownloadFolder(), "Gamma.ipa"), "com.test.gamma", "Gamma", "3.0")
+            Assert.True(Ui.WaitUntil(Function() Names(Grid(frm)) = "Alpha,Beta,Gamma"))
+            Assert.Equal("Software(3)", Ui.Run(Function() CType(F(frm, "lblSoftNum"), Label).Text))
+            IO.File.Delete(Path.Combine(DownloadFolder(), "Alpha.ipa"))
+            Assert.True(Ui.WaitUntil(Function() Names(Grid(frm)) = "Beta,Gamma"))
+        Finally
+            CloseForm(frm)
+        End Try
+    End Sub
+
+    <Fact>
+    Public Sub Job2_SearchNarrowsTheListByNameAndByType()
+        CleanFolders()
+        MakeIpa(Path.Combine(DownloadFolder(), "Alpha.ipa"), "com.test.alpha", "Alpha Maps", "1.0")
+        MakeIpa(Path.Combine(DownloadFolder(), "Beta.ipa"), "com.test.beta", "Beta", "2.0")
+        Dim frm = StartForm()
+        Try
+            Assert.True(Ui.WaitUntil(Function() Names(Grid(frm)) = "Alpha Maps,Beta"))
+            Ui.Run(Sub() CType(F(frm, "tbSearch"), Control).Text = "maps")
+            Assert.True(Ui.WaitUntil(Function() Names(Grid(frm)) = "Alpha Maps"))
+            Ui.Run(Sub() CType(F(frm, "tbSearch"), Control).Text = "am")   ' initials of "Alpha Maps"
+            Assert.True(Ui.WaitUntil(Function() Names(Grid(frm)) = "Alpha Maps"))
+            Ui.Run(Sub() CType(F(frm, "tbSearch"), Control).Text = "ipa")
+            Ui.Run(Sub() CType(F(frm, "menuItemType"), ToolStripMenuItem).PerformClick())
+            Assert.True(Ui.WaitUntil(Function() Names(Grid(frm)) = "Alpha Maps,Beta"))
+            Ui.Run(Sub() CType(F(frm, "menuItemAccount"), ToolStripMenuItem).PerformClick())
+            Assert.Equal("", Names(Grid(frm)))
+            Ui.Run(Sub() CType(F(frm, "menuItemSoftName"), ToolStripMenuItem).PerformClick())
+            Assert.Equal("", Names(Grid(frm)))
+        Finally
+            CloseForm(frm)
+        End Try
+    End Sub
+
+    <Fact>
+    Public Sub Job3_SelectAllInvertAndDeleteWithTheFile()
+        CleanFolders()
+        MakeIpa(Path.Combine(DownloadFolder(), "Alpha.ipa"), "com.test.alpha", "Alpha", "1.0")
+        MakeIpa(Path.Combine(DownloadFolder(), "Beta.ipa"), "com.test.beta", "Beta", "2.0")
+        Dim frm = StartForm()
+        Try
+            Assert.True(Ui.WaitUntil(Function() Names(Grid(frm)) = "Alpha,Beta"))
+            Dim menu As Func(Of String, ToolStripItem) = Function(text) Grid(frm).ContextMenuStrip.Items.Cast(Of ToolStripItem).First(Function(i) i.Text = text)
+            Ui.Run(Sub() menu("Select all").PerformClick())
+            Assert.Equal(2, Ui.Run(Function() Grid(frm).SelectedRows.Count))
+            Ui.Run(Sub() menu("Invert selection").PerformClick())
+            Assert.Equal(0, Ui.Run(Function() Grid(frm).SelectedRows.Count))
+            Ui.Run(Sub() Grid(frm).Rows.Cast(Of DataGridViewRow).First(Function(r) CStr(r.Cells("colName").Value) = "Alpha").Selected = True)
+            ' Answer the question: OK, and delete the file too.
+            Dim t As New Timer() With {.Interval = 100}
+            AddHandler t.Tick, Sub()
+                                   For Each f As Form In Application.OpenForms
+                                       If TypeOf f Is obroTor.MessageForm Then
+                                           t.Stop()
+                                           CType(f, obroTor.MessageForm).MessageInfoResult = MessageInfoResult.OK
+                                           CType(f, obroTor.MessageForm).IsDeleteFile = True
+                                           f.Close()
+                                           Exit For
+                                       End If
+                                   Next
+                               End Sub
+            Ui.Run(Sub()
+                       t.Start()
+                       menu("Delete").PerformClick()
+                   End Sub)
+            Assert.True(Ui.WaitUntil(Function() Names(Grid(frm)) = "Beta"))
+            Assert.False(IO.File.Exists(Path.Combine(DownloadFolder(), "Alpha.ipa")))
+        Finally
+            CloseForm(frm)
+        End Try
+    End Sub
+
+    <Fact>
+    Public Sub Job4_ConnectAndDisconnectUpdateTheDeviceSelectors()
+        CleanFolders()
+        Dim frm = StartForm()
+        Try
+            Dim btn = CType(F(frm, "btnSelectDeviceDownload"), Welmero.Components.tbButton)
+            Dim dir As String = MakeDevice("udid-4", "Phone Four")
+            Assert.True(Ui.WaitUntil(Function() F(frm, "m_downloadDeviceChange") IsNot Nothing))
+            Assert.StartsWith("P", Ui.Run(Function() btn.tbButtonText))
+            Ui.Run(Sub() CallM(btn, "OnClick", EventArgs.Empty))
+            Dim menu = CType(F(frm, "menuSyncToDevice"), ContextMenuStrip)
+            Ui.Run(Sub() CallM(F(frm, "btnSelectDevice"), "OnClick", EventArgs.Empty))
+            Assert.Contains("Phone Four", Ui.Run(Function() String.Join("|", From i As ToolStripItem In menu.Items Select i.Text)))
+            Ui.Run(Sub() menu.Close())
+            Directory.Delete(dir, True)
+            Assert.True(Ui.WaitUntil(Function() F(frm, "m_downloadDeviceChange") Is Nothing AndAlso frm._deviceManager.ConnectedDevices.Count = 0))
+            Assert.Equal("", Ui.Run(Function() btn.tbButtonText))
+        Finally
+            CloseForm(frm)
+        End Try
+    End Sub
+
+    <Fact>
+    Public Sub Job5_ChoosingADeviceLoadsItsInstalledApps()
+        CleanFolders()
+        MakeIpa(Path.Combine(DownloadFolder(), "Alpha.ipa"), "com.test.alpha", "Alpha", "1.0")
+        MakeIpa(Path.Combine(DownloadFolder(), "Beta.ipa"), "com.test.beta", "Beta", "2.0")
+        Dim dir As String = MakeDevice("udid-5", "Phone Five")
+        ' Alpha 1.0 is on the device already.
+        ZipFile.ExtractToDirectory(Path.Combine(DownloadFolder(), "Alpha.ipa"), Path.Combine(dir, "tmp"))
+        Directory.CreateDirectory(Path.Combine(dir, "Applications"))
+        Directory.Move(Path.Combine(dir, "tmp", "Payload", "Alpha.app"), Path.Combine(dir, "Applications", "com.test.alpha"))
+        Dim frm = StartForm()
+        Try
+            Assert.True(Ui.WaitUntil(Function() Names(Grid(frm)) = "Alpha,Beta" AndAlso frm._deviceManager.ConnectedDevices.Count = 1))
+            Dim menu = CType(F(frm, "menuSyncToDevice"), ContextMenuStrip)
+            Ui.Run(Sub() CallM(F(frm, "btnSelectDevice"), "OnClick", EventArgs.Empty))
+            Ui.Run(Sub() menu.Items.Cast(Of ToolStripItem).First(Function(i) i.Text = "Phone Five").PerformClick())
+            Dim pnl = CType(F(frm, "pnlSoft"), Control)
+            Assert.True(Ui.WaitUntil(Function() pnl.Controls.ContainsKey("udid-5") AndAlso pnl.Controls("udid-5").Visible AndAlso CType(pnl.Controls("udid-5"), DataGridView).Rows.Count = 2))
+            Dim devGrid = CType(pnl.Controls("udid-5"), obroTor.tbDataGridViewEX)
+            Assert.Contains("Phone Five", Ui.Run(Function() CStr(devGrid.Rows.Cast(Of DataGridViewRow).First(Function(r) CStr(r.Cells("colName").Value) = "Alpha").Cells("colState").Value)))
+            Assert.Equal("", Ui.Run(Function() CStr(devGrid.Rows.Cast(Of DataGridViewRow).First(Function(r) CStr(r.Cells("colName").Value) = "Beta").Cells("colState").Value)))
+            Assert.Contains("1", Ui.Run(Function() CType(F(frm, "lblSoftNum"), Label).Text))
+        Finally
+            CloseForm(frm)
+        End Try
+    End Sub
+
+    <Fact>
+    Public Sub Job6_RowInstallPutsThePackageOnTheDeviceWithProgress()
+        CleanFolders()
+        MakeIpa(Path.Combine(DownloadFolder(), "Alpha.ipa"), "com.test.alpha", "Alpha", "1.0")
+        Dim dir As String = MakeDevice("udid-6", "Phone Six")
+        Dim frm = StartForm()
+        Try
+            Assert.True(Ui.WaitUntil(Function() Names(Grid(frm)) = "Alpha" AndAlso frm._dicInstallHelper.Count = 1))
+            Dim states As New List(Of Integer)
+            AddHandler frm._dicInstallHelper("udid-6").InstallStateChanged, Sub(s, e)
+                                                                                    SyncLock states
+                                                                                        states.Add(CType(e, Welmero.Components.InstallStateChangedEventArgs).State)
+                                                                                    End SyncLock
+                                                                                End Sub
+            Dim g = Grid(frm)
+            Ui.Run(Sub() CallM(g, "OnCellContentClick", New DataGridViewCellEventArgs(g.Columns("colButton").Index, 0)))
+            Assert.True(Ui.WaitUntil(Function() CStr(g.Rows(0).Cells("colState").Value).Contains("Installed")))
+            Assert.True(IO.File.Exists(Path.Combine(dir, "Applications", "com.test.alpha", "Info.plist")))
+            Assert.True(Directory.Exists(Path.Combine(dir, "Applications", "com.test.alpha", "Documents")))
+            Assert.Contains(3, states)   ' Transfering, with its percentage in the row
+            Assert.Equal(5, states.Last())
+            ' A package whose file is gone shows its message.
+            Dim gone As FileSharingPackageInfo = PackageInfoReader.GetPackageInfo(Path.Combine(DownloadFolder(), "Alpha.ipa"))
+            gone.PackagePath = Path.Combine(DownloadFolder(), "Gone.ipa")
+            Ui.Run(Sub() g.StartToInstallApp(New List(Of FileSharingPackageInfo) From {gone}))
+            Assert.True(Ui.WaitUntil(Function() CStr(g.FindRow(gone.PackagePath).Cells("colState").Value) = "The file does not exist"))
+        Finally
+            CloseForm(frm)
+        End Try
+    End Sub
+
+    <Fact>
+    Public Sub Job7_DeviceHelperChecksAnswerFromTheDevice()
+        CleanFolders()
+        Dim dir As String = MakeDevice("udid-7", "Pod", "iPod4,1")
+        Dim ipa As String = Path.Combine(Ui.Root, "seven.ipa")
+        MakeIpa(ipa, "com.test.seven", "Seven", "1.0")
+        Dim dev As New iPhoneDevice(dir)
+        Assert.Equal("iPod touch (4th Generation)", obroTor.iPhoneDeviceHelper.GetDeviceProduct(dev))
+        Assert.False(obroTor.iPhoneDeviceHelper.CheckSoftInstalledByPNGData(dev, "com.test.seven"))
+        dev.InstallApplication(ipa)
+        Assert.True(obroTor.iPhoneDeviceHelper.CheckSoftInstalledByPNGData(dev, "com.test.seven"))
+        dev.UninstallApplication("com.test.seven")
+        Assert.False(obroTor.iPhoneDeviceHelper.CheckSoftInstalledByPNGData(dev, "com.test.seven"))
+    End Sub
+
+    ' ---- rules ----
+    <Fact>
+    Public Sub PackageReader_ReadsPlistFieldsAndSkipsCorruptFiles()
+        Dim ipa As String = Path.Combine(Ui.Root, "fields.ipa")
+        MakeIpa(ipa, "com.test.fields", "Fields", "4.5", "CFBundleName")
+        Dim info = PackageInfoReader.GetPackageInfo(ipa)
+        Assert.Equal("com.test.fields", info.Identifier)
+        Assert.Equal("Fields", info.Name)          ' CFBundleName when there is no display name
+        Assert.Equal("4.5", info.Version)          ' the short version before CFBundleVersion
+        Assert.True(info.UIFileSharingEnabled)
+        Assert.NotNull(info.AppIcon)
+        Assert.Equal(ipa, info.PackagePath)
+        IO.File.WriteAllText(ipa, "PK broken")
+        Assert.Null(PackageInfoReader.GetPackageInfo(ipa))
+        Assert.Null(PackageInfoReader.GetPackageInfo(Path.Combine(Ui.Root, "none.ipa")))
+    End Sub
+
+    <Fact>
+    Public Sub CheckPackageIsInstalled_NeedsIdentifierAndExactVersion()
+        Dim installed As New Dictionary(Of String, FileSharingPackageInfo) From {{"com.a", New FileSharingPackageInfo With {.Identifier = "com.a", .Version = "1.0"}}}
+        Assert.True(obroTor.iPhoneDeviceHelper.CheckPackageIsInstalled(New PackageInfo With {.Identifier = "com.a", .Version = "1.0"}, installed))
+        Assert.False(obroTor.iPhoneDeviceHelper.CheckPackageIsInstalled(New PackageInfo With {.Identifier = "com.a", .Version = "1.1"}, installed))
+        Assert.False(obroTor.iPhoneDeviceHelper.CheckPackageIsInstalled(New PackageInfo With {.Identifier = "com.b", .Version = "1.0"}, installed))
+    End Sub
+End Class
