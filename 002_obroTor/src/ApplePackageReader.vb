@@ -231,7 +231,11 @@ Public Class ApplePackageReader
     End Sub
 
     Private Sub OnPackageFileAdded(ByVal sender As Object, ByVal e As FileSystemEventArgs)
-        Me.AddPackage(PackageInfoReader.GetPackageInfo(e.FullPath))
+        Try
+            Me.AddPackage(PackageInfoReader.GetPackageInfo(e.FullPath))
+        Catch ex As Exception
+            Common.Log(ex.ToString())
+        End Try
     End Sub
 
     Private Sub OnPackageFileDeleted(ByVal sender As Object, ByVal e As FileSystemEventArgs)

@@ -115,9 +115,6 @@ Partial Public Class MainForm
     Private Sub ShowForm(frm As Form)
     End Sub
 
-    Private Sub ShowFileSharingPage(id As String)
-    End Sub
-
     Private Sub UpdateDownloadEmptyTip()
     End Sub
 

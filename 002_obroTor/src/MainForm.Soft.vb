@@ -118,6 +118,16 @@ Partial Public Class MainForm
         End If
     End Sub
 
+    ''' <summary>Shows the soft list of a loaded device, or of this PC for "PC".</summary>
+    Private Sub ShowFileSharingPage(id As String)
+        If id = "PC" Then
+            CloseGridView("")
+        ElseIf _dicSoftDgvEX.ContainsKey(id) Then
+            currentDevice = _dicSoftDgvEX(id)
+            CloseGridView(id)
+        End If
+    End Sub
+
     Private Sub RemoveDeviceGridView(identifier As String)
         OnDeviceDisconnect(identifier)
     End Sub

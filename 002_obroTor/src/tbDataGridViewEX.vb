@@ -98,6 +98,7 @@ Public Class tbDataGridViewEX
     End Sub
 
     Public Sub RemoveItemByPackageInfo(a0 As List(Of Welmero.CoreFoundation.FileSharingPackageInfo))
+        If IsDisposed Then Return
         If InvokeRequired Then
             Invoke(New Action(Of List(Of FileSharingPackageInfo))(AddressOf RemoveItemByPackageInfo), a0)
             Return

@@ -8,13 +8,15 @@ Public Class SoftTests
     Private Shared ReadOnly DeviceRoot As String = Path.Combine(Ui.Root, "devices")
 
     Shared Sub New()
+        Ui.Run(Sub() Return)   ' the run's HOME first: the data folder lies under it
         Environment.SetEnvironmentVariable(MobileDeviceManager.DeviceRootVariable, DeviceRoot)
     End Sub
 
     ' ---- helpers ----
     Friend Shared Sub MakeIpa(file As String, id As String, name As String, version As String, Optional plistName As String = "CFBundleDisplayName")
-        If IO.File.Exists(file) Then IO.File.Delete(file)
-        Using zip As ZipArchive = ZipFile.Open(file, ZipArchiveMode.Create)
+        ' Made aside and moved in, as a copy into the folder ends.
+        Dim temp As String = Path.Combine(Ui.Root, Guid.NewGuid().ToString("N") & ".zip")
+        Using zip As ZipArchive = ZipFile.Open(temp, ZipArchiveMode.Create)
             Using w As New StreamWriter(zip.CreateEntry("Payload/" & name & ".app/Info.plist").Open())
                 w.Write("<?xml version=""1.0"" encoding=""UTF-8""?><plist version=""1.0""><dict>" &
                         "<key>CFBundleIdentifier</key><string>" & id & "</string><key>" & plistName & "</key><string>" & name & "</string>" &
@@ -25,6 +27,8 @@ Public Class SoftTests
                 bmp.Save(s, Imaging.ImageFormat.Png)
             End Using
         End Using
+        If IO.File.Exists(file) Then IO.File.Delete(file)
+        IO.File.Move(temp, file)
     End Sub
 
     Private Shared Function MakeDevice(udid As String, name As String, Optional product As String = "iPhone6,1") As String
@@ -50,6 +54,8 @@ Public Class SoftTests
         While t IsNot Nothing
             Dim fi As FieldInfo = t.GetField(name, BindingFlags.Instance Or BindingFlags.NonPublic Or BindingFlags.Public Or BindingFlags.IgnoreCase)
             If fi IsNot Nothing Then Return fi.GetValue(o)
+            Dim pi As PropertyInfo = t.GetProperty(name, BindingFlags.Instance Or BindingFlags.NonPublic Or BindingFlags.Public Or BindingFlags.DeclaredOnly)
+            If pi IsNot Nothing Then Return pi.GetValue(o)
             t = t.BaseType
         End While
         Return Nothing
@@ -220,6 +226,10 @@ Public Class SoftTests
             Assert.Contains("Phone Five", Ui.Run(Function() CStr(devGrid.Rows.Cast(Of DataGridViewRow).First(Function(r) CStr(r.Cells("colName").Value) = "Alpha").Cells("colState").Value)))
             Assert.Equal("", Ui.Run(Function() CStr(devGrid.Rows.Cast(Of DataGridViewRow).First(Function(r) CStr(r.Cells("colName").Value) = "Beta").Cells("colState").Value)))
             Assert.Contains("1", Ui.Run(Function() CType(F(frm, "lblSoftNum"), Label).Text))
+            Ui.Run(Sub() CallM(F(frm, "btnSelectDevice"), "OnClick", EventArgs.Empty))
+            Ui.Run(Sub() menu.Items(0).PerformClick())   ' this PC
+            Assert.True(Ui.Run(Function() Grid(frm).Visible AndAlso Not devGrid.Visible))
+            Assert.Equal("Software(2)", Ui.Run(Function() CType(F(frm, "lblSoftNum"), Label).Text))
         Finally
             CloseForm(frm)
         End Try
@@ -246,6 +256,8 @@ Public Class SoftTests
             Assert.True(Directory.Exists(Path.Combine(dir, "Applications", "com.test.alpha", "Documents")))
             Assert.Contains(3, states)   ' Transfering, with its percentage in the row
             Assert.Equal(5, states.Last())
+            Assert.Empty(Database.Get_InstallTask_PhoneIdentifier_ByFilePath(Path.Combine(DownloadFolder(), "Alpha.ipa")))
+            Assert.Contains(SoftInstallDB.GetInstance().GetAllSoftInfo(), Function(r) CStr(CType(r, DataRow)("Identifier")) = "com.test.alpha" AndAlso CStr(CType(r, DataRow)("PhoneIdentifier")) = "udid-6")
             ' A package whose file is gone shows its message.
             Dim gone As FileSharingPackageInfo = PackageInfoReader.GetPackageInfo(Path.Combine(DownloadFolder(), "Alpha.ipa"))
             gone.PackagePath = Path.Combine(DownloadFolder(), "Gone.ipa")
