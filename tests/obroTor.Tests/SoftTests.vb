@@ -97,6 +97,32 @@ Public Class SoftTests
         Return Ui.Run(Function() String.Join(",", g.Rows.Cast(Of DataGridViewRow).Where(Function(r) r.Visible).Select(Function(r) CStr(r.Cells("colName").Value)).OrderBy(Function(n) n)))
     End Function
 
+    ''' <summary>Answers the next file dialog with the file: its name typed in, then Open.</summary>
+    Private Shared Sub AnswerFileDialog(file As String)
+        Dim t As New Timer() With {.Interval = 200}
+        AddHandler t.Tick, Sub()
+                               For Each f As Form In Application.OpenForms.Cast(Of Form).ToList()
+                                   If Not TypeOf f Is obroTor.MainForm AndAlso f.Modal Then
+                                       t.Stop()
+                                       For Each c As Control In AllControls(f).Where(Function(x) TypeOf x Is ComboBox)
+                                           c.Text = file
+                                       Next
+                                       CType(AllControls(f).First(Function(x) TypeOf x Is Button AndAlso x.Text = "Open"), Button).PerformClick()
+                                   End If
+                               Next
+                           End Sub
+        t.Start()
+    End Sub
+
+    Private Shared Function AllControls(c As Control) As List(Of Control)
+        Dim l As New List(Of Control)
+        For Each ch As Control In c.Controls
+            l.Add(ch)
+            l.AddRange(AllControls(ch))
+        Next
+        Return l
+    End Function
+
     ' ---- jobs ----
     <Fact>
     Public Sub Job1_SoftTabListsPackagesOfTheDownloadFolderAndFollowsIt()
@@ -236,7 +262,7 @@ Public Class SoftTests
     End Sub
 
     <Fact>
-    Public Sub Job6_RowInstallPutsThePackageOnTheDeviceWithProgress()
+    Public Sub Job6_InstallPutsThePackageOnTheDeviceWithProgress()
         CleanFolders()
         MakeIpa(Path.Combine(DownloadFolder(), "Alpha.ipa"), "com.test.alpha", "Alpha", "1.0")
         Dim dir As String = MakeDevice("udid-6", "Phone Six")
@@ -256,6 +282,15 @@ Public Class SoftTests
             Assert.True(Directory.Exists(Path.Combine(dir, "Applications", "com.test.alpha", "Documents")))
             Assert.Contains(3, states)   ' Transfering, with its percentage in the row
             Assert.Equal(5, states.Last())
+            ' The Install button: a package picked in the file dialog goes the same way.
+            Dim picked As String = Path.Combine(Ui.Root, "Delta.ipa")
+            MakeIpa(picked, "com.test.delta", "Delta", "4.0")
+            Ui.Run(Sub()
+                       AnswerFileDialog(picked)
+                       CallM(F(frm, "btnInstall"), "OnClick", EventArgs.Empty)
+                   End Sub)
+            Assert.True(Ui.WaitUntil(Function() g.FindRow(picked) IsNot Nothing AndAlso CStr(g.FindRow(picked).Cells("colState").Value).Contains("Installed")))
+            Assert.True(IO.File.Exists(Path.Combine(dir, "Applications", "com.test.delta", "Info.plist")))
             Assert.Empty(Database.Get_InstallTask_PhoneIdentifier_ByFilePath(Path.Combine(DownloadFolder(), "Alpha.ipa")))
             Assert.Contains(SoftInstallDB.GetInstance().GetAllSoftInfo(), Function(r) CStr(CType(r, DataRow)("Identifier")) = "com.test.alpha" AndAlso CStr(CType(r, DataRow)("PhoneIdentifier")) = "udid-6")
             ' A package whose file is gone shows its message.
