@@ -22,7 +22,7 @@ Partial Public Class MainForm
 
     Private InitFinished As Boolean
 
-    Private _formSize As Size
+    Private _formSize As Size = New Size(1331, 646)
 
     Private lstDownloaded As tbDataGridView
 
@@ -38,6 +38,7 @@ Partial Public Class MainForm
         Try
             Dim p As New ProcForm(Me)
             p.Show()
+            Me.mNotifyIcon.Icon = My.Resources.notifyicon
             REFERENCEMainFormForWpfForm(Me)
 
             Dim SysCultrue As System.Globalization.CultureInfo = System.Globalization.CultureInfo.CurrentCulture
@@ -62,6 +63,8 @@ Partial Public Class MainForm
             CType(Me, Form).Size = _formSize
 
             lstDownloaded = New tbDataGridView()
+            InitializeTempControls()
+            InitDownloadManager()
 
             InitFeaturesMenu()
 

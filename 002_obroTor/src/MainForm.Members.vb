@@ -8,9 +8,6 @@ Partial Public Class MainForm
     Friend WithEvents txtOutNum As System.Windows.Forms.TextBox
     Friend WithEvents contextMenuStripSearchType As System.Windows.Forms.ContextMenuStrip
     Friend WithEvents txtStatus As System.Windows.Forms.TextBox
-    Private [Error] As String
-    Private SysLanguageSectinKey As String
-    Private SysLanguageKey As String
     Private Function GetUIDataGridStatus(cell As tbDataGridViewStatusCell) As Status
         Return Nothing
     End Function
@@ -40,18 +37,7 @@ Partial Public Class MainForm
     Private Sub OpenWebUrl(url As String, isFormAtStartup As Boolean)
     End Sub
 
-    Private Sub ExitAPP()
-    End Sub
-
     Private Function IsWinxp(frm As Form) As Boolean
-        Return Nothing
-    End Function
-
-    Private Function CreateCheckBoxColumn(name As String, header As String, width As Integer, a3 As Boolean, a4 As Boolean, align As DataGridViewContentAlignment, resizable As DataGridViewTriState) As DataGridViewColumn
-        Return Nothing
-    End Function
-
-    Private Function CreateTextColumn(name As String, header As String, width As Integer, a3 As Boolean, a4 As Boolean, align As DataGridViewContentAlignment, resizable As DataGridViewTriState) As DataGridViewColumn
         Return Nothing
     End Function
 
@@ -94,26 +80,12 @@ Partial Public Class MainForm
     Private Sub OnInstallFinished(sender As Object, e As EventArgs)
     End Sub
 
-    Private Sub REFERENCEMainFormForWpfForm(frm As Form)
-    End Sub
-
-    Private Sub CleanFilterDir()
-    End Sub
-
-    Private Sub InitFeaturesMenu()
-    End Sub
-
-    Private Sub ShowNewsSmoothly()
-    End Sub
-
-    Private Sub ToggleMainPanel(type As MainPanelType)
-    End Sub
-
     Private Function GetMaxDownloadCount() As Integer
         Return Nothing
     End Function
 
     Private Sub ResetDeviceStatus()
+        ToggleMainPanel(MainPanelType.Applications)
     End Sub
 
     Private Sub RefreshPage(state As PageState)

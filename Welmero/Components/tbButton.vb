@@ -1,6 +1,26 @@
 Namespace Welmero.Components
     Partial Public Class tbButton
         Inherits System.Windows.Forms.Control
+
+        Public Sub New()
+            SetStyle(System.Windows.Forms.ControlStyles.SupportsTransparentBackColor Or System.Windows.Forms.ControlStyles.UserPaint Or System.Windows.Forms.ControlStyles.AllPaintingInWmPaint Or System.Windows.Forms.ControlStyles.OptimizedDoubleBuffer, True)
+        End Sub
+
+        ''' <summary>Draws the first state of the background image, the icon and the text.</summary>
+        Protected Overrides Sub OnPaint(e As System.Windows.Forms.PaintEventArgs)
+            MyBase.OnPaint(e)
+            Dim bg As System.Drawing.Image = GuiHelper.GetMouseStateImage(Me.tbBackgroundImage, 0, CInt(Me.tbBackgroundImageState) + 1)
+            If bg IsNot Nothing Then e.Graphics.DrawImage(bg, Me.ClientRectangle)
+            Dim x As Integer = 0
+            If Me.tbIconImage IsNot Nothing Then
+                e.Graphics.DrawImage(Me.tbIconImage, 0, (Me.Height - Me.tbIconImage.Height) \ 2)
+                x = Me.tbIconImage.Width + Me.tbIconPlaceText
+            End If
+            Dim txt As String = If(String.IsNullOrEmpty(Me.Text), Me.tbText, Me.Text)
+            If Not String.IsNullOrEmpty(txt) Then
+                System.Windows.Forms.TextRenderer.DrawText(e.Graphics, txt, Me.Font, New System.Drawing.Rectangle(x, 0, Me.Width - x, Me.Height), If(Me.Enabled, Me.ForeColor, System.Drawing.SystemColors.GrayText), System.Windows.Forms.TextFormatFlags.HorizontalCenter Or System.Windows.Forms.TextFormatFlags.VerticalCenter)
+            End If
+        End Sub
         Public Property BindingForm As Object
         Public Property Selectable As Boolean
         Public Property tbAdriftIconWhenHover As Boolean
@@ -43,7 +63,5 @@ Namespace Welmero.Components
         Public Property tbShowDropDownMenu As Boolean
         Public Property tbShowToolTip As Boolean
         Public Property tbButtonText As String
-        Public Sub New()
-        End Sub
     End Class
 End Namespace

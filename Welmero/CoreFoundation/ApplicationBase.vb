@@ -1,5 +1,10 @@
 Namespace Welmero.CoreFoundation
     Partial Public Class ApplicationBase
-        Public Shared Property Directory As String
+        ''' <summary>The program's own folder.</summary>
+        Public Shared ReadOnly Property Directory As String
+            Get
+                Return Folder.AppFolder
+            End Get
+        End Property
     End Class
 End Namespace

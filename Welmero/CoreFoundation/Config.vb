@@ -1,7 +1,6 @@
 Namespace Welmero.CoreFoundation
+    ''' <summary>The program's fixed look: the grid background colour schemes.</summary>
     Partial Public Class Config
-        Public Shared Function BgColors(index As Integer) As Object
-            Return Nothing
-        End Function
+        Public Shared ReadOnly BgColors As DictionaryEntry() = {New DictionaryEntry("Classic", Drawing.Color.FromArgb(&HF0, &HF0, &HF0)), New DictionaryEntry("White", Drawing.Color.White)}
     End Class
 End Namespace

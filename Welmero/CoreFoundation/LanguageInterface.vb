@@ -1,39 +1,39 @@
 Namespace Welmero.CoreFoundation
+    ''' <summary>
+    ''' Gives the program's texts: the text for a key from the language resources, else the key itself.
+    ''' </summary>
     Partial Public Class LanguageInterface
-        Public Sub New(resourceLanguage As Object, culture As System.Globalization.CultureInfo)
+        Private ReadOnly _resources As Resources.ResourceManager
+        Private ReadOnly _culture As Globalization.CultureInfo
+
+        Public Sub New(ByVal resourceLanguage As Object, ByVal culture As Globalization.CultureInfo)
+            _resources = TryCast(resourceLanguage, Resources.ResourceManager)
+            _culture = culture
         End Sub
-        Public Function GetString(a0 As String) As String
-            Return Nothing
-        End Function
-        Public Function StringByID(id As StringId) As String
-            Return Nothing
-        End Function
-        Public Property FileNotExistStatus As String
-        Public Property FileNotExistMsgStr As String
-        Public Property RestoreContainerStatus As String
-        Public Property InstalledSucceed As String
-        Public Property FinishInstallStatusValue As String
-        Public Property WaitingInstall As String
-        Public Property InstallingStatus As String
-        Public Property InstallingStatusValue As String
-        Public Property InstallStatus As String
-        Public Property DownloadCompleteStatus As String
-        Public Property NotFitInstall As String
-        Public Property UnZipping As String
-        Public Property TransferingStatusValue As String
-        Public Property DownloadStartStatus As String
-        Public Property RestoredDownloadStatusValue As String
-        Public Property FailStatus As String
-        Public Property TotalLengthUnknow As String
-        Public Property PauseStatus As String
-        Public Property DownloadWaitingStatusValue As String
-        Public Property InstallStatusValue As String
-        Public Property DeleteSingleMsgStr As String
-        Public Property DeleteDownloadCountMsgStr As String
-        Public Property HourString As String
-        Public Property ZeroHourString As String
-        Public Property MinuteString As String
+
         Public Sub New()
+            Me.New(ResManager.Language, Globalization.CultureInfo.CurrentCulture)
         End Sub
+
+        Public ReadOnly Property Culture As Globalization.CultureInfo
+            Get
+                Return _culture
+            End Get
+        End Property
+
+        Public Function GetString(ByVal key As String) As String
+            Dim text As String = Nothing
+            If _resources IsNot Nothing AndAlso Not String.IsNullOrEmpty(key) Then
+                Try
+                    text = _resources.GetString(key, _culture)
+                Catch ex As Exception
+                End Try
+            End If
+            Return If(text, key)
+        End Function
+
+        Public Function StringByID(ByVal id As StringId) As String
+            Return GetString(id.ToString())
+        End Function
     End Class
 End Namespace
