@@ -16,16 +16,23 @@ Public Module Ui
             Environment.SetEnvironmentVariable("HOME", Root)
             Environment.SetEnvironmentVariable("XDG_CONFIG_HOME", IO.Path.Combine(Root, ".config"))
             Dim ready As New ManualResetEvent(False)
+            Dim failure As Exception = Nothing
             Dim t As New Thread(Sub()
-                                    _host = New Form() With {.ShowInTaskbar = False}
-                                    Dim h = _host.Handle
+                                    Try
+                                        Dim f As New Form() With {.ShowInTaskbar = False}
+                                        Dim h = f.Handle
+                                        _host = f
+                                    Catch ex As Exception
+                                        failure = ex
+                                    End Try
                                     ready.Set()
-                                    Application.Run()
+                                    If failure Is Nothing Then Application.Run()
                                 End Sub)
             t.IsBackground = True
             t.SetApartmentState(ApartmentState.STA)
             t.Start()
-            ready.WaitOne()
+            If Not ready.WaitOne(60000) Then Throw New TimeoutException("the UI thread did not start")
+            If failure IsNot Nothing Then Throw New InvalidOperationException("the UI thread could not start", failure)
         End SyncLock
     End Sub
 
