@@ -5,9 +5,6 @@ Imports Welmero.Device
 Partial Public Class MainForm
     Inherits Welmero.Components.tbBaseGuiForm
 
-    Private [Error] As String
-    Private SysLanguageSectinKey As String
-    Private SysLanguageKey As String
     Private Function GetUIDataGridStatus(cell As tbDataGridViewStatusCell) As Status
         Return Nothing
     End Function
@@ -37,18 +34,7 @@ Partial Public Class MainForm
     Private Sub OpenWebUrl(url As String, isFormAtStartup As Boolean)
     End Sub
 
-    Private Sub ExitAPP()
-    End Sub
-
     Private Function IsWinxp(frm As Form) As Boolean
-        Return Nothing
-    End Function
-
-    Private Function CreateCheckBoxColumn(name As String, header As String, width As Integer, a3 As Boolean, a4 As Boolean, align As DataGridViewContentAlignment, resizable As DataGridViewTriState) As DataGridViewColumn
-        Return Nothing
-    End Function
-
-    Private Function CreateTextColumn(name As String, header As String, width As Integer, a3 As Boolean, a4 As Boolean, align As DataGridViewContentAlignment, resizable As DataGridViewTriState) As DataGridViewColumn
         Return Nothing
     End Function
 
@@ -74,21 +60,6 @@ Partial Public Class MainForm
     End Sub
 
     Private Sub OnDownloadItemCompleted(sender As Object, e As EventArgs)
-    End Sub
-
-    Private Sub REFERENCEMainFormForWpfForm(frm As Form)
-    End Sub
-
-    Private Sub CleanFilterDir()
-    End Sub
-
-    Private Sub InitFeaturesMenu()
-    End Sub
-
-    Private Sub ShowNewsSmoothly()
-    End Sub
-
-    Private Sub ToggleMainPanel(type As MainPanelType)
     End Sub
 
     Private Function GetMaxDownloadCount() As Integer

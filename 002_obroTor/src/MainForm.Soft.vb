@@ -82,22 +82,9 @@ Partial Public Class MainForm
         grid.Invalidate()
     End Sub
 
-    ''' <summary>Shows the current page's column of the content and its parts of the status bar.</summary>
+    ''' <summary>Shows the current page and its parts of the status bar.</summary>
     Private Sub ResetDeviceStatus()
-        Dim column As Integer = 0
-        Select Case m_state
-            Case PageState.Soft : column = 1
-            Case PageState.FileSharing : column = 2
-            Case PageState.Jailbreak : column = 3
-            Case PageState.Feature : column = 4
-        End Select
-        For i As Integer = 0 To tlpContent.ColumnStyles.Count - 1
-            If i = column Then
-                tlpContent.ColumnStyles(i) = New ColumnStyle(SizeType.Percent, 100.0!)
-            Else
-                tlpContent.ColumnStyles(i) = New ColumnStyle(SizeType.Absolute, 0.0!)
-            End If
-        Next
+        ToggleMainPanel(MainPanelType.Applications)
         lblSoftNum.Visible = (m_state = PageState.Soft)
         lblClearDownloaded.Visible = (m_state = PageState.Download)
         btnInstall.Visible = (m_state = PageState.Soft OrElse m_state = PageState.Download)

@@ -142,51 +142,46 @@ Public Class tbDataGridViewEX
         BeginInvoke(New Action(Sub() SetState(FindRow(args.Package.PackagePath), CType(args.State, InstallState), args.Progress, args.Message, args.Device)))
     End Sub
 
-    Private Shared Function Text(value As String, fallback As String) As String
-        If String.IsNullOrEmpty(value) Then Return fallback
-        Return value
-    End Function
-
     ''' <summary>Shows an install state in a row: the state text (with the progress) and the button.</summary>
     Public Sub SetState(row As DataGridViewRow, state As InstallState, progress As Integer, message As String, Optional device As iPhoneDevice = Nothing)
         If row Is Nothing Then Return
-        Dim lang As LanguageInterface = If(_language, New LanguageInterface(Nothing, Nothing))
+        Dim lang As LanguageInterface = If(_language, New LanguageInterface())
         Dim deviceName As String = If(device IsNot Nothing, device.DeviceName, If(_Device IsNot Nothing, _Device.DeviceName, ""))
         Dim btn As tbDataGridViewButtonCellEX = CType(row.Cells("colButton"), tbDataGridViewButtonCellEX)
         Dim img As tbDataGridViewImageCellEX = CType(row.Cells("colImage"), tbDataGridViewImageCellEX)
         Dim stateText As String = ""
         btn.tbButtonState = ButtonState.Install
         btn.Enabled = True
-        btn.Value = Text(lang.InstallStatus, "Install")
+        btn.Value = lang.InstallStatus
         img.tbImageStyle = Status.Complete
         Select Case state
             Case InstallState.Waiting
-                stateText = Text(lang.WaitingInstall, "Waiting")
+                stateText = lang.WaitingInstall
                 btn.tbButtonState = ButtonState.CancelInstall
                 img.tbImageStyle = Status.InstallWaiting
             Case InstallState.Transfering
-                stateText = String.Format("{0} {1}%", String.Format(Text(lang.TransferingStatusValue, "Transferring to {0}"), deviceName), progress)
+                stateText = String.Format(lang.TransferingStatusValue, deviceName) & " " & progress & "%"
                 btn.tbButtonState = ButtonState.CancelUpload
                 btn.Value = "..."
                 img.tbImageStyle = Status.Installing
             Case InstallState.Installing
-                stateText = String.Format(Text(lang.InstallingStatusValue, "Installing on {0}"), deviceName)
+                stateText = String.Format(lang.InstallingStatusValue, deviceName)
                 btn.Enabled = False
                 img.tbImageStyle = Status.Installing
             Case InstallState.Succeed
-                stateText = String.Format(Text(lang.FinishInstallStatusValue, "Installed on {0}"), deviceName)
-                btn.Value = Text(lang.InstalledSucceed, "Installed")
+                stateText = String.Format(lang.FinishInstallStatusValue, deviceName)
+                btn.Value = lang.InstalledSucceed
                 btn.tbButtonState = ButtonState.InstallSucceed
                 img.tbImageStyle = Status.InstallSucceed
             Case InstallState.UnSucceed
-                stateText = Text(message, "Install failed")
+                stateText = If(message.Length > 0, message, lang.FailStatus)
                 img.tbImageStyle = Status.InstallFailed
             Case InstallState.FileNotExist
-                stateText = Text(lang.FileNotExistMsgStr, "The file does not exist")
+                stateText = lang.FileNotExistMsgStr
                 btn.Enabled = False
-                btn.Value = Text(lang.FileNotExistStatus, "Missing")
+                btn.Value = lang.FileNotExistStatus
             Case InstallState.NotFit
-                stateText = Text(message, "No device to install onto")
+                stateText = If(message.Length > 0, message, lang.NotFitInstall)
         End Select
         row.Cells("colState").Value = stateText
     End Sub

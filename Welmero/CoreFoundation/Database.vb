@@ -7,12 +7,10 @@ Namespace Welmero.CoreFoundation
         Private Shared ReadOnly _lock As New Object()
         Private Shared _installTask As DataTable
 
-        ''' <summary>The program's data folder (where the ini file lies), or the user's application-data folder.</summary>
+        ''' <summary>The program's data folder (where the ini file lies).</summary>
         Friend Shared Function DataFolder() As String
-            Dim dir As String = Folder.ObroTorFolder
-            If String.IsNullOrEmpty(dir) Then dir = System.IO.Path.Combine(Environment.GetFolderPath(Environment.SpecialFolder.ApplicationData), "obroTor")
-            System.IO.Directory.CreateDirectory(dir)
-            Return dir
+            Folder.CheckFolder(Folder.ObroTorFolder)
+            Return Folder.ObroTorFolder
         End Function
 
         ''' <summary>Loads the table from its XML file, or makes it with the given columns.</summary>

@@ -3,8 +3,8 @@ Imports System.IO
 Namespace Welmero.Device
     ''' <summary>
     ''' Stand-in for the device library's device manager (the USB device list). A device is a folder:
-    ''' the device root (environment variable OBROTOR_DEVICE_ROOT, else "Devices" in the user's
-    ''' application-data folder "obroTor") holds one subfolder per connected device, with a small info
+    ''' the device root (environment variable OBROTOR_DEVICE_ROOT, else "Devices" in the program's
+    ''' data folder) holds one subfolder per connected device, with a small info
     ''' file "Device.txt" (see iPhoneDevice). A subfolder with that file appearing is a connect, its going
     ''' a disconnect; the root is polled twice a second once StartListen has been called.
     ''' </summary>
@@ -20,7 +20,7 @@ Namespace Welmero.Device
         Public Shared ReadOnly Property DeviceRoot As String
             Get
                 Dim root As String = Environment.GetEnvironmentVariable(DeviceRootVariable)
-                If String.IsNullOrEmpty(root) Then root = Path.Combine(Environment.GetFolderPath(Environment.SpecialFolder.ApplicationData), "obroTor", "Devices")
+                If String.IsNullOrEmpty(root) Then root = Path.Combine(Welmero.CoreFoundation.Folder.ObroTorFolder, "Devices")
                 Return root
             End Get
         End Property

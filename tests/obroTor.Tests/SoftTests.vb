@@ -39,6 +39,7 @@ Public Class SoftTests
     End Function
 
     Private Shared Function DownloadFolder() As String
+        Directory.CreateDirectory(IniSettingCommon.GetDownloadSoftFolder())
         Return IniSettingCommon.GetDownloadSoftFolder()
     End Function
 
@@ -71,17 +72,15 @@ Public Class SoftTests
         Throw New MissingMethodException(name)
     End Function
 
-    ''' <summary>Creates and shows MainForm as My.Application does, and opens the Soft tab.</summary>
+    ''' <summary>Starts the program's main window as My.Application does and opens the Soft tab.</summary>
     Private Shared Function StartForm() As obroTor.MainForm
-        Return Ui.Run(Function()
-                          Dim frm As New obroTor.MainForm()
-                          frm.Show()
-                          ' Until the start runs through InitControls on this branch (the lead's part),
-                          ' the soft/device start it holds is run here.
-                          If frm._deviceManager Is Nothing Then CallM(frm, "InitSoftAndDevices")
-                          CType(F(frm, "rbtnSoft"), RadioButton).Checked = True
-                          Return frm
-                      End Function)
+        Dim frm = StartTests.StartMainForm()
+        Ui.Run(Sub() frm.rbtnSoft.Checked = True)
+        Return frm
+    End Function
+
+    Private Shared Function ButtonOf(g As obroTor.tbDataGridViewEX, name As String) As obroTor.tbDataGridViewButtonCellEX
+        Return Ui.Run(Function() CType(g.Rows.Cast(Of DataGridViewRow).First(Function(r) CStr(r.Cells("colName").Value) = name).Cells("colButton"), obroTor.tbDataGridViewButtonCellEX))
     End Function
 
     Private Shared Sub CloseForm(frm As obroTor.MainForm)
@@ -249,8 +248,8 @@ Public Class SoftTests
             Dim pnl = CType(F(frm, "pnlSoft"), Control)
             Assert.True(Ui.WaitUntil(Function() pnl.Controls.ContainsKey("udid-5") AndAlso pnl.Controls("udid-5").Visible AndAlso CType(pnl.Controls("udid-5"), DataGridView).Rows.Count = 2))
             Dim devGrid = CType(pnl.Controls("udid-5"), obroTor.tbDataGridViewEX)
-            Assert.Contains("Phone Five", Ui.Run(Function() CStr(devGrid.Rows.Cast(Of DataGridViewRow).First(Function(r) CStr(r.Cells("colName").Value) = "Alpha").Cells("colState").Value)))
-            Assert.Equal("", Ui.Run(Function() CStr(devGrid.Rows.Cast(Of DataGridViewRow).First(Function(r) CStr(r.Cells("colName").Value) = "Beta").Cells("colState").Value)))
+            Assert.Equal(obroTor.ButtonState.InstallSucceed, ButtonOf(devGrid, "Alpha").tbButtonState)
+            Assert.Equal(obroTor.ButtonState.Install, ButtonOf(devGrid, "Beta").tbButtonState)
             Assert.Contains("1", Ui.Run(Function() CType(F(frm, "lblSoftNum"), Label).Text))
             Ui.Run(Sub() CallM(F(frm, "btnSelectDevice"), "OnClick", EventArgs.Empty))
             Ui.Run(Sub() menu.Items(0).PerformClick())   ' this PC
@@ -277,7 +276,7 @@ Public Class SoftTests
                                                                                 End Sub
             Dim g = Grid(frm)
             Ui.Run(Sub() CallM(g, "OnCellContentClick", New DataGridViewCellEventArgs(g.Columns("colButton").Index, 0)))
-            Assert.True(Ui.WaitUntil(Function() CStr(g.Rows(0).Cells("colState").Value).Contains("Installed")))
+            Assert.True(Ui.WaitUntil(Function() ButtonOf(g, "Alpha").tbButtonState = obroTor.ButtonState.InstallSucceed))
             Assert.True(IO.File.Exists(Path.Combine(dir, "Applications", "com.test.alpha", "Info.plist")))
             Assert.True(Directory.Exists(Path.Combine(dir, "Applications", "com.test.alpha", "Documents")))
             Assert.Contains(3, states)   ' Transfering, with its percentage in the row
@@ -289,7 +288,7 @@ Public Class SoftTests
                        AnswerFileDialog(picked)
                        CallM(F(frm, "btnInstall"), "OnClick", EventArgs.Empty)
                    End Sub)
-            Assert.True(Ui.WaitUntil(Function() g.FindRow(picked) IsNot Nothing AndAlso CStr(g.FindRow(picked).Cells("colState").Value).Contains("Installed")))
+            Assert.True(Ui.WaitUntil(Function() g.FindRow(picked) IsNot Nothing AndAlso ButtonOf(g, "Delta").tbButtonState = obroTor.ButtonState.InstallSucceed))
             Assert.True(IO.File.Exists(Path.Combine(dir, "Applications", "com.test.delta", "Info.plist")))
             Assert.Empty(Database.Get_InstallTask_PhoneIdentifier_ByFilePath(Path.Combine(DownloadFolder(), "Alpha.ipa")))
             Assert.Contains(SoftInstallDB.GetInstance().GetAllSoftInfo(), Function(r) CStr(CType(r, DataRow)("Identifier")) = "com.test.alpha" AndAlso CStr(CType(r, DataRow)("PhoneIdentifier")) = "udid-6")
@@ -297,7 +296,7 @@ Public Class SoftTests
             Dim gone As FileSharingPackageInfo = PackageInfoReader.GetPackageInfo(Path.Combine(DownloadFolder(), "Alpha.ipa"))
             gone.PackagePath = Path.Combine(DownloadFolder(), "Gone.ipa")
             Ui.Run(Sub() g.StartToInstallApp(New List(Of FileSharingPackageInfo) From {gone}))
-            Assert.True(Ui.WaitUntil(Function() CStr(g.FindRow(gone.PackagePath).Cells("colState").Value) = "The file does not exist"))
+            Assert.True(Ui.WaitUntil(Function() CStr(g.FindRow(gone.PackagePath).Cells("colState").Value) = New LanguageInterface().FileNotExistMsgStr))
         Finally
             CloseForm(frm)
         End Try
