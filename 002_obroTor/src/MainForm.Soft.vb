@@ -23,6 +23,8 @@ Partial Public Class MainForm
         dgvSoft = New tbDataGridViewEX(Language, "Software_List", Nothing, Nothing)
         InitializePackageReader()
         _deviceManager = New MobileDeviceManager()
+        ' The window that goes stops following the devices.
+        AddHandler Me.Disposed, Sub(s, e) _deviceManager.StopListen()
         DeviceManager_Connect(_deviceManager, EventArgs.Empty)
     End Sub
 

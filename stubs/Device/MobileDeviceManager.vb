@@ -26,17 +26,21 @@ Namespace Welmero.Device
         End Property
 
         Public Sub StartListen()
+            _stopped = False
             If _timer Is Nothing Then _timer = New System.Threading.Timer(AddressOf Poll, Nothing, 0, 500)
         End Sub
 
         Public Sub StopListen()
+            _stopped = True
             If _timer IsNot Nothing Then _timer.Dispose()
             _timer = Nothing
         End Sub
 
+        Private _stopped As Boolean
+
         ''' <summary>Compares the device folders with the connected list and raises one event per change.</summary>
         Private Sub Poll(state As Object)
-            If System.Threading.Interlocked.Exchange(_polling, 1) = 1 Then Return
+            If _stopped OrElse System.Threading.Interlocked.Exchange(_polling, 1) = 1 Then Return
             Try
                 Dim present As New List(Of String)
                 If Directory.Exists(DeviceRoot) Then
@@ -48,14 +52,14 @@ Namespace Welmero.Device
                     If Not present.Contains(dev.DeviceFolder) Then
                         dev.IsConnected = False
                         ConnectedDevices.Remove(dev)
-                        RaiseEvent ConnectionChanged(Me, New ConnectionChangedEventArgs With {.Action = DeviceAction.Disconnected, .Device = dev})
+                        If Not _stopped Then RaiseEvent ConnectionChanged(Me, New ConnectionChangedEventArgs With {.Action = DeviceAction.Disconnected, .Device = dev})
                     End If
                 Next
                 For Each dir As String In present
                     If ConnectedDevices.Exists(Function(d) d.DeviceFolder = dir) Then Continue For
                     Dim dev As New iPhoneDevice(dir)
                     ConnectedDevices.Add(dev)
-                    RaiseEvent ConnectionChanged(Me, New ConnectionChangedEventArgs With {.Action = DeviceAction.Connected, .Device = dev})
+                    If Not _stopped Then RaiseEvent ConnectionChanged(Me, New ConnectionChangedEventArgs With {.Action = DeviceAction.Connected, .Device = dev})
                 Next
             Catch ex As Exception
             Finally

@@ -84,7 +84,6 @@ Public Class SoftTests
     End Function
 
     Private Shared Sub CloseForm(frm As obroTor.MainForm)
-        frm._deviceManager.StopListen()
         Ui.Run(Sub() frm.Dispose())
     End Sub
 
