@@ -41,7 +41,7 @@ Public Class tbDataGridViewEX
         Columns.Add(img)
         Columns.Add(New DataGridViewTextBoxColumn() With {.Name = columnKey_AppName, .HeaderText = "Name", .AutoSizeMode = DataGridViewAutoSizeColumnMode.Fill})
         Columns.Add(New DataGridViewTextBoxColumn() With {.Name = "colVersion", .HeaderText = "Version", .Width = 60})
-        Columns.Add(New DataGridViewTextBoxColumn() With {.Name = columnKey_Name, .HeaderText = "Account", .Width = 80, .Visible = False})
+        Columns.Add(New DataGridViewTextBoxColumn() With {.Name = columnKey_Name, .HeaderText = "Account", .Width = 120})
         Columns.Add(New DataGridViewTextBoxColumn() With {.Name = columnKey_AppType, .HeaderText = "Type", .Width = 40})
         Columns.Add(New DataGridViewTextBoxColumn() With {.Name = "colPath", .Visible = False})
         Columns.Add(New DataGridViewTextBoxColumn() With {.Name = "colState", .HeaderText = "", .Width = 130})
@@ -87,7 +87,7 @@ Public Class tbDataGridViewEX
         If _Device IsNot Nothing Then installed = _Device.InstalledApplications(ApplicationType.Any, False)
         For Each pkg As FileSharingPackageInfo In CType(packages, Dictionary(Of String, FileSharingPackageInfo)).Values
             If pkg Is Nothing OrElse FindRow(pkg.PackagePath) IsNot Nothing Then Continue For
-            Dim i As Integer = Rows.Add(pkg.AppIcon, pkg.Name, pkg.Version, "", IO.Path.GetExtension(pkg.PackagePath).TrimStart("."c).ToUpper(), pkg.PackagePath, "", "")
+            Dim i As Integer = Rows.Add(pkg.AppIcon, pkg.Name, pkg.Version, pkg.Account, IO.Path.GetExtension(pkg.PackagePath).TrimStart("."c).ToUpper(), pkg.PackagePath, "", "")
             Rows(i).Tag = pkg
             If installed IsNot Nothing AndAlso iPhoneDeviceHelper.CheckPackageIsInstalled(pkg, installed) Then
                 SetState(Rows(i), InstallState.Succeed, 100, "")

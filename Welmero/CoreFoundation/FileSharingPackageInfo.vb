@@ -3,6 +3,8 @@ Namespace Welmero.CoreFoundation
         Inherits PackageInfo
         Public Property PinyinSort As String
         Public Property PackagePath As String
+        ''' <summary>The account the package was bought with (iTunesMetadata.plist), or "".</summary>
+        Public Property Account As String = ""
         Public Property CrackedInfo As CrakedInfo
         ''' <summary>No crack detection exists here; the status already known is given back.</summary>
         Public Function GetCrakedStatus(a0 As Boolean) As CrakedInfo

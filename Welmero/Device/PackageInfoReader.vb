@@ -20,6 +20,7 @@ Namespace Welmero.Device
                     Dim info As FileSharingPackageInfo = ReadInfoPlist(ReadEntry(plist), Function(name) ReadEntry(zip.GetEntry(appDir & name)))
                     If info Is Nothing Then Return Nothing
                     info.PackagePath = file
+                    info.Account = ReadAccount(ReadEntry(zip.GetEntry("iTunesMetadata.plist")))
                     Return info
                 End Using
             Catch ex As Exception
@@ -75,6 +76,23 @@ Namespace Welmero.Device
                 Next
             Next
             Return info
+        End Function
+
+        ''' <summary>The Apple ID of the package's iTunesMetadata.plist ("appleId", or the download info's account), or "".</summary>
+        Private Shared Function ReadAccount(data As Byte()) As String
+            If data Is Nothing Then Return ""
+            Try
+                Dim dict As NSDictionary = TryCast(PropertyListParser.Parse(data), NSDictionary)
+                If dict Is Nothing Then Return ""
+                Dim account As String = PlistString(dict, "appleId")
+                Dim download As NSDictionary = TryCast(dict.ObjectForKey("com.apple.iTunesStore.downloadInfo"), NSDictionary)
+                If account.Length = 0 AndAlso download IsNot Nothing AndAlso TypeOf download.ObjectForKey("accountInfo") Is NSDictionary Then
+                    account = PlistString(CType(download.ObjectForKey("accountInfo"), NSDictionary), "AppleID")
+                End If
+                Return account
+            Catch ex As Exception
+                Return ""
+            End Try
         End Function
 
         Private Shared Function PlistString(dict As NSDictionary, key As String) As String

@@ -13,7 +13,7 @@ Public Class SoftTests
     End Sub
 
     ' ---- helpers ----
-    Friend Shared Sub MakeIpa(file As String, id As String, name As String, version As String, Optional plistName As String = "CFBundleDisplayName")
+    Friend Shared Sub MakeIpa(file As String, id As String, name As String, version As String, Optional plistName As String = "CFBundleDisplayName", Optional account As String = Nothing)
         ' Made aside and moved in, as a copy into the folder ends.
         Dim temp As String = Path.Combine(Ui.Root, Guid.NewGuid().ToString("N") & ".zip")
         Using zip As ZipArchive = ZipFile.Open(temp, ZipArchiveMode.Create)
@@ -23,6 +23,11 @@ Public Class SoftTests
                         "<key>CFBundleShortVersionString</key><string>" & version & "</string><key>CFBundleVersion</key><string>99</string>" &
                         "<key>UIFileSharingEnabled</key><true/><key>CFBundleIconFile</key><string>Icon</string></dict></plist>")
             End Using
+            If account IsNot Nothing Then
+                Using w As New StreamWriter(zip.CreateEntry("iTunesMetadata.plist").Open())
+                    w.Write("<?xml version=""1.0"" encoding=""UTF-8""?><plist version=""1.0""><dict><key>appleId</key><string>" & account & "</string></dict></plist>")
+                End Using
+            End If
             Using bmp As New Bitmap(8, 8), s As Stream = zip.CreateEntry("Payload/" & name & ".app/Icon.png").Open()
                 bmp.Save(s, Imaging.ImageFormat.Png)
             End Using
@@ -145,23 +150,28 @@ Public Class SoftTests
     End Sub
 
     <Fact>
-    Public Sub Job2_SearchNarrowsTheListByNameAndByType()
+    Public Sub Job2_SearchNarrowsTheListByNameAccountAndType()
         CleanFolders()
-        MakeIpa(Path.Combine(DownloadFolder(), "Alpha.ipa"), "com.test.alpha", "Alpha Maps", "1.0")
+        MakeIpa(Path.Combine(DownloadFolder(), "Alpha.ipa"), "com.test.alpha", "Alpha Maps", "1.0", account:="ann@example.com")
         MakeIpa(Path.Combine(DownloadFolder(), "Beta.ipa"), "com.test.beta", "Beta", "2.0")
         Dim frm = StartForm()
         Try
             Assert.True(Ui.WaitUntil(Function() Names(Grid(frm)) = "Alpha Maps,Beta"))
-            Ui.Run(Sub() CType(F(frm, "tbSearch"), Control).Text = "maps")
+            Ui.Run(Sub() frm.tbSearch.Text = "maps")
             Assert.True(Ui.WaitUntil(Function() Names(Grid(frm)) = "Alpha Maps"))
-            Ui.Run(Sub() CType(F(frm, "tbSearch"), Control).Text = "am")   ' initials of "Alpha Maps"
+            Ui.Run(Sub() frm.tbSearch.Text = "am")   ' initials of "Alpha Maps"
             Assert.True(Ui.WaitUntil(Function() Names(Grid(frm)) = "Alpha Maps"))
-            Ui.Run(Sub() CType(F(frm, "tbSearch"), Control).Text = "ipa")
-            Ui.Run(Sub() CType(F(frm, "menuItemType"), ToolStripMenuItem).PerformClick())
+            ' The type menu opens from the search box's arrow.
+            Ui.Run(Sub() CType(F(frm.tbSearch, "MoreButton"), Button).PerformClick())
+            Assert.True(Ui.Run(Function() frm.munSearch.Visible))
+            Ui.Run(Sub() frm.munSearch.Close())
+            Ui.Run(Sub() frm.tbSearch.Text = "ann@")
+            Ui.Run(Sub() frm.menuItemAccount.PerformClick())
+            Assert.True(Ui.WaitUntil(Function() Names(Grid(frm)) = "Alpha Maps"))
+            Ui.Run(Sub() frm.tbSearch.Text = "ipa")
+            Ui.Run(Sub() frm.menuItemType.PerformClick())
             Assert.True(Ui.WaitUntil(Function() Names(Grid(frm)) = "Alpha Maps,Beta"))
-            Ui.Run(Sub() CType(F(frm, "menuItemAccount"), ToolStripMenuItem).PerformClick())
-            Assert.Equal("", Names(Grid(frm)))
-            Ui.Run(Sub() CType(F(frm, "menuItemSoftName"), ToolStripMenuItem).PerformClick())
+            Ui.Run(Sub() frm.menuItemSoftName.PerformClick())
             Assert.Equal("", Names(Grid(frm)))
         Finally
             CloseForm(frm)
