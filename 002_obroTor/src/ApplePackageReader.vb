@@ -259,7 +259,7 @@ Public Class ApplePackageReader
         ' The folder list is cached in lstDirEx. LoadNewFolders uses it to skip folders the load
         ' already covers, and it is only assigned here.
         If (Me.lstDirEx Is Nothing OrElse Me.lstDirEx.Count = 0) Then
-                ' Trimmed of a trailing backslash, so "D:\Soft\" becomes "D:\Soft"; the case is kept, as
+            ' Trimmed of a trailing backslash, so "D:\Soft\" becomes "D:\Soft"; the case is kept, as
             ' file systems may tell it apart.
             Dim str As String = IniSettingCommon.GetDownloadSoftFolder().TrimEnd({"\"c})
             If str.Length > 0 AndAlso Not lstDir.Contains(str) Then
