@@ -156,6 +156,7 @@ Partial Public Class MainForm
         btnSelectDeviceDownload.tbIconImage = its.Image
 
         m_downloadDeviceChange = device
+        If m_sftDLGridView IsNot Nothing Then m_sftDLGridView.SetInstallHelper(_dicInstallHelper(device.Identifier))
 
         ' With zero devices the flag keeps its previous value.
         If _deviceManager.ConnectedDevices.Count = 1 Then

@@ -217,22 +217,35 @@ Public Class SoftTests
     End Sub
 
     <Fact>
-    Public Sub Job4_ConnectAndDisconnectUpdateTheDeviceSelectors()
+    Public Sub Job4_ConnectChooseAndDisconnectUpdateTheDeviceSelectors()
         CleanFolders()
         Dim frm = StartForm()
         Try
-            Dim btn = CType(F(frm, "btnSelectDeviceDownload"), Welmero.Components.tbButton)
-            Dim dir As String = MakeDevice("udid-4", "Phone Four")
+            Dim btn = frm.btnSelectDeviceDownload
+            Dim menu = frm.menuSyncToDevice
+            Dim one As String = MakeDevice("udid-4a", "Phone One")
             Assert.True(Ui.WaitUntil(Function() F(frm, "m_downloadDeviceChange") IsNot Nothing))
             Assert.StartsWith("P", Ui.Run(Function() btn.tbButtonText))
+            Dim two As String = MakeDevice("udid-4b", "Phone Two")
+            Assert.True(Ui.WaitUntil(Function() frm._dicInstallHelper.Count = 2))
+            ' The status bar's device button: choose the device for downloads and installs.
             Ui.Run(Sub() CallM(btn, "OnClick", EventArgs.Empty))
-            Dim menu = CType(F(frm, "menuSyncToDevice"), ContextMenuStrip)
-            Ui.Run(Sub() CallM(F(frm, "btnSelectDevice"), "OnClick", EventArgs.Empty))
-            Assert.Contains("Phone Four", Ui.Run(Function() String.Join("|", From i As ToolStripItem In menu.Items Select i.Text)))
+            Assert.Equal("Phone One|Phone Two", Ui.Run(Function() String.Join("|", From i As ToolStripItem In menu.Items Select i.Text)))
+            Ui.Run(Sub() menu.Items(1).PerformClick())
+            Assert.Equal("udid-4b", CType(F(frm, "m_downloadDeviceChange"), iPhoneDevice).Identifier)
+            Assert.Same(frm._dicInstallHelper("udid-4b"), F(Grid(frm), "_installHelper"))
+            ' The soft list's device button lists this PC and both devices.
+            Ui.Run(Sub() CallM(frm.btnSelectDevice, "OnClick", EventArgs.Empty))
+            Assert.Equal(4, Ui.Run(Function() menu.Items.Count))
             Ui.Run(Sub() menu.Close())
-            Directory.Delete(dir, True)
-            Assert.True(Ui.WaitUntil(Function() F(frm, "m_downloadDeviceChange") Is Nothing AndAlso frm._deviceManager.ConnectedDevices.Count = 0))
+            Directory.Delete(two, True)
+            Assert.True(Ui.WaitUntil(Function() F(frm, "m_downloadDeviceChange") Is Nothing AndAlso frm._deviceManager.ConnectedDevices.Count = 1))
             Assert.Equal("", Ui.Run(Function() btn.tbButtonText))
+            Directory.Delete(one, True)
+            Assert.True(Ui.WaitUntil(Function() frm._deviceManager.ConnectedDevices.Count = 0 AndAlso frm._dicInstallHelper.Count = 0))
+            Ui.Run(Sub() CallM(btn, "OnClick", EventArgs.Empty))
+            Assert.Equal(1, Ui.Run(Function() menu.Items.Count))   ' "no device"
+            Ui.Run(Sub() menu.Close())
         Finally
             CloseForm(frm)
         End Try
@@ -264,6 +277,12 @@ Public Class SoftTests
             Ui.Run(Sub() menu.Items(0).PerformClick())   ' this PC
             Assert.True(Ui.Run(Function() Grid(frm).Visible AndAlso Not devGrid.Visible))
             Assert.Equal("Software(2)", Ui.Run(Function() CType(F(frm, "lblSoftNum"), Label).Text))
+            ' Back to the device (already loaded), then it goes: its list goes too.
+            Ui.Run(Sub() CallM(F(frm, "btnSelectDevice"), "OnClick", EventArgs.Empty))
+            Ui.Run(Sub() menu.Items.Cast(Of ToolStripItem).First(Function(i) i.Text = "Phone Five").PerformClick())
+            Assert.True(Ui.Run(Function() devGrid.Visible AndAlso Not Grid(frm).Visible))
+            Directory.Delete(dir, True)
+            Assert.True(Ui.WaitUntil(Function() Not pnl.Controls.ContainsKey("udid-5") AndAlso Grid(frm).Visible))
         Finally
             CloseForm(frm)
         End Try
