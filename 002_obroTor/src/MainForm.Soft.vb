@@ -33,16 +33,15 @@ Partial Public Class MainForm
         dgvSoft = m_sftDLGridView
         dgvSoftMirror = m_sftDLGridView
         m_SelectShouQuanDevice = m_sftDLGridView
+        _softMenu = New ContextMenuStrip()
+        _softMenu.Items.Add("Select all", Nothing, AddressOf btnSelectAll_Click)
+        _softMenu.Items.Add("Invert selection", Nothing, AddressOf btnReverseSelect_Click)
+        _softMenu.Items.Add("Install", Nothing, Sub(s, e) _AppList.StartToInstallApp(SelectedPackages(_AppList)))
+        _softMenu.Items.Add("Delete", Nothing, Sub(s, e) DeleteSoftware(_AppList.SelectedRows.Cast(Of DataGridViewRow).ToList(), True))
         JoinSoftGrid(m_sftDLGridView)
         If m_downloadDeviceChange IsNot Nothing AndAlso _dicInstallHelper.ContainsKey(m_downloadDeviceChange.Identifier) Then
             m_sftDLGridView.SetInstallHelper(_dicInstallHelper(m_downloadDeviceChange.Identifier))
         End If
-        Dim menu As New ContextMenuStrip()
-        menu.Items.Add("Select all", Nothing, AddressOf btnSelectAll_Click)
-        menu.Items.Add("Invert selection", Nothing, AddressOf btnReverseSelect_Click)
-        menu.Items.Add("Install", Nothing, Sub(s, e) _AppList.StartToInstallApp(SelectedPackages(_AppList)))
-        menu.Items.Add("Delete", Nothing, Sub(s, e) DeleteSoftware(_AppList.SelectedRows.Cast(Of DataGridViewRow).ToList(), True))
-        m_sftDLGridView.ContextMenuStrip = menu
         Dim dic As New Dictionary(Of String, FileSharingPackageInfo)
         Try
             For Each pkg As FileSharingPackageInfo In _PackageReader.Packages
@@ -55,7 +54,11 @@ Partial Public Class MainForm
         UpdateSoftNum(m_sftDLGridView, EventArgs.Empty)
     End Sub
 
+    ''' <summary>The soft lists' menu: select all, invert, install and delete the shown list's chosen rows.</summary>
+    Private _softMenu As ContextMenuStrip
+
     Private Sub JoinSoftGrid(grid As tbDataGridViewEX)
+        grid.ContextMenuStrip = _softMenu
         AttachDataGridViewEvents(grid)
         AddHandler grid.DeleteItem, Sub(s, rows) DeleteSoftware(rows, True)
         AddHandler grid.RowsAdded, AddressOf UpdateSoftNum
