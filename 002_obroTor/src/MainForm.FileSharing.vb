@@ -34,9 +34,4 @@ Partial Public Class MainForm
         frm.Show()
         frm.BringToFront()
     End Sub
-
-    ''' <summary>Brings the page named by the device identifier (or "PC") to the front of the software panel.</summary>
-    Private Sub ShowFileSharingPage(ByVal id As String)
-        If pnlSoft.Controls.ContainsKey(id) Then pnlSoft.Controls(id).BringToFront()
-    End Sub
 End Class

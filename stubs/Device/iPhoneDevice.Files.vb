@@ -1,13 +1,16 @@
 ' Stand-in for the device library's file access (AFC and house-arrest handles) of a connected iPhone.
 ' A device is a folder (DeviceFolder); a handle stands for a root folder inside it: the default handle for
-' the folder's "Media" subfolder, an app's handles for the app's folder (the one whose Info.plist names the
-' identifier) or its Documents subfolder. Device paths are "/"-separated and relative to the handle's root.
+' the folder's "Media" subfolder, an app's handles for the app's folder (GetAppFolder) or its Documents
+' subfolder. Device paths are "/"-separated and relative to the handle's root.
 Imports System.IO
 
 Namespace Welmero.Device
     Partial Public Class iPhoneDevice
         Private Shared ReadOnly mHandles As New Dictionary(Of IntPtr, String)
         Private Shared mNextHandle As Integer
+
+        ''' <summary>The device's well-known folders, as device paths.</summary>
+        Public Property iPath As New iPhonePath()
 
         Private Shared Function OpenHandle(root As String) As IntPtr
             SyncLock mHandles
@@ -30,23 +33,10 @@ Namespace Welmero.Device
         ''' <summary>Without an identifier the default handle; with one the app's folder or its Documents; IntPtr.Zero for an unknown app.</summary>
         Public Function GetAfcByFileSharing(Optional identifier As String = Nothing, Optional type As HouseArrestType = HouseArrestType.VendContainer) As IntPtr
             If String.IsNullOrEmpty(identifier) Then Return DefaultAfcHandle
-            Dim folder As String = FindAppFolder(identifier)
-            If folder Is Nothing Then Return IntPtr.Zero
+            Dim folder As String = GetAppFolder(identifier)
+            If Not Directory.Exists(folder) Then Return IntPtr.Zero
             If type = HouseArrestType.Documents Then folder = Path.Combine(folder, "Documents")
             Return OpenHandle(Path.GetFullPath(folder))
-        End Function
-
-        ''' <summary>The folder below DeviceFolder whose Info.plist has CFBundleIdentifier = identifier.</summary>
-        Friend Function FindAppFolder(identifier As String) As String
-            If DeviceFolder Is Nothing OrElse Not Directory.Exists(DeviceFolder) Then Return Nothing
-            For Each plist As String In Directory.GetFiles(DeviceFolder, "Info.plist", SearchOption.AllDirectories)
-                Try
-                    Dim dict As Claunia.PropertyList.NSDictionary = CType(Claunia.PropertyList.PropertyListParser.Parse(plist), Claunia.PropertyList.NSDictionary)
-                    If dict.ContainsKey("CFBundleIdentifier") AndAlso dict("CFBundleIdentifier").ToString() = identifier Then Return Path.GetDirectoryName(plist)
-                Catch ex As Exception
-                End Try
-            Next
-            Return Nothing
         End Function
 
         ''' <summary>Maps a device path under a handle to a local path; Nothing for a bad handle or a path leaving the root.</summary>

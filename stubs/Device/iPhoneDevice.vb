@@ -11,16 +11,12 @@ Namespace Welmero.Device
         End Sub
         Public Sub CloseSpringboardservices()
         End Sub
-        Public Property iPath As Welmero.Device.iPhonePath
         Public Property ProductVersion As String
         Public Property IsConnected As Boolean
         Public Property IsDeviceRemount As Boolean
         Public Event UninstallApplicationSucceed As EventHandler(Of UninstallApplicationCompletedEventArgs)
         Public Event InstallApplicationSucceed As EventHandler(Of InstallApplicationCompletedEventArgs)
         Public Property SerialNumber As String
-        Public Function GetAppImage(identifier As String, imageName As String) As System.Drawing.Image
-            Return Nothing
-        End Function
         Public Property UpperDirectory As String
     End Class
 End Namespace
