@@ -410,8 +410,9 @@ gnotify:
 
         loadFileIphone = New frmFile(Language, device, FileFormType.FileSharing, Me, _deviceManager)
         loadFileIphone.Name = device.Identifier
-        loadFileIphone.MdiParent = Me
+        loadFileIphone.TopLevel = False
         m_DeviceFiles.Add(device.Identifier, loadFileIphone)
+        pnlFileSharing.Controls.Add(loadFileIphone)
 
         Return loadFileIphone
 

@@ -6,8 +6,6 @@ Partial Public Class MainForm
 
     ''' <summary>Shows the file-sharing page with a device's window (True) or with the no-device note (False).</summary>
     Private Sub ShowFileSharing(ByVal b As Boolean)
-        ' frmFile windows are made MDI children of the main window before ShowForm places them on the page.
-        Me.IsMdiContainer = True
         lblFileSharingNoDevice.Visible = Not b
         picUsb.Visible = Not b
         picConnect.Visible = Not b
@@ -19,15 +17,9 @@ Partial Public Class MainForm
         End If
     End Sub
 
-    ''' <summary>Places a device's file-sharing window on the file-sharing page, in front of the others.</summary>
+    ''' <summary>Shows a device's file-sharing window (made on the file-sharing page) filling the page, in front of the others.</summary>
     Private Sub ShowForm(ByVal frm As Form)
-        If frm.Parent IsNot pnlFileSharing Then
-            frm.MdiParent = Nothing
-            frm.TopLevel = False
-            frm.FormBorderStyle = FormBorderStyle.None
-            frm.Dock = DockStyle.Fill
-            pnlFileSharing.Controls.Add(frm)
-        End If
+        frm.Dock = DockStyle.Fill
         For Each other As frmFile In m_DeviceFiles.Values
             If other IsNot frm Then other.Hide()
         Next

@@ -19,7 +19,8 @@ Partial Public Class frmFile
 
     Protected Overrides Sub OnLoad(ByVal e As EventArgs)
         MyBase.OnLoad(e)
-        InitDevice()
+        ' Placing the window on the main window's page makes a new handle and a second Load.
+        If mListFileSharing Is Nothing Then InitDevice()
     End Sub
 
     ''' <summary>The plainest layout that holds the controls frmFile.designer.vb declares.</summary>
@@ -122,6 +123,7 @@ Partial Public Class frmFile
         Me.Controls.Add(Me.pnlFile)
         Me.Controls.Add(Me.tlpMain)
         Me.uploadContextMenu = Me.munUpload
+        Me.FormBorderStyle = FormBorderStyle.None
         Me.ClientSize = New Size(900, 560)
         Me.Text = "文件共享"
     End Sub

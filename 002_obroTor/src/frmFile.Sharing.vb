@@ -416,12 +416,14 @@ Partial Public Class frmFile
                                           ShowProgress(name, i + 1, lstFiles.Count, Welmero.Device.ProgressAction.ProgressSyncing)
                                           If mCancel Then Exit For
                                       Next
+                                      mIsUpload = False
+                                      UpdateTranslateStatus(True)
+                                      Me.Invoke(New Action(Sub() If tvwLeft.SelectedNode Is node Then RefreshView(node, True, True)))
                                   Catch ex As Exception
+                                      ' The window may have gone while the files were copied.
+                                      mIsUpload = False
                                       Common.LogException(ex.ToString())
                                   End Try
-                                  mIsUpload = False
-                                  UpdateTranslateStatus(True)
-                                  Me.Invoke(New Action(Sub() If tvwLeft.SelectedNode Is node Then RefreshView(node, True, True)))
                               End Sub)
         thd.IsBackground = True
         thd.Start()

@@ -135,8 +135,6 @@ Public Class frmFileBase
     End Sub
     Public Sub ShowEditBox(item As ListViewItem)
     End Sub
-    Public Sub AddAlias(a0 As String, a1 As String)
-    End Sub
     Public Sub ClearListView(lvw As ListView)
     End Sub
     Public Sub ClearStatusLabelItems()
