@@ -9,8 +9,6 @@ Partial Public Class MainForm
     Friend WithEvents contextMenuStripSearchType As System.Windows.Forms.ContextMenuStrip
     Friend WithEvents txtStatus As System.Windows.Forms.TextBox
     Private [Error] As String
-    Private SysLanguageSectinKey As String
-    Private SysLanguageKey As String
     Private Function GetUIDataGridStatus(cell As tbDataGridViewStatusCell) As Status
         Return Nothing
     End Function
@@ -108,10 +106,6 @@ Partial Public Class MainForm
 
     Private Sub ToggleMainPanel(type As MainPanelType)
     End Sub
-
-    Private Function GetMaxDownloadCount() As Integer
-        Return Nothing
-    End Function
 
     Private Sub ResetDeviceStatus()
     End Sub

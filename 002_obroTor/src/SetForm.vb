@@ -66,4 +66,127 @@ Partial Public Class SetForm
     Friend WithEvents btnSelectDownFolder As Welmero.Components.tbButton
     Friend WithEvents txtTaskMum As Welmero.Components.tbTextBox
     Friend WithEvents lblTaskNum As System.Windows.Forms.Label
+    Public Sub New()
+        InitializeComponent()
+        ' The designer lays the three tab panels side by side; they share the place of pnlBasic
+        ' and the dialog takes the size of one panel.
+        Me.pnlAccount.Location = Me.pnlBasic.Location
+        Me.pnlWebsite.Location = Me.pnlBasic.Location
+        Me.ClientSize = New System.Drawing.Size(Me.pnlMain.Left + Me.pnlBasic.Right + 8, Me.pnlMain.Top + Me.pnlBasic.Bottom + Me.pnlBottom.Height + 4)
+    End Sub
+
+#Region "Init"
+
+    Protected Overrides Sub InitControls()
+        MyBase.InitControls()
+
+        Me.txtDownFolder.Text = IniSettingCommon.GetDownloadSoftFolder()
+        Me.txtTaskMum.Text = IniSetting.GetMaxDownloadCount().ToString()
+        ' The language items are blank, so a stored culture name selects no item and is kept.
+        Me.cmbLang.SelectedIndex = Me.cmbLang.Items.IndexOf(IniClass.GetIniSectionKey(MainForm.SysLanguageSectinKey, MainForm.SysLanguageKey, Folder.ConfigIniFile))
+
+        Dim account115 As KeyValuePair(Of String, String) = IniSettingCommon.GetUser115Account()
+        Me.txt115Account.Text = account115.Key
+        Me.txt115Pwd.Text = account115.Value
+        Dim accountDBank As KeyValuePair(Of String, String) = IniSettingCommon.GetDBankAccount()
+        Me.txtDBankAccount.Text = accountDBank.Key
+        Me.txtDBankPwd.Text = accountDBank.Value
+        Me.txtWebsiteContent.Text = IniSetting.GetWebsiteContent()
+
+        If IniSetting.GetCloseAction() = CloseAction.Close Then
+            Me.rdbExist.Checked = True
+        Else
+            Me.rdbMini.Checked = True
+        End If
+
+        Me.chkAutoInstall.Checked = IniSetting.GetAutoInstallValue()
+        Me.chkSound.Checked = IniSetting.GetSoundValue()
+        Me.chkForm.Checked = IniSetting.GetFormValue()
+        Me.chkClipboard.Checked = IniSetting.GetClipboardValue()
+        Me.chkBHOTag.Checked = IniSetting.GetBHOTagValue()
+        Me.chkBHOSwitch.Checked = IniSetting.GetBHOSwitchValue()
+        Me.chkRemember.Checked = IniSetting.GetRememberValue()
+        Me.chkLinkIPA.Checked = IniSetting.GetLinkIPAValue()
+
+        Me.rbtnBasic.Checked = True
+        Me.ShowTabPanel()
+    End Sub
+
+#End Region
+
+#Region "Event"
+
+    Private Sub rbtnTab_CheckedChanged(ByVal sender As Object, ByVal e As System.EventArgs) Handles rbtnBasic.CheckedChanged, rbtnAccount.CheckedChanged, rbtnWebsite.CheckedChanged
+        Me.ShowTabPanel()
+    End Sub
+
+    Private Sub ShowTabPanel()
+        Me.pnlBasic.Visible = Me.rbtnBasic.Checked
+        Me.pnlAccount.Visible = Me.rbtnAccount.Checked
+        Me.pnlWebsite.Visible = Me.rbtnWebsite.Checked
+    End Sub
+
+    Private Sub btnSelectDownFolder_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles btnSelectDownFolder.Click
+        Using dlg As New System.Windows.Forms.FolderBrowserDialog()
+            dlg.SelectedPath = Me.txtDownFolder.Text
+            If dlg.ShowDialog(Me) = System.Windows.Forms.DialogResult.OK Then
+                Me.txtDownFolder.Text = dlg.SelectedPath
+            End If
+        End Using
+    End Sub
+
+    Private Sub btnOpenDownFolder_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles btnOpenDownFolder.Click
+        Dim folderPath As String = Me.txtDownFolder.Text.Trim()
+        If folderPath.Length = 0 Then Return
+        Try
+            If Not System.IO.Directory.Exists(folderPath) Then
+                System.IO.Directory.CreateDirectory(folderPath)
+            End If
+            Common.OpenExplorer(folderPath)
+        Catch ex As Exception
+            Common.LogException(ex.ToString())
+        End Try
+    End Sub
+
+    Private Sub btnOK_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles btnOK.Click
+        Me.SaveSetting()
+        Me.DialogResult = System.Windows.Forms.DialogResult.OK
+        Me.Close()
+    End Sub
+
+    Private Sub btnCancle_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles btnCancle.Click, btn_close.Click
+        Me.DialogResult = System.Windows.Forms.DialogResult.Cancel
+        Me.Close()
+    End Sub
+
+#End Region
+
+    Private Sub SaveSetting()
+        ' A blank folder or a task count that is not a positive number keeps the stored value.
+        Dim folderPath As String = Me.txtDownFolder.Text.Trim()
+        If folderPath.Length > 0 Then
+            IniSettingCommon.SetDownloadSoftFolder(folderPath)
+        End If
+        Dim count As Integer
+        If Integer.TryParse(Me.txtTaskMum.Text.Trim(), count) AndAlso count > 0 Then
+            IniSetting.SetMaxDownloadCount(count)
+        End If
+        If Me.cmbLang.SelectedIndex >= 0 Then
+            IniClass.SetIniSectionKey(MainForm.SysLanguageSectinKey, MainForm.SysLanguageKey, Me.cmbLang.Text, Folder.ConfigIniFile)
+        End If
+
+        IniSettingCommon.SetUser115Account(New KeyValuePair(Of String, String)(Me.txt115Account.Text.Trim(), Me.txt115Pwd.Text))
+        IniSettingCommon.SetDBankAccount(New KeyValuePair(Of String, String)(Me.txtDBankAccount.Text.Trim(), Me.txtDBankPwd.Text))
+        IniSetting.SetWebsiteContent(Me.txtWebsiteContent.Text)
+        IniSetting.SetCloseAction(If(Me.rdbExist.Checked, CloseAction.Close, CloseAction.Minize))
+
+        IniSetting.SetAutoInstallValue(Me.chkAutoInstall.Checked)
+        IniSetting.SetSoundValue(Me.chkSound.Checked)
+        IniSetting.SetFormValue(Me.chkForm.Checked)
+        IniSetting.SetClipboardValue(Me.chkClipboard.Checked)
+        IniSetting.SetBHOTagValue(Me.chkBHOTag.Checked)
+        IniSetting.SetBHOSwitchValue(Me.chkBHOSwitch.Checked)
+        IniSetting.SetRememberValue(Me.chkRemember.Checked)
+        IniSetting.SetLinkIPAValue(Me.chkLinkIPA.Checked)
+    End Sub
 End Class

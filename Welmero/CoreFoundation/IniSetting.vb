@@ -6,10 +6,5 @@ Namespace Welmero.CoreFoundation
         Public Shared Function GetOpenPkgInstaller() As Boolean
             Return Nothing
         End Function
-        Public Shared Property GetSoundValue As Boolean
-        Public Shared Property GetFormValue As Boolean
-        Public Shared Function GetAutoInstallValue() As Boolean
-            Return Nothing
-        End Function
     End Class
 End Namespace

@@ -8,13 +8,7 @@ Namespace Welmero.CoreFoundation
         Public Shared Property GetISP As String
         Public Shared Sub SetISP(a0 As String)
         End Sub
-        Public Shared Function GetUser115Account() As KeyValuePair(Of String, String)
-            Return Nothing
-        End Function
         Public Shared Sub RemoveServer115Account()
         End Sub
-        Public Shared Function GetDownloadSoftFolder() As String
-            Return Nothing
-        End Function
     End Class
 End Namespace
