@@ -190,6 +190,18 @@ Public Class SettingsTests
     End Sub
 
     <Fact>
+    Public Sub OpenFolderButtonCreatesAMissingDownloadFolder()
+        Dim folderPath As String = IO.Path.Combine(Ui.Root, "Open-" & Guid.NewGuid().ToString("N"))
+        Dim frm As SetForm = OpenBySettingsButton()
+        Ui.Run(Sub()
+                   Ctl(Of Control)(frm, "txtDownFolder").Text = folderPath
+                   Click(Ctl(Of Control)(frm, "btnOpenDownFolder"))
+               End Sub)
+        Assert.True(IO.Directory.Exists(folderPath))
+        CloseBy(frm, "btnCancle")
+    End Sub
+
+    <Fact>
     Public Sub SaveKeepsStoredValuesTheControlsCannotHold()
         ' A culture name matches none of the blank language items; a blank folder or task count is no value.
         IniClass.SetIniSectionKey(LanguageKey(0), LanguageKey(1), "fr-FR", Folder.ConfigIniFile)
