@@ -1,9 +1,5 @@
 Partial Public Class MainForm
 
-    ''' <summary>The ini section and key of the UI language, read at start and set in SetForm.</summary>
-    Friend Shared ReadOnly SysLanguageSectinKey As String = "Setting"
-    Friend Shared ReadOnly SysLanguageKey As String = "Language"
-
     Private Sub btnSet_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles btnSet.Click, menuItemSet.Click
         Me.ShowSetForm()
     End Sub
