@@ -178,7 +178,10 @@ Partial Public Class SetForm
         IniSettingCommon.SetUser115Account(New KeyValuePair(Of String, String)(Me.txt115Account.Text.Trim(), Me.txt115Pwd.Text))
         IniSettingCommon.SetDBankAccount(New KeyValuePair(Of String, String)(Me.txtDBankAccount.Text.Trim(), Me.txtDBankPwd.Text))
         IniSetting.SetWebsiteContent(Me.txtWebsiteContent.Text)
-        IniSetting.SetCloseAction(If(Me.rdbExist.Checked, CloseAction.Close, CloseAction.Minize))
+        ' Until a close action is stored the close asks; the shown default (rdbMini) stores none.
+        If IniSetting.GetCloseAction() >= 0 OrElse Me.rdbExist.Checked Then
+            IniSetting.SetCloseAction(If(Me.rdbExist.Checked, CloseAction.Close, CloseAction.Minize))
+        End If
 
         IniSetting.SetAutoInstallValue(Me.chkAutoInstall.Checked)
         IniSetting.SetSoundValue(Me.chkSound.Checked)

@@ -199,9 +199,11 @@ Public Class SettingsTests
     <Fact>
     Public Sub SaveKeepsStoredValuesTheControlsCannotHold()
         WithMainForm(Sub(main)
-                         ' A culture name matches none of the blank language items; a blank folder or task count is no value.
+                         ' A culture name matches none of the blank language items; a blank folder or task count is no value;
+                         ' no close action is stored yet.
                          IniClass.SetIniSectionKey(MainForm.SysLanguageSectinKey, MainForm.SysLanguageKey, "fr-FR", Folder.ConfigIniFile)
                          IniSetting.SetMaxDownloadCount(4)
+                         IniClass.SetIniSectionKey(IniSetting.Section, "CloseAction", "", Folder.ConfigIniFile)
                          Dim folderPath As String = IniSettingCommon.GetDownloadSoftFolder()
                          Dim frm As SetForm = OpenBySettingsButton(main)
                          Ui.Run(Sub()
@@ -212,6 +214,8 @@ Public Class SettingsTests
                          Assert.Equal("fr-FR", IniClass.GetIniSectionKey(MainForm.SysLanguageSectinKey, MainForm.SysLanguageKey, Folder.ConfigIniFile))
                          Assert.Equal(4, IniSetting.GetMaxDownloadCount())
                          Assert.Equal(folderPath, IniSettingCommon.GetDownloadSoftFolder())
+                         ' The close keeps asking: the shown default close action is not stored.
+                         Assert.Equal(-1, IniSetting.GetCloseAction())
                          IniClass.SetIniSectionKey(MainForm.SysLanguageSectinKey, MainForm.SysLanguageKey, "", Folder.ConfigIniFile)
                      End Sub)
     End Sub
