@@ -378,9 +378,9 @@ Public Class ApplePackageReader
                 Try
                     If Directory.Exists(folderPath) Then
                         Me.WatchFolder(folderPath)
-                        ' Only top-level package files are found. A folder that fails is logged and
-                        ' skipped.
-                        lstNewManStoreFolder.AddRange(computer.FileSystem.GetFiles(folderPath, FileIO.SearchOption.SearchTopLevelOnly, "*" & DownloadFileExt.IPA, "*" & DownloadFileExt.IPK))
+                        ' Only top-level files matching the two patterns are found. A folder that
+                        ' fails is logged and skipped.
+                        lstNewManStoreFolder.AddRange(computer.FileSystem.GetFiles(folderPath, FileIO.SearchOption.SearchTopLevelOnly, JhiYglI4I7yhfue2Gvm.nSfOSjIwVjNc9r1ByQF.bXX3GKFu8(594), JhiYglI4I7yhfue2Gvm.nSfOSjIwVjNc9r1ByQF.bXX3GKFu8(608)))
                     End If
                 Catch ex As Exception
                     Common.Log("加载包裹中获取到的文件夹" + ex.Message)
@@ -489,7 +489,7 @@ Public Class ApplePackageReader
 
                     Try
                         If Directory.Exists(folderPath) Then
-                            lstFile.AddRange(computer.FileSystem.GetFiles(folderPath, FileIO.SearchOption.SearchTopLevelOnly, "*" & DownloadFileExt.IPA, "*" & DownloadFileExt.IPK))
+                            lstFile.AddRange(computer.FileSystem.GetFiles(folderPath, FileIO.SearchOption.SearchTopLevelOnly, JhiYglI4I7yhfue2Gvm.nSfOSjIwVjNc9r1ByQF.bXX3GKFu8(656), JhiYglI4I7yhfue2Gvm.nSfOSjIwVjNc9r1ByQF.bXX3GKFu8(670)))
                         End If
                     Catch ex As Exception
                         Common.Log("AddNewFolders函数发生错误:" + ex.Message)

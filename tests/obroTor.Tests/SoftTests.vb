@@ -43,6 +43,21 @@ Public Class SoftTests
         Return dir
     End Function
 
+    ''' <summary>Packages are made here and arrive in the download folder while the program runs.</summary>
+    Private Shared Function Staging() As String
+        Dim dir As String = Path.Combine(Ui.Root, "staging")
+        Directory.CreateDirectory(dir)
+        Return dir
+    End Function
+
+    Private Shared Sub Arrive(frm As obroTor.MainForm)
+        ' The reader watches the download folder once it has loaded.
+        Assert.True(Ui.WaitUntil(Function() frm._PackageReader IsNot Nothing AndAlso frm._PackageReader.IsLoadCompleted))
+        For Each f As String In Directory.GetFiles(Staging())
+            IO.File.Move(f, Path.Combine(DownloadFolder(), Path.GetFileName(f)))
+        Next
+    End Sub
+
     Private Shared Function DownloadFolder() As String
         Directory.CreateDirectory(IniSettingCommon.GetDownloadSoftFolder())
         Return IniSettingCommon.GetDownloadSoftFolder()
@@ -130,11 +145,12 @@ Public Class SoftTests
     <Fact>
     Public Sub Job1_SoftTabListsPackagesOfTheDownloadFolderAndFollowsIt()
         CleanFolders()
-        MakeIpa(Path.Combine(DownloadFolder(), "Alpha.ipa"), "com.test.alpha", "Alpha", "1.0")
-        MakeIpa(Path.Combine(DownloadFolder(), "Beta.IPA.ipa"), "com.test.beta", "Beta", "2.0")
-        IO.File.WriteAllText(Path.Combine(DownloadFolder(), "Broken.ipa"), "not a zip")
+        MakeIpa(Path.Combine(Staging(), "Alpha.ipa"), "com.test.alpha", "Alpha", "1.0")
+        MakeIpa(Path.Combine(Staging(), "Beta.IPA.ipa"), "com.test.beta", "Beta", "2.0")
+        IO.File.WriteAllText(Path.Combine(Staging(), "Broken.ipa"), "not a zip")
         Dim frm = StartForm()
         Try
+            Arrive(frm)
             Assert.True(Ui.WaitUntil(Function() Names(Grid(frm)) = "Alpha,Beta"))
             Assert.Equal("Software(2)", Ui.Run(Function() CType(F(frm, "lblSoftNum"), Label).Text))
             Assert.Equal("2.0", Ui.Run(Function() CStr(Grid(frm).Rows.Cast(Of DataGridViewRow).First(Function(r) CStr(r.Cells("colName").Value) = "Beta").Cells("colVersion").Value)))
@@ -152,10 +168,11 @@ Public Class SoftTests
     <Fact>
     Public Sub Job2_SearchNarrowsTheListByNameAccountAndType()
         CleanFolders()
-        MakeIpa(Path.Combine(DownloadFolder(), "Alpha.ipa"), "com.test.alpha", "Alpha Maps", "1.0", account:="ann@example.com")
-        MakeIpa(Path.Combine(DownloadFolder(), "Beta.ipa"), "com.test.beta", "Beta", "2.0")
+        MakeIpa(Path.Combine(Staging(), "Alpha.ipa"), "com.test.alpha", "Alpha Maps", "1.0", account:="ann@example.com")
+        MakeIpa(Path.Combine(Staging(), "Beta.ipa"), "com.test.beta", "Beta", "2.0")
         Dim frm = StartForm()
         Try
+            Arrive(frm)
             Assert.True(Ui.WaitUntil(Function() Names(Grid(frm)) = "Alpha Maps,Beta"))
             Ui.Run(Sub() frm.tbSearch.Text = "maps")
             Assert.True(Ui.WaitUntil(Function() Names(Grid(frm)) = "Alpha Maps"))
@@ -181,10 +198,11 @@ Public Class SoftTests
     <Fact>
     Public Sub Job3_SelectAllInvertAndDeleteWithTheFile()
         CleanFolders()
-        MakeIpa(Path.Combine(DownloadFolder(), "Alpha.ipa"), "com.test.alpha", "Alpha", "1.0")
-        MakeIpa(Path.Combine(DownloadFolder(), "Beta.ipa"), "com.test.beta", "Beta", "2.0")
+        MakeIpa(Path.Combine(Staging(), "Alpha.ipa"), "com.test.alpha", "Alpha", "1.0")
+        MakeIpa(Path.Combine(Staging(), "Beta.ipa"), "com.test.beta", "Beta", "2.0")
         Dim frm = StartForm()
         Try
+            Arrive(frm)
             Assert.True(Ui.WaitUntil(Function() Names(Grid(frm)) = "Alpha,Beta"))
             Dim menu As Func(Of String, ToolStripItem) = Function(text) Grid(frm).ContextMenuStrip.Items.Cast(Of ToolStripItem).First(Function(i) i.Text = text)
             Ui.Run(Sub() menu("Select all").PerformClick())
@@ -221,6 +239,7 @@ Public Class SoftTests
         CleanFolders()
         Dim frm = StartForm()
         Try
+            Arrive(frm)
             Dim btn = frm.btnSelectDeviceDownload
             Dim menu = frm.menuSyncToDevice
             Dim one As String = MakeDevice("udid-4a", "Phone One")
@@ -254,21 +273,23 @@ Public Class SoftTests
     <Fact>
     Public Sub Job5_ChoosingADeviceLoadsItsInstalledApps()
         CleanFolders()
-        MakeIpa(Path.Combine(DownloadFolder(), "Alpha.ipa"), "com.test.alpha", "Alpha", "1.0")
-        MakeIpa(Path.Combine(DownloadFolder(), "Beta.ipa"), "com.test.beta", "Beta", "2.0")
-        Dim dir As String = MakeDevice("udid-5", "Phone Five")
-        ' Alpha 1.0 is on the device already.
-        ZipFile.ExtractToDirectory(Path.Combine(DownloadFolder(), "Alpha.ipa"), Path.Combine(dir, "tmp"))
-        Directory.CreateDirectory(Path.Combine(dir, "Applications"))
-        Directory.Move(Path.Combine(dir, "tmp", "Payload", "Alpha.app"), Path.Combine(dir, "Applications", "com.test.alpha"))
+        MakeIpa(Path.Combine(Staging(), "Alpha.ipa"), "com.test.alpha", "Alpha", "1.0")
+        MakeIpa(Path.Combine(Staging(), "Beta.ipa"), "com.test.beta", "Beta", "2.0")
         Dim frm = StartForm()
         Try
-            Assert.True(Ui.WaitUntil(Function() Names(Grid(frm)) = "Alpha,Beta" AndAlso frm._deviceManager.ConnectedDevices.Count = 1))
+            Arrive(frm)
+            Assert.True(Ui.WaitUntil(Function() Names(Grid(frm)) = "Alpha,Beta"), "packages listed")
+            Dim dir As String = MakeDevice("udid-5", "Phone Five")
+            ' Alpha 1.0 is on the device already.
+            ZipFile.ExtractToDirectory(Path.Combine(DownloadFolder(), "Alpha.ipa"), Path.Combine(dir, "tmp"))
+            Directory.CreateDirectory(Path.Combine(dir, "Applications"))
+            Directory.Move(Path.Combine(dir, "tmp", "Payload", "Alpha.app"), Path.Combine(dir, "Applications", "com.test.alpha"))
+            Assert.True(Ui.WaitUntil(Function() frm._deviceManager.ConnectedDevices.Count = 1), "device connected")
             Dim menu = CType(F(frm, "menuSyncToDevice"), ContextMenuStrip)
             Ui.Run(Sub() CallM(F(frm, "btnSelectDevice"), "OnClick", EventArgs.Empty))
             Ui.Run(Sub() menu.Items.Cast(Of ToolStripItem).First(Function(i) i.Text = "Phone Five").PerformClick())
             Dim pnl = CType(F(frm, "pnlSoft"), Control)
-            Assert.True(Ui.WaitUntil(Function() pnl.Controls.ContainsKey("udid-5") AndAlso pnl.Controls("udid-5").Visible AndAlso CType(pnl.Controls("udid-5"), DataGridView).Rows.Count = 2))
+            Assert.True(Ui.WaitUntil(Function() pnl.Controls.ContainsKey("udid-5") AndAlso pnl.Controls("udid-5").Visible AndAlso CType(pnl.Controls("udid-5"), DataGridView).Rows.Count = 2), "device list shown")
             Dim devGrid = CType(pnl.Controls("udid-5"), obroTor.tbDataGridViewEX)
             Assert.Equal(obroTor.ButtonState.InstallSucceed, ButtonOf(devGrid, "Alpha").tbButtonState)
             Assert.Equal(obroTor.ButtonState.Install, ButtonOf(devGrid, "Beta").tbButtonState)
@@ -282,7 +303,7 @@ Public Class SoftTests
             Ui.Run(Sub() menu.Items.Cast(Of ToolStripItem).First(Function(i) i.Text = "Phone Five").PerformClick())
             Assert.True(Ui.Run(Function() devGrid.Visible AndAlso Not Grid(frm).Visible))
             Directory.Delete(dir, True)
-            Assert.True(Ui.WaitUntil(Function() Not pnl.Controls.ContainsKey("udid-5") AndAlso Grid(frm).Visible))
+            Assert.True(Ui.WaitUntil(Function() Not pnl.Controls.ContainsKey("udid-5") AndAlso Grid(frm).Visible), "device list gone")
         Finally
             CloseForm(frm)
         End Try
@@ -291,10 +312,11 @@ Public Class SoftTests
     <Fact>
     Public Sub Job6_InstallPutsThePackageOnTheDeviceWithProgress()
         CleanFolders()
-        MakeIpa(Path.Combine(DownloadFolder(), "Alpha.ipa"), "com.test.alpha", "Alpha", "1.0")
+        MakeIpa(Path.Combine(Staging(), "Alpha.ipa"), "com.test.alpha", "Alpha", "1.0")
         Dim dir As String = MakeDevice("udid-6", "Phone Six")
         Dim frm = StartForm()
         Try
+            Arrive(frm)
             Assert.True(Ui.WaitUntil(Function() Names(Grid(frm)) = "Alpha" AndAlso frm._dicInstallHelper.Count = 1))
             Dim states As New List(Of Integer)
             AddHandler frm._dicInstallHelper("udid-6").InstallStateChanged, Sub(s, e)
