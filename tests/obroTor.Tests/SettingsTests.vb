@@ -38,9 +38,12 @@ Public Class SettingsTests
     ''' <summary>Runs a test on a started main window, then closes what is left open.</summary>
     Private Shared Sub WithMainForm(test As Action(Of MainForm))
         Dim main As MainForm = StartTests.StartMainForm()
+        Dim storedFolder As String = IniClass.GetIniSectionKey("Common", "DownloadFolder", Folder.ConfigIniFile)
         Try
             test(main)
         Finally
+            ' The other tests' download folder is left as it was.
+            IniSettingCommon.SetDownloadSoftFolder(storedFolder)
             Ui.Run(Sub()
                        For Each f As SetForm In Application.OpenForms.OfType(Of SetForm)().ToList()
                            f.Close()
@@ -171,10 +174,15 @@ Public Class SettingsTests
         WithMainForm(Sub(main)
                          Dim folderPath As String = IO.Path.Combine(Ui.Root, "newtasks-" & Guid.NewGuid().ToString("N"))
                          IO.Directory.CreateDirectory(folderPath)
-                         SoftTests.MakeIpa(IO.Path.Combine(folderPath, "Setting.ipa"), "com.test.settingfolder", "SettingFolder", "1.0")
+                         Dim ipa As String = IO.Path.Combine(Ui.Root, "setting-" & Guid.NewGuid().ToString("N") & ".ipa")
+                         SoftTests.MakeIpa(ipa, "com.test.settingfolder", "SettingFolder", "1.0")
+                         Assert.True(Ui.WaitUntil(Function() main._PackageReader IsNot Nothing AndAlso main._PackageReader.IsLoadCompleted))
                          Dim frm As SetForm = OpenBySettingsButton(main)
                          Ui.Run(Sub() frm.txtDownFolder.Text = folderPath)
                          CloseBy(frm.btnOK)
+                         ' A package arriving in the new folder, once the reader watches it, reaches the reader.
+                         Threading.Thread.Sleep(1500)
+                         IO.File.Move(ipa, IO.Path.Combine(folderPath, "Setting.ipa"))
 
                          Dim info As MultiThreadDownloadItemInfo = CheckDownloadClass.GetNewDownloadInfo("http://127.0.0.1:1/app.ipa", "", "", "", "", False)
                          Assert.Equal(folderPath, info.SavePath)
