@@ -66,6 +66,7 @@ Partial Public Class SetForm
     Friend WithEvents btnSelectDownFolder As Welmero.Components.tbButton
     Friend WithEvents txtTaskMum As Welmero.Components.tbTextBox
     Friend WithEvents lblTaskNum As System.Windows.Forms.Label
+
     Public Sub New()
         InitializeComponent()
         ' The designer lays the three tab panels side by side; they share the place of pnlBasic

@@ -15,8 +15,17 @@ Public Class SettingsTests
     End Sub
 
     ''' <summary>Starts an action of the main window that opens the modal dialog, without waiting for it, and returns the dialog once shown.</summary>
+    Private Shared _opened As Boolean
+
     Private Shared Function OpenSetForm(main As MainForm, open As Action) As SetForm
-        Ui.Run(Sub() main.BeginInvoke(open))
+        _opened = False
+        Ui.Run(Sub() main.BeginInvoke(Sub()
+                                          Try
+                                              open()
+                                          Finally
+                                              _opened = True
+                                          End Try
+                                      End Sub))
         Dim frm As SetForm = Nothing
         Assert.True(Ui.WaitUntil(Function()
                                      frm = Application.OpenForms.OfType(Of SetForm)().FirstOrDefault()
@@ -29,10 +38,10 @@ Public Class SettingsTests
         Return OpenSetForm(main, Sub() Click(main.btnSet))
     End Function
 
-    ''' <summary>Clicks a button of the dialog and waits until the dialog is gone.</summary>
+    ''' <summary>Clicks a button of the dialog and waits until the dialog is gone and the action that opened it has ended.</summary>
     Private Shared Sub CloseBy(button As Control)
         Ui.Run(Sub() Click(button))
-        Assert.True(Ui.WaitUntil(Function() Not Application.OpenForms.OfType(Of SetForm)().Any()), "SetForm did not close")
+        Assert.True(Ui.WaitUntil(Function() _opened AndAlso Not Application.OpenForms.OfType(Of SetForm)().Any()), "SetForm did not close")
     End Sub
 
     ''' <summary>Runs a test on a started main window, then closes what is left open.</summary>
