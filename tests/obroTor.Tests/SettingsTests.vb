@@ -200,6 +200,37 @@ Public Class SettingsTests
     End Sub
 
     <Fact>
+    Public Sub SelectFolderButtonPutsTheChosenFolderIntoTheBox()
+        WithMainForm(Sub(main)
+                         Dim chosen As String = IO.Path.Combine(Ui.Root, "pick-" & Guid.NewGuid().ToString("N"))
+                         IO.Directory.CreateDirectory(chosen)
+                         Dim frm As SetForm = OpenBySettingsButton(main)
+                         Ui.Run(Sub() frm.BeginInvoke(Sub() Click(frm.btnSelectDownFolder)))
+                         ' A folder is chosen in the folder dialog.
+                         Dim dlg As Form = Nothing
+                         Assert.True(Ui.WaitUntil(Function()
+                                                      dlg = Application.OpenForms.Cast(Of Form)().FirstOrDefault(Function(f) f.Controls.OfType(Of TreeView)().Any())
+                                                      Return dlg IsNot Nothing AndAlso dlg.Visible
+                                                  End Function), "the folder dialog did not open")
+                         Ui.Run(Sub()
+                                    Dim tree As TreeView = dlg.Controls.OfType(Of TreeView)().First()
+                                    ' Mono's tree keeps each folder's path in the node's Tag: walk from the file system root.
+                                    Dim computer As TreeNode = tree.Nodes(0).Nodes.Cast(Of TreeNode)().First(Function(n) n.Text = "My Computer")
+                                    computer.Expand()
+                                    Dim node As TreeNode = computer.Nodes.Cast(Of TreeNode)().First(Function(n) CStr(n.Tag) = "/")
+                                    While CStr(node.Tag).TrimEnd("/"c) <> chosen
+                                        node.Expand()
+                                        node = node.Nodes.Cast(Of TreeNode)().First(Function(n) chosen = CStr(n.Tag).TrimEnd("/"c) OrElse chosen.StartsWith(CStr(n.Tag).TrimEnd("/"c) & "/"))
+                                    End While
+                                    tree.SelectedNode = node
+                                    dlg.Controls.OfType(Of Button)().First(Function(b) b.Text = "OK").PerformClick()
+                                End Sub)
+                         Assert.True(Ui.WaitUntil(Function() frm.txtDownFolder.Text = chosen), "the chosen folder is not in the box")
+                         CloseBy(frm.btnCancle)
+                     End Sub)
+    End Sub
+
+    <Fact>
     Public Sub OpenFolderButtonCreatesAMissingDownloadFolder()
         WithMainForm(Sub(main)
                          Dim folderPath As String = IO.Path.Combine(Ui.Root, "open-" & Guid.NewGuid().ToString("N"))
