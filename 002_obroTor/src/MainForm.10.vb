@@ -20,13 +20,13 @@ Partial Public Class MainForm
 
     Dim tbDownloadOffline As tbDataGridView
 
-    Dim lstAutoStartDown As List(Of Long)
-    Dim PendingDownloadQueue As Queue(Of MultiThreadDownloadItem)
+    Dim lstAutoStartDown As New List(Of Long)
+    Dim PendingDownloadQueue As New Queue(Of MultiThreadDownloadItem)
 
     Dim blLockCallBack As Boolean
 #End Region
 
-    Private Sub btnClearSuccessDownloadOffline_MouseDownExecute(ByVal sender As Object, ByVal e As System.EventArgs)
+    Private Sub btnClearSuccessDownloadOffline_MouseDownExecute(ByVal sender As Object, ByVal e As System.EventArgs) Handles lblClearDownloaded.Click
 
         ' The confirmation appears only when the grid has rows. An empty grid clears with no
         ' prompt, and the loop below finds nothing.
@@ -280,7 +280,7 @@ Partial Public Class MainForm
     ''' <summary>
     ''' Only selected rows are handled, and only paused or failed ones are restarted.
     ''' </summary>
-    Private Sub ClearStoppedDownload(ByVal sender As Object, ByVal e As System.EventArgs)
+    Private Sub ClearStoppedDownload(ByVal sender As Object, ByVal e As System.EventArgs) Handles menuItemRedownload.Click
         '停止的也是等待下载
         For Each row As DataGridViewRow In tbDownloadOffline.SelectedRows
 
@@ -327,7 +327,7 @@ Partial Public Class MainForm
 
             Dim nextItem As MultiThreadDownloadItem = PendingDownloadQueue.Dequeue()
 
-            StartDownload(e)
+            DownloadCheckNetdisk(nextItem)
 
         Catch ex As Exception
 

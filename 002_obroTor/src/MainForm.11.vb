@@ -119,12 +119,11 @@ Partial Public Class MainForm
 		End If
 	End Sub
 	
-	Private Sub menuItemStart_Click(sender As Object, e As EventArgs)
+	Private Sub menuItemStart_Click(sender As Object, e As EventArgs) Handles menuItemStart.Click
 		For Each r As DataGridViewRow In dgvTransfer.SelectedRows
-			Dim img As tbDataGridViewImageCellEX = DirectCast(r.Cells("DownloadStatus"), tbDataGridViewImageCellEX)
-			' Only rows showing Download or DownloadWaiting are started; every other status is
-			' skipped.
-			If img.tbImageStyle <> Status.Download AndAlso Status.DownloadWaiting <> img.tbImageStyle Then
+			Dim img As tbDataGridViewImageCellEX = DirectCast(r.Cells("m_cImageStyle"), tbDataGridViewImageCellEX)
+			' Only rows showing Pause or Fail are started; every other status is skipped.
+			If img.tbImageStyle <> Status.Pause AndAlso Status.Fail <> img.tbImageStyle Then
 				Continue For
 			End If
 			Dim item As MultiThreadDownloadItem = DirectCast(r.Tag, MultiThreadDownloadItem)
@@ -132,11 +131,11 @@ Partial Public Class MainForm
 		Next
 	End Sub
 	
-	Private Sub menuItemStop_Click(sender As Object, e As EventArgs)
+	Private Sub menuItemStop_Click(sender As Object, e As EventArgs) Handles menuItemStop.Click
 		Dim b As Boolean = False
 		' b becomes True if any selected row is Complete.
 		For Each r As tbDataGridViewRow In dgvTransfer.SelectedRows
-			Dim img As tbDataGridViewImageCellEX = DirectCast(r.Cells("DownloadStatus"), tbDataGridViewImageCellEX)
+			Dim img As tbDataGridViewImageCellEX = DirectCast(r.Cells("m_cImageStyle"), tbDataGridViewImageCellEX)
 			If img.tbImageStyle = Status.Complete Then
 				b = True
 				Exit For
@@ -150,7 +149,7 @@ Partial Public Class MainForm
 	''' </summary>
 	''' <param name="sender"></param>
 	''' <param name="e"></param>
-	Private Sub menuItemOpen_Click(sender As Object, e As EventArgs)
+	Private Sub menuItemOpen_Click(sender As Object, e As EventArgs) Handles menuItemOpen.Click
 		Dim fullName As String = String.Empty
 		Dim item As MultiThreadDownloadItem
 		Dim img As tbDataGridViewImageCellEX
@@ -165,7 +164,7 @@ Partial Public Class MainForm
 		
 		item = DirectCast(dgvTransfer.SelectedRows(0).Tag, MultiThreadDownloadItem)
 		
-		img = DirectCast(dgvTransfer.SelectedRows(0).Cells("DownloadStatus"), tbDataGridViewImageCellEX)
+		img = DirectCast(dgvTransfer.SelectedRows(0).Cells("m_cImageStyle"), tbDataGridViewImageCellEX)
 		fullName = ""
 		' An unfinished download exists only at its temp path.
 		If img.tbImageStyle <> Status.Complete Then
@@ -188,7 +187,7 @@ Partial Public Class MainForm
 	''' </summary>
 	''' <param name="sender"></param>
 	''' <param name="e"></param>
-	Private Sub cmsTransfer_Opening(sender As Object, e As CancelEventArgs)
+	Private Sub cmsTransfer_Opening(sender As Object, e As CancelEventArgs) Handles menuDownload.Opening
 		If dgvTransfer.Rows.Count > 0 Then
 			SetMenuItemState()
 		Else
@@ -248,7 +247,7 @@ Partial Public Class MainForm
 		Else
 			menuItemOpen.Enabled = True
 			menuItemCopyAddress.Enabled = True
-			Dim img As tbDataGridViewImageCellEX = DirectCast(dgvTransfer.SelectedRows(0).Cells("DownloadStatus"), tbDataGridViewImageCellEX)
+			Dim img As tbDataGridViewImageCellEX = DirectCast(dgvTransfer.SelectedRows(0).Cells("m_cImageStyle"), tbDataGridViewImageCellEX)
 			' A status not listed here leaves both items as they were on the last opening.
 			Select Case img.tbImageStyle
 				Case Status.Fail

@@ -173,7 +173,7 @@ Partial Public Class MainForm
                     Dim statusCell As Welmero.Components.tbDataGridViewStatusCell = CType(row.Cells("m_cStatus"), Welmero.Components.tbDataGridViewStatusCell)
                     statusCell.tbText = message
                     statusCell.tbStatus = Status.InstallNormal
-                    row.Cells("m_cAction").Tag = Nothing
+                    row.Cells("m_cButton").Tag = Nothing
                 End If
 
             Case InstallState.UnZipping

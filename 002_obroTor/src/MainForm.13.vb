@@ -30,8 +30,8 @@ Partial Public Class MainForm
 
         Select Case ee
             Case InstallState.Waiting
-                pDevice = dataRow.Cells.Item("install_Device").Value
-                btn = dataRow.Cells.Item("DataGridViewButtonCellInstall_task")
+                pDevice = dataRow.Cells.Item("m_cDevice").Value
+                btn = dataRow.Cells.Item("m_cButton")
                 btn.Enabled = False
 
                 If Me._dicInstallHelper.ContainsKey(pDevice.Identifier) Then
@@ -41,8 +41,8 @@ Partial Public Class MainForm
                 End If
 
             Case InstallState.Transfering
-                pDevice = dataRow.Cells.Item("install_Device").Value
-                btn = dataRow.Cells.Item("DataGridViewButtonCellInstall_task")
+                pDevice = dataRow.Cells.Item("m_cDevice").Value
+                btn = dataRow.Cells.Item("m_cButton")
                 btn.Enabled = False
 
                 If Me._dicInstallHelper.ContainsKey(pDevice.Identifier) Then
@@ -67,7 +67,7 @@ Partial Public Class MainForm
                         If filePath.ToLower().EndsWith("") OrElse filePath.ToLower().EndsWith("") Then
                             app = Welmero.Device.PackageInfoReader.GetPackageInfo(downNotice.ItemInfo.FilePath, False, True)
                             installApps.Add(app)
-                            dataRow.Cells.Item("install_Device").Value = Me._uploadingDevice
+                            dataRow.Cells.Item("m_cDevice").Value = Me._uploadingDevice
                             pHelper.RemoveAbandonApp(app)
                         Else
                             Dim newtaskdialog2 As MessageForm = New MessageForm(Me.Language, MessageInfoType.OK, "", False)
@@ -91,7 +91,7 @@ Partial Public Class MainForm
     Private Sub UpdateTaskStatus()
         Dim UnSuccedCell As tbDataGridViewStatusCell
         For Each dt As DataGridViewRow In Me.dataGridView1.Rows
-            UnSuccedCell = dt.Cells("install_Status")
+            UnSuccedCell = dt.Cells("m_cStatus")
             If UnSuccedCell.DispalyStatus = Status.InstallSucceed OrElse UnSuccedCell.DispalyStatus = Status.InstallFailed Then
                 SetDownloadRowStatus(dt, Status.Complete, -1, "", "", "")
             End If
@@ -112,7 +112,7 @@ Partial Public Class MainForm
         End If
 
         '判断是当前任务是安装任务 如果不是则退出
-        If row.Cells.Item("DataGridViewButtonCellInstall_task").Tag Is Nothing Then
+        If row.Cells.Item("m_cButton").Tag Is Nothing Then
             Exit Sub
         End If
 
@@ -120,7 +120,7 @@ Partial Public Class MainForm
             Exit Sub
         End If
 
-        SetInstallState(InstallState.UnSucceed, row.Cells("DataGridViewButtonCellInstall_task"), row, "")
+        SetInstallState(InstallState.UnSucceed, row.Cells("m_cButton"), row, "")
     End Sub
 
     Private Sub onProgressChanged(ByVal filepath As String, ByVal p As InstallState, ByVal leftTime As String, ByVal state As String)
@@ -136,10 +136,10 @@ Partial Public Class MainForm
             If row Is Nothing Then
                 Exit Sub
             End If
-            If row.Cells("install_Device").Value Is Nothing Then
+            If row.Cells("m_cDevice").Value Is Nothing Then
                 Exit Sub
             End If
-            SetInstallState(p, row.Cells("DataGridViewButtonCellInstall_task"), row, leftTime)
+            SetInstallState(p, row.Cells("m_cButton"), row, leftTime)
         End If
     End Sub
 

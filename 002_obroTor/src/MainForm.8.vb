@@ -102,7 +102,7 @@ Partial Public Class MainForm
             End If
 
             btnCell = CType(downRow.Cells(tbDataGridView.columnKey_Button), tbDataGridViewButtonCellEX)
-            If Not btnCell.Enabled OrElse btnCell.ButtonState <> ButtonState.Install Then
+            If Not btnCell.Enabled OrElse btnCell.tbButtonState <> ButtonState.Install Then
                 Continue For
             End If
 

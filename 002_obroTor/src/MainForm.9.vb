@@ -326,7 +326,7 @@ Partial Public Class MainForm
 
     End Sub
 
-    Private Sub NewTask_Click(ByVal sender As Object, ByVal e As System.EventArgs)
+    Private Sub NewTask_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles btnNewTask.Click, btnNewTaskCenter.Click
         Dim frm As New NewTaskForm(Language, _DownManage, True, False, True, "", "", "")
         frm.ShowDialog()
     End Sub
@@ -346,7 +346,7 @@ Partial Public Class MainForm
         lblClearDownloaded.Font = font
     End Sub
 
-    Private Sub lblClearDownloaded_MouseLeave(ByVal sender As Object, ByVal e As System.EventArgs)
+    Private Sub lblClearDownloaded_MouseLeave(ByVal sender As Object, ByVal e As System.EventArgs) Handles lblClearDownloaded.MouseLeave
         Dim font As Font = New Font(lblClearDownloaded.Font.FontFamily, lblClearDownloaded.Font.Size, FontStyle.Regular)
         lblClearDownloaded.Font = font
     End Sub

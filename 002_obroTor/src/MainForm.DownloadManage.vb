@@ -22,6 +22,7 @@ Partial Public Class MainForm
         Me.UpdateDGDownloadState(list, False)
         list = _DownManage.GetItems(ResourceClass.XAP, ResourceType.Any, TaskState.Completed, TaskSource.Search)
         Me.UpdateDGDownloadState(list, False)
+        firstLoadForm = True
 
     End Sub
 
@@ -283,9 +284,9 @@ Partial Public Class MainForm
         m_msgForm.TopMost = True
         m_msgForm.ShowDialog()
 
-        If m_msgForm.messageResult = MessageInfoResult.Yes Then
+        If m_msgForm.MessageInfoResult = MessageInfoResult.Yes Then
             re_download = True
-        ElseIf m_msgForm.messageResult = MessageInfoResult.No Then
+        ElseIf m_msgForm.MessageInfoResult = MessageInfoResult.No Then
             _DownManage.Remove(item)
         End If
     End Sub

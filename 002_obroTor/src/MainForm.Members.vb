@@ -5,26 +5,13 @@ Imports Welmero.Device
 Partial Public Class MainForm
     Inherits Welmero.Components.tbBaseGuiForm
 
-    Friend WithEvents txtOutNum As System.Windows.Forms.TextBox
+    Friend WithEvents txtOutNum As New System.Windows.Forms.TextBox
     Friend WithEvents contextMenuStripSearchType As System.Windows.Forms.ContextMenuStrip
     Friend WithEvents txtStatus As System.Windows.Forms.TextBox
     Private [Error] As String
     Private SysLanguageSectinKey As String
     Private SysLanguageKey As String
-    Private Function GetUIDataGridStatus(cell As tbDataGridViewStatusCell) As Status
-        Return Nothing
-    End Function
-
-    Private Sub MenuStateChange(rows As DataGridViewSelectedRowCollection, b As Boolean)
-    End Sub
-
     Private Sub Bangding()
-    End Sub
-
-    Private Sub DownloadAddOneItem(item As MultiThreadDownloadItem, index As Integer)
-    End Sub
-
-    Private Sub AddDownTask(url As String, a1 As String)
     End Sub
 
     Private Sub ExtLang()
@@ -32,10 +19,6 @@ Partial Public Class MainForm
 
     Private Sub FileDownWithNetDisk(netdisk As NetDiskSource, url As String, a2 As String)
     End Sub
-
-    Private Function CheckFileName(fileName As String) As String
-        Return Nothing
-    End Function
 
     Private Sub OpenWebUrl(url As String, isFormAtStartup As Boolean)
     End Sub
@@ -55,34 +38,10 @@ Partial Public Class MainForm
         Return Nothing
     End Function
 
-    Private Sub lstDownloaded_CellDoubleClick(sender As Object, e As DataGridViewCellEventArgs)
-    End Sub
-
-    Private Sub lstDownloaded_CellContentClick(sender As Object, e As DataGridViewCellEventArgs)
-    End Sub
-
-    Private Sub lstDownloaded_MouseMove(sender As Object, e As MouseEventArgs)
-    End Sub
-
     Private Sub _PackageReader_PackageReload(package As FileSharingPackageInfo, index As Integer, PackagesCount As Integer)
     End Sub
 
     Private Sub _PackageReader_PackageReloadCompleted()
-    End Sub
-
-    Private Sub OnTaskAdd(sender As Object, e As EventArgs)
-    End Sub
-
-    Private Sub OnTaskUpdate(sender As Object, e As EventArgs)
-    End Sub
-
-    Private Sub OnTaskDelete(sender As Object, e As EventArgs)
-    End Sub
-
-    Private Sub OnDownloadItemCallBack(sender As Object, e As EventArgs)
-    End Sub
-
-    Private Sub OnDownloadItemCompleted(sender As Object, e As EventArgs)
     End Sub
 
     Private Sub OnDeleteItemCompleted(sender As Object, e As EventArgs)
@@ -108,10 +67,6 @@ Partial Public Class MainForm
 
     Private Sub ToggleMainPanel(type As MainPanelType)
     End Sub
-
-    Private Function GetMaxDownloadCount() As Integer
-        Return Nothing
-    End Function
 
     Private Sub ResetDeviceStatus()
     End Sub
@@ -172,13 +127,6 @@ Partial Public Class MainForm
 
     Private Sub LoadDeviceSoftware(identifier As String)
     End Sub
-
-    Private Sub UpdateDownloadEmptyTip()
-    End Sub
-
-    Private Function SecondToTime(seconds As Integer) As String
-        Return Nothing
-    End Function
 
     Private Sub UpdateStateChanged(state As InstallState, e As Object, item As Object)
     End Sub

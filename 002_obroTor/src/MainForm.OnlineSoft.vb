@@ -8,7 +8,7 @@ Imports Welmero.Device
 Partial Public Class MainForm
     Inherits tbBaseGuiForm
     Private _SoftManager As tbDataGridViewEX
-    Private _dicPackage As Dictionary(Of String, FileSharingPackageInfo)
+    Private _dicPackage As New Dictionary(Of String, FileSharingPackageInfo)
     Private _DownloadCompleteSoundThread As Thread
     Private _DownloadNotifyForm As DownloadNotifyForm
     Private _SoftDataGridView As tbDataGridView
@@ -16,7 +16,7 @@ Partial Public Class MainForm
     ''' <summary>
     ''' Filled on the UI thread by the completion handler and emptied by the install queue thread.
     ''' </summary>
-    Private _CanInstallQueue As Queue(Of KeyValuePair(Of MultiThreadDownloadItem, FileSharingPackageInfo))
+    Private _CanInstallQueue As New Queue(Of KeyValuePair(Of MultiThreadDownloadItem, FileSharingPackageInfo))
 
     Private Sub _DownManage_BeginDownload(ByVal e As Object, ByVal g As CoreFoundation.MultiThreadDownloadEventArgs)
         If Me.InvokeRequired Then
@@ -38,7 +38,7 @@ Partial Public Class MainForm
                     Dim rowItem As MultiThreadDownloadItem = row.Tag
                     If rowItem.ItemInfo.TaskID = item.ItemInfo.TaskID Then
                         Me._SoftDataGridView.SuspendLayout()
-                        row.Cells("colstatus").Value = rowItem.ItemInfo.Name & "[" & Utility.FormatFileSize(g.CurPosition) & "/" _
+                        row.Cells("m_cImageStyle").Value = rowItem.ItemInfo.Name & "[" & Utility.FormatFileSize(g.CurPosition) & "/" _
                             & IIf(g.CurrentLength <= 0, "", Utility.FormatFileSize(g.ResourceSize))
 
                         ' A negative time left shows as an empty cell instead of a time.
@@ -124,7 +124,7 @@ Partial Public Class MainForm
                                 End If
                                 Me._SoftDataGridView.SuspendLayout()
                                 Dim rrow As DataGridViewRow = row
-                                rrow.Cells("colstatus").Value = rowItem.ItemInfo.Name & "[" & IIf(g.CurrentLength <= 0, "", Utility.FormatFileSize(g.ResourceSize))
+                                rrow.Cells("m_cImageStyle").Value = rowItem.ItemInfo.Name & "[" & IIf(g.CurrentLength <= 0, "", Utility.FormatFileSize(g.ResourceSize))
                                 SetDownloadRowStatus(rrow, Status.Complete, -1, "", "", strErr)
                                 rrow = Nothing
                                 Me._SoftDataGridView.ResumeLayout()
@@ -184,7 +184,7 @@ Partial Public Class MainForm
                                             Dim iih As iPhoneInstallHelper = _dicInstallHelper(Me._Device.DeviceIdentifier)
                                             Dim al As New List(Of FileSharingPackageInfo)
                                             al.Add(pkg)
-                                            row.Cells("colinstall").Tag = Me._Device
+                                            row.Cells("m_cDevice").Tag = Me._Device
                                             iih.StartToInstallApp(al)
                                         End If
 

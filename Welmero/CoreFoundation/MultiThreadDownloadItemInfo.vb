@@ -1,4 +1,7 @@
 Namespace Welmero.CoreFoundation
+    ''' <summary>
+    ''' What the manager keeps of a task: where it comes from, where it goes and how far it is.
+    ''' </summary>
     Partial Public Class MultiThreadDownloadItemInfo
         Public Property ListUrl As List(Of KeyValuePair(Of String, String))
         Public Property Identifier As String
@@ -13,7 +16,21 @@ Namespace Welmero.CoreFoundation
         Public Property [Class] As ResourceClass
         Public Property Category As String
         Public Property Source As TaskSource
+        Private _url As String
+
+        ''' <summary>
+        ''' The address being downloaded; until one is set, the first address of ListUrl.
+        ''' </summary>
         Public Property Url As String
+            Get
+                If String.IsNullOrEmpty(_url) AndAlso ListUrl IsNot Nothing AndAlso ListUrl.Count > 0 Then Return ListUrl(0).Key
+                Return _url
+            End Get
+            Set(value As String)
+                _url = value
+            End Set
+        End Property
+
         Public Property Name As String
         Public Property ResourceSize As Long
         Public Property Progress As Integer
