@@ -19,6 +19,7 @@ Partial Public Class MainForm
     Private Sub InitDownloadManager()
         _DownManage = New MultiThreadDownload()
         _DownManage.MaxDownloadCount = GetMaxDownloadCount()
+        PointDownloadGrid(lstDownloaded)
 
         ' VB's AddHandler does not check for an existing subscription, so each handler is removed
         ' first. Calling this method again then leaves exactly one subscription instead of raising

@@ -15,6 +15,13 @@ Partial Public Class MainForm
     Private Sub PointDownloadGrid(grid As tbDataGridView)
         dgDownload = grid : dgvTransfer = grid : _SoftDataGridView = grid : tbDownloadOffline = grid
         dgvDownload = grid : dataGridView1 = grid : _dgvDownload = grid
+        ' Its columns under the names and with the cells the download code reads.
+        grid.Columns(1).Name = "m_cImageStyle" : grid.Columns(1).CellTemplate = New tbDataGridViewImageCellEX()
+        grid.Columns(2).Name = "m_cStatus" : grid.Columns(2).CellTemplate = New tbDataGridViewStatusCell()
+        grid.Columns(3).Name = "m_cButton"
+        grid.Columns(4).Name = "dgdnlcol_action"
+        grid.Columns(5).Name = "m_cDevice"
+        UpdateDownloadEmptyTip()
     End Sub
 
 #Region "Manager events"
@@ -66,9 +73,9 @@ Partial Public Class MainForm
     ''' <summary>The empty list shows the big "new task" panel; a list with rows hides it.</summary>
     Private Sub UpdateDownloadEmptyTip()
         Dim empty As Boolean = dgDownload Is Nothing OrElse dgDownload.Rows.Count = 0
-        lblTiltle.Visible = empty
-        lblSubhead.Visible = empty
-        btnNewTaskCenter.Visible = empty
+        For Each c As Control In New Control() {lblTiltle, lblSubhead, btnNewTaskCenter, txtSearchOut, btnSearchOut}
+            c.Visible = empty
+        Next
         dgDownload.Visible = Not empty
         If Not empty Then dgDownload.BringToFront()
     End Sub

@@ -6,7 +6,7 @@ Namespace Welmero.CoreFoundation
         ''' </summary>
         Public Shared Function GetMaxDownloadCount() As Integer
             Dim count As Integer
-            If Integer.TryParse(IniClass.GetIniSectionKey("Setting", "DownloadTaskCount", Folder.ConfigIniFile), count) AndAlso count > 0 Then Return count
+            If Integer.TryParse(IniClass.GetIniSectionKey(Section, "DownloadTaskCount", Folder.ConfigIniFile), count) AndAlso count > 0 Then Return count
             Return 3
         End Function
     End Class
