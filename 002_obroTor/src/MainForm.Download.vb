@@ -15,7 +15,8 @@ Partial Public Class MainForm
     Private Sub PointDownloadGrid(grid As tbDataGridView)
         dgDownload = grid : dgvTransfer = grid : _SoftDataGridView = grid : tbDownloadOffline = grid
         dgvDownload = grid : dataGridView1 = grid : _dgvDownload = grid
-        ' Its columns under the names and with the cells the download code reads.
+        ' Its rows, and its columns under the names and with the cells, that the download code reads.
+        grid.RowTemplate = New tbDataGridViewRow() With {.Height = grid.RowTemplate.Height}
         grid.Columns(1).Name = "m_cImageStyle" : grid.Columns(1).CellTemplate = New tbDataGridViewImageCellEX()
         grid.Columns(2).Name = "m_cStatus" : grid.Columns(2).CellTemplate = New tbDataGridViewStatusCell()
         grid.Columns(3).Name = "m_cButton"

@@ -92,11 +92,11 @@ Partial Public Class MainForm
                                     ' error text.
                                     If (i = ".ipa" OrElse i = ".solf") Then
                                         pkg = PackageInfoReader.GetPackageInfo(item.ItemInfo.FilePath)
-                                        ' Only items with a Source are queued for link reporting.
+                                        ' Only items with a source address are queued for link reporting.
                                         ' The cracked status is resolved first because
                                         ' DoInstallQueue reports only packages whose CrackedInfo
                                         ' is None.
-                                        If Len(item.ItemInfo.Source) > 0 Then
+                                        If Len(item.ItemInfo.SourceUrl) > 0 Then
                                             If pkg.CrackedInfo = CrakedInfo.Unknown Then
                                                 pkg.CrackedInfo = pkg.GetCrakedStatus(False)
                                             End If
@@ -241,7 +241,7 @@ Partial Public Class MainForm
                 Dim i As KeyValuePair(Of MultiThreadDownloadItem, FileSharingPackageInfo) = _CanInstallQueue.Dequeue
                 Dim item As MultiThreadDownloadItem = i.Key
                 Dim url As String = item.ItemInfo.Url
-                Dim realurl As String = item.ItemInfo.Source
+                Dim realurl As String = item.ItemInfo.SourceUrl
                 ' The source address replaces the download address only when it is recognised as a
                 ' net disk source.
                 If realurl.Length > 0 Then

@@ -22,9 +22,6 @@ Namespace Welmero.CoreFoundation
         End Function
         Public Shared Sub tbCallEvent(asm As System.Reflection.Assembly, className As String, eventName As String, dllObject As Object, target As Object, method As String)
         End Sub
-        Public Shared Function GetParamValueFromQuery(key As String, query As String, charset As Object, Optional a3 As Object = Nothing) As String
-            Return Nothing
-        End Function
         Public Shared Function GetThumbnail(img As System.Drawing.Image, size As System.Drawing.Size, a2 As Boolean, Optional a3 As Boolean = False) As System.Drawing.Image
             Return Nothing
         End Function
