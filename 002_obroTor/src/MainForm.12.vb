@@ -221,6 +221,7 @@ Partial Public Class MainForm
                 imageCell.tbImageStyle = Status.Download
                 btnCell.tbButtonState = ButtonState.Pause
                 btnCell.Value = Language.DownloadStartStatus
+                statusCell.tbText = ""
                 statusCell.tbProgressValue = progress
                 statusCell.tbSpeed = speed
                 statusCell.tbLeftTime = leftTime
@@ -229,6 +230,7 @@ Partial Public Class MainForm
                 imageCell.tbImageStyle = Status.Pause
                 btnCell.tbButtonState = ButtonState.Start
                 btnCell.Value = Language.RestoredDownloadStatusValue
+                statusCell.tbText = ""
                 statusCell.tbProgressValue = progress
                 statusCell.tbSpeed = speed
                 statusCell.tbLeftTime = leftTime

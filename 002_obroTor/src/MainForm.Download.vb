@@ -33,6 +33,7 @@ Partial Public Class MainForm
 
     Private Sub OnTaskUpdate(item As MultiThreadDownloadItem)
         OnTaskSchedule(item)
+        RepaintDownloadGrid()
     End Sub
 
     Private Sub OnTaskDelete(item As MultiThreadDownloadItem)
@@ -41,10 +42,17 @@ Partial Public Class MainForm
 
     Private Sub OnDownloadItemCallBack(sender As Object, e As MultiThreadDownloadEventArgs)
         _DownManage_BeginDownload(sender, e)
+        RepaintDownloadGrid()
     End Sub
 
     Private Sub OnDownloadItemCompleted(sender As Object, e As MultiThreadDownloadCompletedEventArgs)
         _DownManage_CompletedDownload(sender, e)
+        RepaintDownloadGrid()
+    End Sub
+
+    ''' <summary>The status cells change without their values, so the grid is drawn again.</summary>
+    Private Sub RepaintDownloadGrid()
+        If dgDownload IsNot Nothing AndAlso dgDownload.IsHandleCreated Then dgDownload.BeginInvoke(New MethodInvoker(AddressOf dgDownload.Invalidate))
     End Sub
 
 #End Region
