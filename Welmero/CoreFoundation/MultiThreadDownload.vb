@@ -224,9 +224,18 @@ Namespace Welmero.CoreFoundation
             WaitFor(item)
         End Sub
 
+        ''' <summary>
+        ''' Waits for the task's worker to end. On the window's thread the messages go on being
+        ''' handled meanwhile, since the worker's last events are sent to the window.
+        ''' </summary>
         Private Sub WaitFor(item As MultiThreadDownloadItem)
             Dim t As Thread = item.Worker
-            If t IsNot Nothing AndAlso t IsNot Thread.CurrentThread Then t.Join(10000)
+            If t Is Nothing OrElse t Is Thread.CurrentThread Then Return
+            Dim watch As Stopwatch = Stopwatch.StartNew()
+            Do While t.IsAlive AndAlso watch.ElapsedMilliseconds < 10000
+                If System.Windows.Forms.Application.MessageLoop Then System.Windows.Forms.Application.DoEvents()
+                t.Join(20)
+            Loop
         End Sub
 
         ''' <summary>Moves waiting tasks into free download places, first queued first.</summary>
@@ -293,8 +302,8 @@ Namespace Welmero.CoreFoundation
                 If _items.Contains(item) Then Save()
             End SyncLock
             RaiseEvent TaskUpdate(item)
-            RaiseEvent DownloadItemCompleted(item, CompletedArgs(item, cancel))
             StartNext()
+            RaiseEvent DownloadItemCompleted(item, CompletedArgs(item, cancel))
         End Sub
 
         ''' <summary>

@@ -135,8 +135,12 @@ Public Class DownloadJobTests
         Menu(Sub() frm.menuItemStop.PerformClick())
         Assert.True(WaitState(url, Status.Pause))
         Menu(Sub() Assert.True(frm.menuItemStart.Enabled))
-        srv.Delay = 0
         Menu(Sub() frm.menuItemStart.PerformClick())
+        Assert.True(WaitState(url, Status.Download))
+        Menu(Sub() frm.menuItemStop.PerformClick())
+        Assert.True(WaitState(url, Status.Pause))
+        srv.Delay = 0
+        Menu(Sub() frm.menuItemRedownload.PerformClick())
         Assert.True(WaitState(url, Status.Complete))
 
         Menu(Sub() frm.menuItemCopyAddress.PerformClick())
@@ -216,16 +220,15 @@ Public Class DownloadJobTests
         Dim dlg = ClickTo(Of NewTaskForm)(Sub() ClickOn(frm.btnNewTask))
         Ui.Run(Sub() dlg.txtUrl.Text = url)
         Dim ask = ClickTo(Of MessageForm)(Sub() dlg.btnOK.PerformClick())
-        ' A finished task offers no redownload; a stopped one does.
+        ' A finished task offers no redownload.
         Assert.False(Ui.Run(Function() ask.btnYes.Enabled))
         Ui.Run(Sub() ask.btnCancel.PerformClick())
         Assert.Equal(1, Ui.Run(Function() grid.Rows.Cast(Of DataGridViewRow)().Count(Function(r) CType(r.Tag, MultiThreadDownloadItem).ItemInfo.Url = url)))
 
+        ' A running one is stopped and fetched again from the start.
         srv.Delay = 40
         Dim slow = AddByDialog(srv.Add("twice-slow.bin", 800000))
-        Select1(slow)
-        Menu(Sub() frm.menuItemStop.PerformClick())
-        Assert.True(WaitState(slow, Status.Pause))
+        Assert.True(WaitState(slow, Status.Download))
         srv.Delay = 0
         dlg = ClickTo(Of NewTaskForm)(Sub() ClickOn(frm.btnNewTask))
         Ui.Run(Sub() dlg.txtUrl.Text = slow)
