@@ -439,6 +439,8 @@ Namespace Welmero.CoreFoundation
             req.ReadWriteTimeout = 30000
             req.AllowAutoRedirect = True
             req.Proxy = Nothing
+            ' Ranges of the same server are fetched side by side, more than the default two at once.
+            req.ServicePoint.ConnectionLimit = Math.Max(req.ServicePoint.ConnectionLimit, ThreadCount * 8)
             If info.Cookies IsNot Nothing AndAlso info.Cookies.Count > 0 Then
                 Dim parts As New List(Of String)
                 For Each kv As KeyValuePair(Of String, String) In info.Cookies
