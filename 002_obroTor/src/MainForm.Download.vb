@@ -17,7 +17,9 @@ Partial Public Class MainForm
         dgvDownload = grid : dataGridView1 = grid : _dgvDownload = grid
         ' Its rows, and its columns under the names and with the cells, that the download code reads.
         grid.RowTemplate = New tbDataGridViewRow() With {.Height = grid.RowTemplate.Height}
-        grid.Columns(1).Name = "m_cImageStyle" : grid.Columns(1).CellTemplate = New tbDataGridViewImageCellEX()
+        Dim nameColumn As DataGridViewColumn = grid.Columns(1)
+        grid.Columns.Insert(1, New DataGridViewColumn(New tbDataGridViewImageCellEX()) With {.Name = "m_cImageStyle", .Width = nameColumn.Width, .DefaultCellStyle = nameColumn.DefaultCellStyle, .SortMode = nameColumn.SortMode, .ReadOnly = True})
+        grid.Columns.Remove(nameColumn)
         grid.Columns(2).Name = "m_cStatus" : grid.Columns(2).CellTemplate = New tbDataGridViewStatusCell()
         grid.Columns(3).Name = "m_cButton"
         grid.Columns(4).Name = "dgdnlcol_action"
@@ -79,14 +81,13 @@ Partial Public Class MainForm
         Return fileName
     End Function
 
-    ''' <summary>The empty list shows the big "new task" panel; a list with rows hides it.</summary>
+    ''' <summary>The empty list shows the big "new task" panel over it; a list with rows hides that panel.</summary>
     Private Sub UpdateDownloadEmptyTip()
         Dim empty As Boolean = dgDownload Is Nothing OrElse dgDownload.Rows.Count = 0
         For Each c As Control In New Control() {lblTiltle, lblSubhead, btnNewTaskCenter, txtSearchOut, btnSearchOut}
             c.Visible = empty
+            If empty Then c.BringToFront()
         Next
-        dgDownload.Visible = Not empty
-        If Not empty Then dgDownload.BringToFront()
     End Sub
 
     ''' <summary>Seconds as h:mm:ss, or m:ss below an hour.</summary>

@@ -78,7 +78,8 @@ Namespace Welmero.CoreFoundation
                 info.TaskID = _lastTaskID
                 info.FilePath = GetFreeFilePath(info.SavePath, info.Name)
                 info.Name = Path.GetFileName(info.FilePath)
-                info.TempPath = info.FilePath & ".tmp"
+                ' The unfinished file stays out of the download folder, where finished packages are read.
+                info.TempPath = Path.Combine(Folder.TempFolder, "Download", info.TaskID & "_" & info.Name & ".tmp")
                 info.Status = TaskState.Waiting
                 _items.Insert(0, item)
                 Save()
@@ -253,7 +254,7 @@ Namespace Welmero.CoreFoundation
                 Loop
             End SyncLock
             For Each item As MultiThreadDownloadItem In started
-                RaiseEvent TaskUpdate(item)
+                Notify(Sub() RaiseEvent TaskUpdate(item))
                 item.Worker.Start(item)
             Next
         End Sub
@@ -301,9 +302,9 @@ Namespace Welmero.CoreFoundation
                 item.Cancel = False
                 If _items.Contains(item) Then Save()
             End SyncLock
-            RaiseEvent TaskUpdate(item)
+            Notify(Sub() RaiseEvent TaskUpdate(item))
             StartNext()
-            RaiseEvent DownloadItemCompleted(item, CompletedArgs(item, cancel))
+            Notify(Sub() RaiseEvent DownloadItemCompleted(item, CompletedArgs(item, cancel)))
         End Sub
 
         ''' <summary>
@@ -313,6 +314,7 @@ Namespace Welmero.CoreFoundation
         Private Function DownloadFrom(item As MultiThreadDownloadItem, url As String) As Boolean
             Dim info As MultiThreadDownloadItemInfo = item.ItemInfo
             Directory.CreateDirectory(Path.GetDirectoryName(info.FilePath))
+            Directory.CreateDirectory(Path.GetDirectoryName(info.TempPath))
 
             Dim segments As List(Of MultiThreadDownloadItem.Segment)
             SyncLock item.Segments
@@ -344,7 +346,7 @@ Namespace Welmero.CoreFoundation
                     segments.Add(s)
                 Next
                 info.ResourceSize = Math.Max(size, 0)
-                Using fs As New FileStream(info.TempPath, FileMode.Create, FileAccess.Write, FileShare.ReadWrite)
+                Using fs As FileStream = OpenTemp(info.TempPath, FileMode.Create)
                     If ranges Then fs.SetLength(size)
                 End Using
                 SyncLock item.Segments
@@ -414,7 +416,7 @@ Namespace Welmero.CoreFoundation
                     from = 0
                 End If
                 Using input As Stream = resp.GetResponseStream(),
-                      output As New FileStream(info.TempPath, FileMode.OpenOrCreate, FileAccess.Write, FileShare.ReadWrite)
+                      output As FileStream = OpenTemp(info.TempPath, FileMode.OpenOrCreate)
                     output.Position = from
                     If from = 0 AndAlso seg.End < 0 Then output.SetLength(0)
                     Dim buffer(16383) As Byte
@@ -432,6 +434,30 @@ Namespace Welmero.CoreFoundation
                 End Using
             End Using
         End Sub
+
+        ''' <summary>Raises an event from a worker: a handler's failure is logged and the download goes on.</summary>
+        Private Shared Sub Notify(raise As Action)
+            Try
+                raise()
+            Catch ex As Exception
+                Common.LogException(ex.ToString())
+            End Try
+        End Sub
+
+        ''' <summary>
+        ''' Opens the unfinished file for writing. Another program reading it just then (a folder
+        ''' watcher, a virus scanner) holds it a moment, so the opening is tried again for a while.
+        ''' </summary>
+        Private Shared Function OpenTemp(path As String, mode As FileMode) As FileStream
+            For attempt As Integer = 1 To 50
+                Try
+                    Return New FileStream(path, mode, FileAccess.Write, FileShare.ReadWrite)
+                Catch ex As IOException When attempt < 50 AndAlso File.Exists(path)
+                    Thread.Sleep(100)
+                End Try
+            Next
+            Return Nothing
+        End Function
 
         Private Shared Function CreateRequest(info As MultiThreadDownloadItemInfo, url As String) As HttpWebRequest
             Dim req As HttpWebRequest = WebRequest.Create(url)
@@ -463,7 +489,7 @@ Namespace Welmero.CoreFoundation
             e.Progress = info.Progress
             e.Speed = speed
             e.LeftTime = If(speed > 0 AndAlso info.ResourceSize > 0, (info.ResourceSize - received) \ speed, -1)
-            RaiseEvent DownloadItemCallBack(item, e)
+            Notify(Sub() RaiseEvent DownloadItemCallBack(item, e))
         End Sub
 
         Private Shared Function CompletedArgs(item As MultiThreadDownloadItem, cancel As Boolean) As MultiThreadDownloadCompletedEventArgs
@@ -495,7 +521,7 @@ Namespace Welmero.CoreFoundation
             Dim ext As String = Path.GetExtension(name)
             Dim candidate As String = Path.Combine(folderPath, name)
             Dim n As Integer = 2
-            Do While File.Exists(candidate) OrElse File.Exists(candidate & ".tmp") OrElse
+            Do While File.Exists(candidate) OrElse
                 _items.Exists(Function(i) String.Compare(i.ItemInfo.FilePath, candidate, True) = 0)
                 candidate = Path.Combine(folderPath, String.Format("{0} ({1}){2}", baseName, n, ext))
                 n += 1

@@ -19,7 +19,10 @@ Public Class DownloadJobTests
         For Each f In Ui.Run(Function() Application.OpenForms.Cast(Of Form)().Where(Function(x) TypeOf x Is MessageForm OrElse TypeOf x Is NewTaskForm OrElse TypeOf x Is DownloadNotifyForm).ToList())
             Ui.Run(Sub() f.Close())
         Next
-        Ui.Run(Sub() frm.Dispose())
+        Ui.Run(Sub()
+                   frm._DownManage.AppExist()
+                   frm.Dispose()
+               End Sub)
         srv.Dispose()
     End Sub
 
@@ -91,7 +94,7 @@ Public Class DownloadJobTests
     <Fact>
     Public Sub NewTaskDialogAddsARowWithLiveProgressAndTheFile()
         srv.Delay = 40
-        Dim url = srv.Add("new.bin", 1200000)
+        Dim url = srv.Add("new.bin", 3000000)
         Dim dlg = ClickTo(Of NewTaskForm)(Sub() ClickOn(frm.btnNewTaskCenter))
         Ui.Run(Sub() dlg.btnOK.PerformClick())
         Assert.True(Ui.Run(Function() dlg.Visible AndAlso dlg.lblTip.Text.Length > 0), "an empty address must be refused")
@@ -101,7 +104,10 @@ Public Class DownloadJobTests
         Assert.True(Ui.WaitUntil(Function()
                                      Dim c = CType(Row(url).Cells("m_cStatus"), tbDataGridViewStatusCell)
                                      Return c.tbProgressValue > 0 AndAlso c.tbSpeed.EndsWith("/S") AndAlso c.tbLeftTime.Length > 0
-                                 End Function), "no live progress")
+                                 End Function), "no live progress: " & Ui.Run(Function()
+                                                                                  Dim c = CType(Row(url).Cells("m_cStatus"), tbDataGridViewStatusCell)
+                                                                                  Return c.tbProgressValue & "|" & c.tbSpeed & "|" & c.tbLeftTime & "|" & c.tbText & "|" & State(url).ToString() & "|" & Item(url).ItemInfo.Status.ToString() & "|" & Item(url).ItemInfo.ReceiveSize
+                                                                              End Function))
         Assert.True(WaitState(url, Status.Complete))
         Assert.Equal(srv.Files("new.bin"), File.ReadAllBytes(Item(url).ItemInfo.FilePath))
         Assert.StartsWith(IniSettingCommon.GetDownloadSoftFolder(), Item(url).ItemInfo.FilePath)
@@ -128,7 +134,7 @@ Public Class DownloadJobTests
     <Fact>
     Public Sub ContextMenuStopsStartsOpensCopiesSelectsAndDeletes()
         srv.Delay = 40
-        Dim url = AddByDialog(srv.Add("menu.bin", 800000))
+        Dim url = AddByDialog(srv.Add("menu.bin", 3000000))
         Assert.True(WaitState(url, Status.Download))
         Select1(url)
         Menu(Sub() Assert.True(frm.menuItemStop.Enabled AndAlso Not frm.menuItemStart.Enabled))
@@ -173,7 +179,7 @@ Public Class DownloadJobTests
     <Fact>
     Public Sub RowButtonPausesAndGoesOnAndDoubleClickOpens()
         srv.Delay = 40
-        Dim url = AddByDialog(srv.Add("row.bin", 800000))
+        Dim url = AddByDialog(srv.Add("row.bin", 3000000))
         Assert.True(WaitState(url, Status.Download))
         Cell("m_cButton", url)
         Assert.True(WaitState(url, Status.Pause))
@@ -215,7 +221,6 @@ Public Class DownloadJobTests
     <Fact>
     Public Sub SameAddressAgainAsksAndRedownloadsOnYes()
         Dim url = AddByDialog(srv.Add("twice.bin", 3000))
-        Assert.True(WaitState(url, Status.Fail) OrElse WaitState(url, Status.Complete))
         Assert.True(WaitState(url, Status.Complete))
         Dim dlg = ClickTo(Of NewTaskForm)(Sub() ClickOn(frm.btnNewTask))
         Ui.Run(Sub() dlg.txtUrl.Text = url)
@@ -227,7 +232,7 @@ Public Class DownloadJobTests
 
         ' A running one is stopped and fetched again from the start.
         srv.Delay = 40
-        Dim slow = AddByDialog(srv.Add("twice-slow.bin", 800000))
+        Dim slow = AddByDialog(srv.Add("twice-slow.bin", 3000000))
         Assert.True(WaitState(slow, Status.Download))
         srv.Delay = 0
         dlg = ClickTo(Of NewTaskForm)(Sub() ClickOn(frm.btnNewTask))

@@ -57,7 +57,7 @@ Public Class DownloadManagerTests
         Using srv As New DownloadServer()
             srv.Delay = 30
             Dim folder = NewFolder()
-            Dim url = srv.Add("resume.bin", 400000)
+            Dim url = srv.Add("resume.bin", 2000000)
             Dim m As New MultiThreadDownload() With {.MaxDownloadCount = 2}
             m.NewTask(Info(url, folder), "", True)
             Dim item = Find(m, url)
@@ -65,7 +65,7 @@ Public Class DownloadManagerTests
             m.Stop(item)
             Assert.True(WaitFor(Function() Not m.DownloadingList.Contains(item)))
             Dim had As Long = item.ItemInfo.ReceiveSize
-            Assert.True(had > 0 AndAlso had < 400000)
+            Assert.True(had > 0 AndAlso had < 2000000)
             Assert.True(File.Exists(item.ItemInfo.TempPath))
             While srv.Ranges.TryDequeue(Nothing)
             End While
@@ -101,7 +101,7 @@ Public Class DownloadManagerTests
         Using srv As New DownloadServer()
             srv.Delay = 30
             Dim folder = NewFolder()
-            Dim done = srv.Add("r-done.bin", 5000), half = srv.Add("r-half.bin", 400000)
+            Dim done = srv.Add("r-done.bin", 5000), half = srv.Add("r-half.bin", 2000000)
             Dim m As New MultiThreadDownload() With {.MaxDownloadCount = 2}
             m.NewTask(Info(done, folder), "", True)
             Assert.True(WaitFor(Function() Find(m, done).ItemInfo.Status = TaskState.Completed))

@@ -17,6 +17,8 @@ Public Class DownloadServer
     Private ReadOnly _listener As New HttpListener()
 
     Public Sub New()
+        ' Requests and the listener wait on pool threads; other tests' background work must not starve them.
+        ThreadPool.SetMinThreads(64, 64)
         Dim probe As New TcpListener(IPAddress.Loopback, 0)
         probe.Start()
         Dim port As Integer = CType(probe.LocalEndpoint, IPEndPoint).Port
@@ -42,7 +44,8 @@ Public Class DownloadServer
         Do While _listener.IsListening
             Try
                 Dim ctx As HttpListenerContext = _listener.GetContext()
-                ThreadPool.QueueUserWorkItem(Sub() Serve(ctx))
+                Dim t As New Thread(Sub() Serve(ctx)) With {.IsBackground = True}
+                t.Start()
             Catch
                 Return
             End Try
