@@ -141,7 +141,7 @@ Partial Public Class Analyse115DownloadUrlForm
                 dt = Me.GetMatchStrings(str115Html, New String() {strRegular}, New String() {"验证码判断"})
                 If Not (dt Is Nothing) AndAlso dt.Rows.Count > 0 Then
                     For Each dr As DataRow In dt.Rows
-                        Dim sValue As String = System.Web.HttpUtility.HtmlDecode(System.Web.HttpUtility.UrlDecode(dr("strResult").ToString))
+                        Dim sValue As String = System.Web.HttpUtility.HtmlDecode(System.Web.HttpUtility.UrlDecode(dr("验证码判断").ToString))
                         If sValue.Trim.Length > 0 Then
                             strResult = sValue
                             Exit For
@@ -175,7 +175,7 @@ Partial Public Class Analyse115DownloadUrlForm
         dt = Me.GetMatchStrings(str115Html, New String() {strRegular}, New String() {"是否登录115判断"})
         If Not (dt Is Nothing) AndAlso dt.Rows.Count > 0 Then
             For Each dr As DataRow In dt.Rows
-                strResult = System.Web.HttpUtility.HtmlDecode(System.Web.HttpUtility.UrlDecode(dr("strResult").ToString))
+                strResult = System.Web.HttpUtility.HtmlDecode(System.Web.HttpUtility.UrlDecode(dr("是否登录115判断").ToString))
                 If strResult.Trim.Length > 0 AndAlso Not dicResult.ContainsKey(Download115Type.Telecom.ToString) Then '电信1M是要免费的，所以每个IP只需要解析一个IP地址就行，即通过“1M免费解析”解析出来的地址，其它的地址不需要再解析，减轻115压力
                     dicResult.Add(Download115Type.Others.ToString, strResult)
                     uploadsOftStatus = UploadSoftStatus.Analysed

@@ -182,19 +182,12 @@ Partial Public Class Analyse115DownloadUrlForm
 #End Region
 
     Private Sub StartAnalyse(ByVal url As String)
-        Dim handler As CompleteAsyncAnalyseUrlHandler
         If String.IsNullOrEmpty(url) Then
             ResetAnalyse()
         Else
             _analyseUrl = url
             _isAnalysing = True
             Me.Show()
-        End If
-        If _hasCompleteHandler Then
-            handler = _completeHandler
-            If handler IsNot Nothing Then
-                handler.Invoke(Me, _analyseUrl)
-            End If
         End If
     End Sub
 

@@ -211,7 +211,7 @@ Partial Public Class Analyse115DownloadUrlForm
                     _analyseUrl = siteUrls(ipsType.ToString())
                     _isAnalysing = True
                     FinishAnalyse()
-                ElseIf _hasCompleteHandler Then
+                ElseIf _hasCompleteHandler AndAlso Not String.IsNullOrEmpty(_errorMessage) Then
                     Dim mainUrl As String = ""
                     ' Tries the URL-decoded message first and falls back to the raw text if
                     ' parsing the decoded one throws.
@@ -262,10 +262,7 @@ Partial Public Class Analyse115DownloadUrlForm
             End If
         End If
 
-        ' Runs on every call, including when results were Nothing, after any close above.
-        If _hasCompleteHandler Then
-            _completeHandler?.Invoke(Me, Me.AnalyseUrl)
-        End If
+        ' A waiting caller is told once, when the form closes (OnFormClosed).
     End Sub
 
     ''' <summary>

@@ -141,11 +141,11 @@ Public Class CoreDownloadHelper
     End Function
 #Region "处理115视频地址"
     Public Function Analyse115DownloadUrlForm(ByVal source As NetDiskSource, ByVal item As MultiThreadDownloadItem, ByVal Language As LanguageInterface, ByVal frmOwner As System.Windows.Forms.Form) As Object
-        mClassCoreDownload = Utility.LoadClass(LoadAssmebly(Me.CoreModuleFolder), "Welmero.AnalyseDownloadAddress.UrlWrapper_115", New Object() {source, item, Language, frmOwner})
+        mClassCoreDownload = Utility.LoadClass(LoadAssmebly(Me.CoreModuleFolder), "Welmero.FuncHelper.Analyse115DownloadUrlForm", New Object() {source, item, Language, frmOwner})
         Return mClassCoreDownload
     End Function
     Public Function Analyse115DownloadUrlForm(ByVal source As NetDiskSource, ByVal strDownloadUrl As String, ByVal Language As LanguageInterface, ByVal frmOwner As System.Windows.Forms.Form, Optional ByVal urlLastDownload As String = "") As Object
-        mClassCoreDownload = Utility.LoadClass(LoadAssmebly(Me.CoreModuleFolder), "Welmero.AnalyseDownloadAddress.UrlWrapper_115", New Object() {source, strDownloadUrl, Language, frmOwner, String.Empty, urlLastDownload})
+        mClassCoreDownload = Utility.LoadClass(LoadAssmebly(Me.CoreModuleFolder), "Welmero.FuncHelper.Analyse115DownloadUrlForm", New Object() {source, strDownloadUrl, Language, frmOwner, String.Empty, urlLastDownload})
         Return mClassCoreDownload
     End Function
 #End Region
@@ -156,7 +156,7 @@ Public Class CoreDownloadHelper
     Private RegularObj As Object = Nothing
     Public Function RegularClass() As Object
         If RegularObj Is Nothing Then
-            RegularObj = tbCallSharedFunctionByName(LoadAssmebly(Me.CoreModuleFolder), "Welmero.AnalyseDownloadAddress.UrlRegular", "GetRegular", Nothing)
+            RegularObj = tbCallSharedFunctionByName(LoadAssmebly(Me.CoreModuleFolder), "Welmero.CoreFoundation.RegularClass", "GetInstance", Nothing)
         End If
         Return RegularObj
     End Function
@@ -190,7 +190,7 @@ Public Class CoreDownloadHelper
 
 #Region "事件绑定"
     Public Sub LoadCompleteAsyncAnalyseUrlEvent(ByVal dllObject As Object, ByVal target As Object, ByVal method As String)
-        tbCallEvent(LoadAssmebly(Me.CoreModuleFolder), "Welmero.AnalyseDownloadAddress.UrlWrapper_115", "LoadCompleteAsyncAnalyseUrl", dllObject, target, method)
+        tbCallEvent(LoadAssmebly(Me.CoreModuleFolder), "Welmero.FuncHelper.Analyse115DownloadUrlForm", "LoadCompleteAsyncAnalyseUrl", dllObject, target, method)
     End Sub
 #End Region
 

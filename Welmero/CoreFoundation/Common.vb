@@ -4,9 +4,6 @@ Namespace Welmero.CoreFoundation
         End Sub
         Public Shared Sub LogException(a0 As Object)
         End Sub
-        Public Shared Function GetContentStringFromUrl(a0 As String, a1 As System.Text.Encoding, a2 As Integer) As String
-            Return Nothing
-        End Function
         Public Shared Property REQ_GET_VERSION_URL_PREFIX As String
         Public Shared Sub OpenExplorer(a0 As String)
         End Sub

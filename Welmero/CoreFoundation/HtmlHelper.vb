@@ -1,6 +1,5 @@
 Namespace Welmero.CoreFoundation
     Partial Public Class HtmlHelper
-        Public Shared Property Get115UserAccount As KeyValuePair(Of String, String)
         Public Shared Function UploadObroTorSoftInstall(a0 As Object) As Boolean
             Return Nothing
         End Function

@@ -1,18 +1,5 @@
 Namespace Welmero.CoreFoundation
     Partial Public Class IniSettingCommon
-        Public Shared Function GetServer115Account() As KeyValuePair(Of String, String)
-            Return Nothing
-        End Function
-        Public Shared Sub SetServer115Account(a0 As KeyValuePair(Of String, String))
-        End Sub
-        Public Shared Property GetISP As String
-        Public Shared Sub SetISP(a0 As String)
-        End Sub
-        Public Shared Function GetUser115Account() As KeyValuePair(Of String, String)
-            Return Nothing
-        End Function
-        Public Shared Sub RemoveServer115Account()
-        End Sub
         Public Shared Function GetDownloadSoftFolder() As String
             Return Nothing
         End Function

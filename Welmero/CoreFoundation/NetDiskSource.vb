@@ -3,5 +3,8 @@ Namespace Welmero.CoreFoundation
         Direct
         Other
         netDisk_Bp4
+        netDisk_115
+        netDisk_Xunlei
+        netDisk_Dbank
     End Enum
 End Namespace
