@@ -14,9 +14,9 @@ Partial Public Class MainForm
 	'下载管理
 	
 	'115地址,等待分析的任务id
-	Private download115Url_TaskIDList As List(Of Long)
+	Private download115Url_TaskIDList As New List(Of Long)
 	'115地址,等待分析的任务
-	Private download115Url_TaskQueue As Queue(Of MultiThreadDownloadItem)
+	Private download115Url_TaskQueue As New Queue(Of MultiThreadDownloadItem)
 	Private isAnalyzing115Url As Boolean
 
 	''' <summary>
@@ -40,13 +40,13 @@ Partial Public Class MainForm
 
 			If tmpMethod IsNot Nothing Then
 				Dim cnt As Integer = 0
-				' Take the first public method whose parameters are exactly (String,
+				' Take the first public method whose parameters are exactly (Object,
 				' MultiThreadDownloadItem); GetMethods returns methods in no fixed order, so if
 				' several match, which one is used is unspecified.
 				While cnt < tmpMethod.Length
 					Dim p As ParameterInfo() = tmpMethod(cnt).GetParameters()
 					If p IsNot Nothing AndAlso p.Length = 2 Then
-						If p(0).ParameterType Is GetType(String) AndAlso p(1).ParameterType Is GetType(MultiThreadDownloadItem) Then
+						If p(0).ParameterType Is GetType(Object) AndAlso p(1).ParameterType Is GetType(MultiThreadDownloadItem) Then
 							handlerName = tmpMethod(cnt).Name
 							Exit While
 						End If
@@ -97,15 +97,15 @@ Partial Public Class MainForm
 			Dim f As Object = sender
 			With f
 				' On success the resolved address replaces the item's URL and is passed as a
-				' single-entry list; on failure the item still starts with its original URL.
+				' single-entry list, and the item starts; without one nothing is downloaded.
 				If .CompleteAsyncAnalyseUrl() = True Then
 					item.ItemInfo.Url = .DownloadUrl
 					Dim downloadPageList As New List(Of KeyValuePair(Of String, String))
 					downloadPageList.Add(New KeyValuePair(Of String, String)(.DownloadUrl, ""))
 					_DownManage.Update115DownloadUrls(item, downloadPageList)
+					_DownManage.Start(item)
 				End If
 			End With
-			_DownManage.Start(item)
 		Catch ex As Exception
 			Common.LogException(ex.ToString())
 		End Try

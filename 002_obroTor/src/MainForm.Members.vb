@@ -30,9 +30,6 @@ Partial Public Class MainForm
     Private Sub ExtLang()
     End Sub
 
-    Private Sub FileDownWithNetDisk(netdisk As NetDiskSource, url As String, a2 As String)
-    End Sub
-
     Private Function CheckFileName(fileName As String) As String
         Return Nothing
     End Function
@@ -182,9 +179,5 @@ Partial Public Class MainForm
 
     Private Sub UpdateStateChanged(state As InstallState, e As Object, item As Object)
     End Sub
-
-    Private Function GetRealCodeUrl(url As String) As String
-        Return Nothing
-    End Function
 
 End Class
