@@ -1,8 +1,6 @@
 Namespace Welmero.CoreFoundation
     Partial Public Class Folder
         Public Shared Property iTunesMobileApplications As String
-        Public Shared Property ObroTorFolder As String
-        Public Shared Property AppFolder As String
         Public Shared Sub CheckFolder(Optional a0 As String = Nothing)
         End Sub
         Public Shared Property ConfigIniFile As String

@@ -64,8 +64,9 @@ Namespace Welmero.CoreFoundation
             Return String.Empty
         End Function
 
+        ''' <summary>Loads the assembly from its bytes (Mono cannot shadow-copy a file named .r3).</summary>
         Public Shared Function LoadAssmebly(path As String) As Assembly
-            Return Assembly.LoadFrom(path)
+            Return Assembly.Load(IO.File.ReadAllBytes(path))
         End Function
 
         ''' <summary>Creates className of asm with the constructor that fits args.</summary>
