@@ -58,10 +58,19 @@ Partial Public Class Analyse115DownloadUrlForm
     End Function
 
     ''' <summary>A waiting caller: told once, when the form closes, through handler(Me, task).</summary>
-    Public Sub LoadCompleteAsyncAnalyseUrl(ByVal handler As CompleteAsyncAnalyseUrlHandler)
-        _completeHandler = handler
-        _hasCompleteHandler = handler IsNot Nothing
-    End Sub
+    Public Custom Event LoadCompleteAsyncAnalyseUrl As CompleteAsyncAnalyseUrlHandler
+        AddHandler(ByVal value As CompleteAsyncAnalyseUrlHandler)
+            _completeHandler = value
+            _hasCompleteHandler = value IsNot Nothing
+        End AddHandler
+        RemoveHandler(ByVal value As CompleteAsyncAnalyseUrlHandler)
+            _completeHandler = Nothing
+            _hasCompleteHandler = False
+        End RemoveHandler
+        RaiseEvent(ByVal sender As Object, ByVal item As MultiThreadDownloadItem)
+            _completeHandler?.Invoke(sender, item)
+        End RaiseEvent
+    End Event
 
     ''' <summary>The caller lets the form go: it closes itself when the analysis ends or the user picks a mirror.</summary>
     Public Shadows Sub Close()
@@ -97,7 +106,7 @@ Partial Public Class Analyse115DownloadUrlForm
         CodeSubmitted = True
         If _hasCompleteHandler AndAlso Not _hasNotifyBind Then
             _hasNotifyBind = True
-            _completeHandler?.Invoke(Me, Me.AnalyseUrl)
+            RaiseEvent LoadCompleteAsyncAnalyseUrl(Me, Me.AnalyseUrl)
         End If
     End Sub
 

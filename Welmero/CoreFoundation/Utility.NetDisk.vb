@@ -3,15 +3,6 @@ Imports System.Text.RegularExpressions
 
 Namespace Welmero.CoreFoundation
     Partial Public Class Utility
-        ''' <summary>Waits; on a thread with a message loop the loop goes on meanwhile.</summary>
-        Public Shared Sub WaitSeconds(seconds As Single)
-            Dim until As DateTime = DateTime.Now.AddSeconds(seconds)
-            Do While DateTime.Now < until
-                If System.Windows.Forms.Application.MessageLoop Then System.Windows.Forms.Application.DoEvents()
-                Threading.Thread.Sleep(10)
-            Loop
-        End Sub
-
         ''' <summary>
         ''' The net disk of an address, by the patterns NetDisk115, NetDiskXunlei and NetDiskDbank of
         ''' the rules file; any other address is Other.
@@ -64,41 +55,5 @@ Namespace Welmero.CoreFoundation
             Return String.Empty
         End Function
 
-        ''' <summary>Loads the assembly from its bytes (Mono cannot shadow-copy a file named .r3).</summary>
-        Public Shared Function LoadAssmebly(path As String) As Assembly
-            Return Assembly.Load(IO.File.ReadAllBytes(path))
-        End Function
-
-        ''' <summary>Creates className of asm with the constructor that fits args.</summary>
-        Public Shared Function LoadClass(asm As Assembly, className As String, args As Object()) As Object
-            Return Activator.CreateInstance(asm.GetType(className, True), args)
-        End Function
-
-        Public Shared Function tbCallByName(target As Object, name As String, callType As enmCallType, value As Object) As Object
-            If callType = enmCallType.PropertySet Then
-                Microsoft.VisualBasic.CallByName(target, name, Microsoft.VisualBasic.CallType.Let, value)
-                Return Nothing
-            End If
-            Return Microsoft.VisualBasic.CallByName(target, name, Microsoft.VisualBasic.CallType.Get)
-        End Function
-
-        Public Shared Function tbCallSharedFunctionByName(asm As Assembly, className As String, methodName As String, args As Object) As Object
-            Return asm.GetType(className, True).InvokeMember(methodName, BindingFlags.InvokeMethod Or BindingFlags.Public Or BindingFlags.Static, Nothing, Nothing, CType(args, Object()))
-        End Function
-
-        ''' <summary>
-        ''' Joins target.method to the member eventName of dllObject: an event gets it as a handler,
-        ''' a method taking one delegate is called with it.
-        ''' </summary>
-        Public Shared Sub tbCallEvent(asm As Assembly, className As String, eventName As String, dllObject As Object, target As Object, method As String)
-            Dim t As Type = asm.GetType(className, True)
-            Dim ev As EventInfo = t.GetEvent(eventName)
-            If ev IsNot Nothing Then
-                ev.AddEventHandler(dllObject, [Delegate].CreateDelegate(ev.EventHandlerType, target, method))
-                Return
-            End If
-            Dim m As MethodInfo = t.GetMethod(eventName)
-            m.Invoke(dllObject, New Object() {[Delegate].CreateDelegate(m.GetParameters()(0).ParameterType, target, method)})
-        End Sub
     End Class
 End Namespace

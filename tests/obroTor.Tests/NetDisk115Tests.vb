@@ -78,9 +78,13 @@ Public Class NetDisk115Tests
 
     <Fact>
     Public Sub WaitingCallerTakesTheMirrorOfTheLastDownload()
-        Dim f As Object = Analyse(NetDiskSource.netDisk_115, Share("app.ipa", "Unicom,CNC,Backup"), Mirror("CNC") & "?t=1")
         Dim main As Object = Ui.Run(Function() New MainForm())
-        Ui.Run(Sub() CoreDownloadHelper.Instance().LoadCompleteAsyncAnalyseUrlEvent(f, main, "Analyse115DownloadUrlForm_CompleteAsyncAnalyseUrlHandler"))
+        ' As DownloadCheckNetdisk does: the form is made and the caller joined in one pass of the UI thread.
+        Dim f As Object = Ui.Run(Function()
+                                     Dim form As Object = Analyse(NetDiskSource.netDisk_115, Share("app.ipa", "Unicom,CNC,Backup"), Mirror("CNC") & "?t=1")
+                                     CoreDownloadHelper.Instance().LoadCompleteAsyncAnalyseUrlEvent(form, main, "Analyse115DownloadUrlForm_CompleteAsyncAnalyseUrlHandler")
+                                     Return form
+                                 End Function)
         Assert.True(Closed(f))
         Assert.Equal(Mirror("CNC"), CStr(f.DownloadUrl))
     End Sub
