@@ -120,6 +120,23 @@ Public Class NetDisk115Tests
     End Sub
 
     <Fact>
+    Public Sub LoginPathWithoutBrowserEngineEndsByItsTimeLimit()
+        ' The user's account from the settings: the page gives no mirror, so the module logs in through
+        ' wbNavigate; with no engine no page comes and LoginAndWait ends after its 15 s.
+        IniClass.SetIniSectionKey("115", "Account", "user", Folder.ConfigIniFile)
+        IniClass.SetIniSectionKey("115", "Password", "pw", Folder.ConfigIniFile)
+        Try
+            Dim sw As Stopwatch = Stopwatch.StartNew()
+            Dim f As Object = Analyse(NetDiskSource.netDisk_115, Share("app.ipa", ""))
+            Assert.True(Closed(f))
+            Assert.InRange(sw.Elapsed.TotalSeconds, 14, 40)
+            Assert.False(CBool(f.CompleteAsyncAnalyseUrl()))
+        Finally
+            IniClass.SetIniSectionKey("115", "Account", "", Folder.ConfigIniFile)
+        End Try
+    End Sub
+
+    <Fact>
     Public Sub XunleiPageGivesTheFileAddress()
         Dim f As Object = Analyse(NetDiskSource.netDisk_Xunlei, Server & "/115/easou/app.ipa")
         Assert.True(Closed(f))
