@@ -31,6 +31,7 @@ Partial Public Class Analyse115DownloadUrlForm
         AddHandler wbNavigate.Navigated, AddressOf OnBrowserNavigated
         AddHandler wbNavigate.DocumentCompleted, AddressOf OnDocumentCompleted
         AddHandler wbDbank.DocumentCompleted, AddressOf OnDbankDocumentCompleted
+        ApplyView(View.Analyse)
         Me.Url = downloadUrl
         StartAnalyse(downloadUrl)
     End Sub
