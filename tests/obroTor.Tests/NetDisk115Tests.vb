@@ -78,7 +78,7 @@ Public Class NetDisk115Tests
 
     <Fact>
     Public Sub WaitingCallerTakesTheMirrorOfTheLastDownload()
-        Dim main As Object = Ui.Run(Function() New MainForm())
+        Dim main As MainForm = StartTests.StartMainForm()
         ' As DownloadCheckNetdisk does: the form is made and the caller joined in one pass of the UI thread.
         Dim f As Object = Ui.Run(Function()
                                      Dim form As Object = Analyse(NetDiskSource.netDisk_115, Share("app.ipa", "Unicom,CNC,Backup"), Mirror("CNC") & "?t=1")
@@ -87,6 +87,7 @@ Public Class NetDisk115Tests
                                  End Function)
         Assert.True(Closed(f))
         Assert.Equal(Mirror("CNC"), CStr(f.DownloadUrl))
+        Ui.Run(Sub() main.Dispose())
     End Sub
 
     <Fact>
@@ -157,13 +158,14 @@ Public Class NetDisk115Tests
     Public Sub NewTaskWithShareLinkResolvesThroughDownloadCheckNetdisk()
         Dim item As New MultiThreadDownloadItem With {.ItemInfo = New MultiThreadDownloadItemInfo With {.Url = Share("app.ipa", "Backup"), .TaskID = 115}}
         Dim expired As New MultiThreadDownloadItem With {.ItemInfo = New MultiThreadDownloadItemInfo With {.Url = Share("old.ipa"), .TaskID = 116}}
-        Dim main As MainForm = Ui.Run(Function() New MainForm())
+        Dim main As MainForm = StartTests.StartMainForm()
         Dim start As MethodInfo = GetType(MainForm).GetMethod("StartNetdiskTask", BindingFlags.NonPublic Or BindingFlags.Instance)
         Assert.True(Ui.Run(Function() CBool(start.Invoke(main, New Object() {expired}))))
         Assert.True(Ui.Run(Function() CBool(start.Invoke(main, New Object() {item}))))
         Assert.True(Ui.WaitUntil(Function() item.ItemInfo.Url = Mirror("Backup"), 40000))
         Assert.Equal(Share("old.ipa"), expired.ItemInfo.Url)
         Assert.False(Ui.Run(Function() CBool(start.Invoke(main, New Object() {New MultiThreadDownloadItem With {.ItemInfo = New MultiThreadDownloadItemInfo With {.Url = Mirror("Backup")}}}))))
+        Ui.Run(Sub() main.Dispose())
     End Sub
 
     <Fact>
