@@ -6,33 +6,46 @@ Imports System.Reflection
 ''' stand-in (stubs/WebServer) serving a folder; and obroTor's side (MainForm.DownloadCheckNetdisk).
 ''' </summary>
 Public Class NetDisk115Tests
-    Private Shared ReadOnly Server As String = StartStandIn()
+    Implements IClassFixture(Of StandIn115)
+    Private Shared Server As String
 
-    ''' <summary>Starts the web stand-in on a free port over a folder with app.ipa, a removed name and the ISP 中国电信.</summary>
-    Private Shared Function StartStandIn() As String
-        Dim dir As String = IO.Path.Combine(Ui.Root, "web115")
-        IO.Directory.CreateDirectory(IO.Path.Combine(dir, "115"))
-        Dim data(200000) As Byte
-        Call New Random(7).NextBytes(data)
-        IO.File.WriteAllBytes(IO.Path.Combine(dir, "115", "app.ipa"), data)
-        IO.File.WriteAllText(IO.Path.Combine(dir, "115", "removed.txt"), "old.ipa")
-        IO.File.WriteAllText(IO.Path.Combine(dir, "115", "isp.txt"), "中国电信")
-        Dim probe As New Sockets.TcpListener(IPAddress.Loopback, 0)
-        probe.Start()
-        Dim port As Integer = CType(probe.LocalEndpoint, IPEndPoint).Port
-        probe.Stop()
-        Dim root As String = AppDomain.CurrentDomain.BaseDirectory
-        Do Until IO.File.Exists(IO.Path.Combine(root, "obroTor.slnx"))
-            root = IO.Path.GetDirectoryName(root.TrimEnd("/"c))
-        Loop
-        Dim exe As String = IO.Path.Combine(root, "stubs", "WebServer", "bin", "Debug", "net48", "WebServer.exe")
-        Dim url As String = "http://127.0.0.1:" & port
-        Dim p As Process = Process.Start(New ProcessStartInfo("mono", """" & exe & """ """ & dir & """ " & url & "/") With {.UseShellExecute = False, .RedirectStandardOutput = True})
-        AddHandler AppDomain.CurrentDomain.ProcessExit, Sub() p.Kill()
-        p.StandardOutput.ReadLine()
-        Environment.SetEnvironmentVariable("OBROTOR_SERVER115", url)
-        Return url
-    End Function
+    Public Sub New(standIn As StandIn115)
+        Server = standIn.Url
+    End Sub
+
+    ''' <summary>The web stand-in on a free port over a folder with app.ipa, a removed name and the ISP 中国电信; stopped after the class.</summary>
+    Public Class StandIn115
+        Implements IDisposable
+        Public ReadOnly Url As String
+        Private ReadOnly _process As Process
+
+        Public Sub New()
+            Dim dir As String = IO.Path.Combine(Ui.Root, "web115")
+            IO.Directory.CreateDirectory(IO.Path.Combine(dir, "115"))
+            Dim data(200000) As Byte
+            Call New Random(7).NextBytes(data)
+            IO.File.WriteAllBytes(IO.Path.Combine(dir, "115", "app.ipa"), data)
+            IO.File.WriteAllText(IO.Path.Combine(dir, "115", "removed.txt"), "old.ipa")
+            IO.File.WriteAllText(IO.Path.Combine(dir, "115", "isp.txt"), "中国电信")
+            Dim probe As New Sockets.TcpListener(IPAddress.Loopback, 0)
+            probe.Start()
+            Dim port As Integer = CType(probe.LocalEndpoint, IPEndPoint).Port
+            probe.Stop()
+            Dim root As String = AppDomain.CurrentDomain.BaseDirectory
+            Do Until IO.File.Exists(IO.Path.Combine(root, "obroTor.slnx"))
+                root = IO.Path.GetDirectoryName(root.TrimEnd("/"c))
+            Loop
+            Dim exe As String = IO.Path.Combine(root, "stubs", "WebServer", "bin", "Debug", "net48", "WebServer.exe")
+            Url = "http://127.0.0.1:" & port
+            _process = Process.Start(New ProcessStartInfo("mono", """" & exe & """ """ & dir & """ " & Url & "/") With {.UseShellExecute = False, .RedirectStandardOutput = True})
+            _process.StandardOutput.ReadLine()
+            Environment.SetEnvironmentVariable("OBROTOR_SERVER115", Url)
+        End Sub
+
+        Public Sub Dispose() Implements IDisposable.Dispose
+            _process.Kill()
+        End Sub
+    End Class
 
     Private Shared Function Share(name As String, Optional mirrors As String = Nothing) As String
         Return Server & "/115/s/" & name & If(mirrors Is Nothing, "", "?mirrors=" & mirrors)
