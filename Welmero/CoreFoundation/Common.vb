@@ -4,15 +4,6 @@ Namespace Welmero.CoreFoundation
         End Sub
         Public Shared Sub LogException(a0 As Object)
         End Sub
-        Public Shared Function GetContentStringFromUrl(a0 As String, a1 As System.Text.Encoding, a2 As Integer) As String
-            Return Nothing
-        End Function
-        Public Shared Property REQ_GET_VERSION_URL_PREFIX As String
-        Public Shared Sub OpenExplorer(a0 As String)
-        End Sub
-        Public Shared Function CheckFormExist(a0 As System.Type) As System.Windows.Forms.Form
-            Return Nothing
-        End Function
         Public Shared Function DecryptDES(a0 As String, a1 As String, a2 As String) As String
             Return Nothing
         End Function

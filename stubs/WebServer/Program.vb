@@ -15,6 +15,7 @@ Partial Public Module Program
         listener.Start()
         Console.WriteLine("listening on " & prefix & " serving " & folder)
         RegisterHandlers()
+        RegisterVendor()
         Do
             Dim ctx As HttpListenerContext = listener.GetContext()
             Threading.ThreadPool.QueueUserWorkItem(Sub() Serve(ctx, folder))
