@@ -172,7 +172,7 @@ Partial Public Class MainForm
 #End Region
 
 
-    Private Sub TbTextBox2_KeyDown(ByVal sender As Object, ByVal e As System.Windows.Forms.KeyEventArgs)
+    Private Sub TbTextBox2_KeyDown(ByVal sender As Object, ByVal e As System.Windows.Forms.KeyEventArgs) Handles tbSearchOut.KeyDown
 
         Dim str As String
 
@@ -204,7 +204,7 @@ Partial Public Class MainForm
 
     End Sub
 
-    Private Sub txtTemp_KeyDown(ByVal sender As Object, ByVal e As System.Windows.Forms.KeyEventArgs)
+    Private Sub txtTemp_KeyDown(ByVal sender As Object, ByVal e As System.Windows.Forms.KeyEventArgs) Handles txtSearchOut.KeyDown
 
         Dim strSearchKeyWord As String
 
@@ -220,7 +220,7 @@ Partial Public Class MainForm
 
     End Sub
 
-    Private Sub ts_tridacna_Click(ByVal sender As Object, ByVal e As System.EventArgs)
+    Private Sub ts_tridacna_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles btnSearchOut.Click
 
         Dim strSearchKeyWord As String = CStr(txtSearchOut.Text).Trim
 

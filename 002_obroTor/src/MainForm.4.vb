@@ -51,7 +51,7 @@ Partial Public Class MainForm
         AddHandler helper.InstallFinished, AddressOf OnInstallFinished
     End Sub
 
-    Private Sub MainForm_FormClosing(ByVal sender As Object, ByVal e As FormClosingEventArgs)
+    Private Sub MainForm_FormClosing(ByVal sender As Object, ByVal e As FormClosingEventArgs) Handles Me.FormClosing
         ' Closes from Windows shutdown, Task Manager or an unknown reason bypass the user's close
         ' setting and proceed without prompting.
         If e.CloseReason = CloseReason.WindowsShutDown Then

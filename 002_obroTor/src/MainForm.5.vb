@@ -104,7 +104,7 @@ Partial Public Class MainForm
         End If
     End Sub
 
-    Private Sub btn_CurrentPastClick(ByVal sender As Object, ByVal e As EventArgs)
+    Private Sub btn_CurrentPastClick(ByVal sender As Object, ByVal e As EventArgs) Handles rbtnRecommend.CheckedChanged
         If Not m_isLoadFeature Then
             m_isLoadFeature = True
             wbsRecommend.Navigate("")
@@ -113,22 +113,23 @@ Partial Public Class MainForm
         ResetDeviceStatus()
     End Sub
 
-    Private Sub ClearAboutLeaveImage(ByVal sender As Object, ByVal e As EventArgs)
+    Private Sub ClearAboutLeaveImage(ByVal sender As Object, ByVal e As EventArgs) Handles btntbLiteAbout.MouseEnter
         btntbLiteAbout.tbImageMouseLeave = Nothing
     End Sub
 
-    Private Sub SetAboutLeaveImage(ByVal sender As Object, ByVal e As EventArgs)
+    Private Sub SetAboutLeaveImage(ByVal sender As Object, ByVal e As EventArgs) Handles btntbLiteAbout.MouseLeave
         btntbLiteAbout.tbImageMouseLeave = My.Resources.logo_aperture
     End Sub
 
-    Private Sub CloseMainForm(ByVal sender As Object, ByVal e As EventArgs)
+    Private Sub CloseMainForm(ByVal sender As Object, ByVal e As EventArgs) Handles btn_close.Click
         Me.Close()
     End Sub
 
-    Private Sub ShowMainForm(ByVal sender As Object, ByVal e As EventArgs)
-        ' m_isFormReady is cleared while the window is restored, so a nested call from DoEvents
-        ' below skips the restore instead of starting it again.
-        If m_isFormReady AndAlso Me.WindowState <> FormWindowState.Minimized AndAlso Me.Visible Then
+    Private Sub ShowMainForm(ByVal sender As Object, ByVal e As EventArgs) Handles menuItemShowMain.Click, mNotifyIcon.MouseDoubleClick
+        ' A hidden or minimised window is brought back. m_isFormReady is cleared while the window
+        ' is restored, so a nested call from DoEvents below skips the restore instead of starting
+        ' it again.
+        If m_isFormReady AndAlso (Me.WindowState = FormWindowState.Minimized OrElse Not Me.Visible) Then
             ' Windows reports a minimized window at -32000,-32000. The window is also restored
             ' whenever its size is anything other than 600 x 559.
             If Me.Location = New Point(-32000, -32000) OrElse Me.Size.Width <> 600 OrElse Me.Size.Height <> 559 Then

@@ -50,7 +50,7 @@ Partial Public Class MainForm
     ''' Does check upgrade in other thread.
     ''' </summary>
     ''' <remarks></remarks>
-    Private Sub bgwCheckUpgrade_DoWork(ByVal sender As Object, ByVal e As System.ComponentModel.DoWorkEventArgs)
+    Private Sub bgwCheckUpgrade_DoWork(ByVal sender As Object, ByVal e As System.ComponentModel.DoWorkEventArgs) Handles bgwCheckUpdate.DoWork
         Try
             InitializeDir()
 
@@ -151,7 +151,7 @@ gnotify:
 
     End Sub
 
-    Private Sub bgwCheckUpgrade_RunWorkerCompleted(ByVal sender As Object, ByVal e As System.ComponentModel.RunWorkerCompletedEventArgs)
+    Private Sub bgwCheckUpgrade_RunWorkerCompleted(ByVal sender As Object, ByVal e As System.ComponentModel.RunWorkerCompletedEventArgs) Handles bgwCheckUpdate.RunWorkerCompleted
 
         If File.Exists(m_iframeupfolder) Then
             Dim liveUpdatePath As String = Path.Combine(m_iupfolder, "")
@@ -241,9 +241,10 @@ gnotify:
 #End Region
 
     Private Sub InitializeDir()
-
-        m_iframeupfolder = Path.Combine(Directory.GetCurrentDirectory, "")
-        m_iupfolder = Path.Combine(CStr(Folder.AppFolder), "")
+        ' The names here are blank, which made the package the current folder itself and the
+        ' unpack folder (deleted before each check) the program's own folder: each has a name.
+        m_iframeupfolder = Path.Combine(Directory.GetCurrentDirectory, "" & "LiveUpdate.pkg")
+        m_iupfolder = Path.Combine(CStr(Folder.AppFolder), "" & "LiveUpdate")
     End Sub
 
     Private Function GetUpgradeUrl(ByVal version As String, ByRef newVersion As String) As String
@@ -251,7 +252,8 @@ gnotify:
         Dim content As String
         Dim downUrl As String = ""
 
-        Dim url As String = ""
+        ' The version service's address is a setting (WebUrl); the code's own text is blank.
+        Dim url As String = WebUrl.CheckUpgrade & ""
         content = Common.GetContentStringFromUrl(url & version, System.Text.Encoding.UTF8, 40000)
 
         If content.StartsWith("OK") Then

@@ -37,16 +37,6 @@ Partial Public Class MainForm
         Return Nothing
     End Function
 
-    Private Sub OpenWebUrl(url As String, isFormAtStartup As Boolean)
-    End Sub
-
-    Private Sub ExitAPP()
-    End Sub
-
-    Private Function IsWinxp(frm As Form) As Boolean
-        Return Nothing
-    End Function
-
     Private Function CreateCheckBoxColumn(name As String, header As String, width As Integer, a3 As Boolean, a4 As Boolean, align As DataGridViewContentAlignment, resizable As DataGridViewTriState) As DataGridViewColumn
         Return Nothing
     End Function
@@ -116,9 +106,6 @@ Partial Public Class MainForm
     Private Sub ResetDeviceStatus()
     End Sub
 
-    Private Sub RefreshPage(state As PageState)
-    End Sub
-
     Private Sub CloseGridView(name As String)
     End Sub
 
@@ -136,17 +123,6 @@ Partial Public Class MainForm
 
     Private Sub InitGridView()
     End Sub
-
-    Private Sub LoadJailbreakData()
-    End Sub
-
-    Private Function CheckMobileClientUpgrade() As Boolean
-        Return Nothing
-    End Function
-
-    Private Function GetParentProcess() As Object
-        Return Nothing
-    End Function
 
     Private Sub ShowForm(frm As Form)
     End Sub
