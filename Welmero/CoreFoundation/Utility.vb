@@ -5,9 +5,6 @@ Namespace Welmero.CoreFoundation
         Public Shared Function CheckUrlIsNetDisk(a0 As String) As NetDiskSource
             Return Nothing
         End Function
-        Public Shared Function unzip(a0 As String, a1 As String) As Integer
-            Return Nothing
-        End Function
         Public Shared Function LoadAssmebly(a0 As String) As System.Reflection.Assembly
             Return Nothing
         End Function
