@@ -47,7 +47,12 @@ Partial Public Module Program
         If rest.StartsWith("update/") Then
             Dim f As String = IO.Path.Combine(root, "update", IO.Path.GetFileName(Uri.UnescapeDataString(rest.Substring(7))))
             If Not File.Exists(f) Then Return False
-            ReplyFile(ctx, f)
+            If ctx.Request.HttpMethod = "HEAD" Then
+                ctx.Response.ContentLength64 = New FileInfo(f).Length
+                ctx.Response.Close()
+            Else
+                ReplyFile(ctx, f)
+            End If
             Return True
         End If
 
