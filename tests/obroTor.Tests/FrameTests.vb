@@ -1,0 +1,364 @@
+Imports System.IO
+Imports System.Reflection
+Imports System.Net
+Imports System.IO.Compression
+
+''' <summary>
+''' The main window's frame, tray icon and menus, the upgrade and core module checks, the online
+''' search and the reports (issue 7), run through MainForm as the program shows it. The vendor
+''' services are the web stand-in (stubs/WebServer), started on a free port of 127.0.0.1.
+''' </summary>
+Public Class FrameTests
+    Implements IClassFixture(Of VendorFixture)
+
+    Private ReadOnly V As VendorFixture
+
+    Public Sub New(fixture As VendorFixture)
+        V = fixture
+    End Sub
+
+    ' ---- jobs 1, 2: minimise, close to the tray (remembered), restore, exit ----
+
+    <Fact>
+    Public Sub CloseAsksThenKeepsInTrayAndRemembers_TrayRestores_ExitEnds()
+        File.Delete(Folder.ConfigIniFile)
+        Dim f = NewMain()
+        Ui.Run(Sub() Click(f, "btn_minimize"))
+        Assert.Equal(FormWindowState.Minimized, Ui.Run(Function() f.WindowState))
+        Ui.Run(Sub() Raise(Ctl(f, "mNotifyIcon"), "OnMouseDoubleClick", New MouseEventArgs(MouseButtons.Left, 2, 0, 0, 0)))
+        Assert.True(Ui.Run(Function() f.Visible AndAlso f.WindowState = FormWindowState.Normal))
+
+        ' The close button asks; "keep running" with "remember" hides the window.
+        Ui.Run(Sub() f.BeginInvoke(New Action(Sub() Click(f, "btn_close"))))
+        Assert.True(Ui.WaitUntil(Function() OpenForm(Of ExitForm)() IsNot Nothing))
+        Ui.Run(Sub()
+                   Dim ex = OpenForm(Of ExitForm)()
+                   CType(Ctl(ex, "rdbTray"), RadioButton).Checked = True
+                   CType(Ctl(ex, "chkRemember"), CheckBox).Checked = True
+                   CType(Ctl(ex, "btnOK"), Button).PerformClick()
+               End Sub)
+        Assert.True(Ui.WaitUntil(Function() Not f.Visible AndAlso Not f.IsDisposed))
+        Assert.Equal(1, ExitForm.CloseSetting)
+
+        ' The tray's "Show main" brings it back; the next close uses the stored choice, no prompt.
+        Ui.Run(Sub() CType(Ctl(f, "menuItemShowMain"), ToolStripMenuItem).PerformClick())
+        Assert.True(Ui.Run(Function() f.Visible))
+        Ui.Run(Sub() Click(f, "btn_close"))
+        Assert.Null(Ui.Run(Function() OpenForm(Of ExitForm)()))
+        Assert.True(Ui.Run(Function() Not f.Visible AndAlso Not f.IsDisposed))
+
+        ' The tray's Exit ends the program without the prompt, through BeforeFormClose.
+        Ui.Run(Sub() CType(Ctl(f, "menuItemExit"), ToolStripMenuItem).PerformClick())
+        Assert.True(Ui.Run(Function() f.IsDisposed))
+        Assert.False(Ui.Run(Function() CType(Ctl(f, "tmrUpgrade"), Timer).Enabled))
+    End Sub
+
+    <Fact>
+    Public Sub ClosePromptCancelKeepsTheWindowAndStoresNothing()
+        File.Delete(Folder.ConfigIniFile)
+        Dim f = NewMain()
+        Ui.Run(Sub() f.BeginInvoke(New Action(Sub() Click(f, "btn_close"))))
+        Assert.True(Ui.WaitUntil(Function() OpenForm(Of ExitForm)() IsNot Nothing))
+        Ui.Run(Sub()
+                   Dim ex = OpenForm(Of ExitForm)()
+                   CType(Ctl(ex, "chkRemember"), CheckBox).Checked = True
+                   CType(Ctl(ex, "btnCancel"), Button).PerformClick()
+               End Sub)
+        Assert.True(Ui.WaitUntil(Function() OpenForm(Of ExitForm)() Is Nothing))
+        Assert.True(Ui.Run(Function() f.Visible))
+        Assert.Equal(-1, ExitForm.CloseSetting)
+        CloseMain(f)
+    End Sub
+
+    ' ---- jobs 3, 4, 5: the menu button, the web pages, About ----
+
+    <Fact>
+    Public Sub MenuButtonShowsMenuAndItsPagesOpenInTheBrowser()
+        Dim f = NewMain()
+        Ui.Run(Sub() Click(f, "btnMenu"))
+        Assert.True(Ui.Run(Function() CType(Ctl(f, "menuSet"), ContextMenuStrip).Visible))
+        Ui.Run(Sub() CType(Ctl(f, "menuSet"), ContextMenuStrip).Close())
+
+        Environment.SetEnvironmentVariable("OBROTOR_URL_BBS", V.Base & "bbs")
+        Environment.SetEnvironmentVariable("OBROTOR_URL_WEIBO", Nothing)
+        V.Browsed.Clear()
+        Ui.Run(Sub() CType(Ctl(f, "menuItemBBS2"), ToolStripMenuItem).PerformClick())
+        Assert.True(V.WaitBrowsed(V.Base & "bbs"))
+        ' A blank address opens nothing and ends nothing.
+        Ui.Run(Sub() CType(Ctl(f, "menuItemWeibo"), ToolStripMenuItem).PerformClick())
+        Threading.Thread.Sleep(500)
+        Assert.Equal(1, V.Browsed.Count)
+        Assert.False(Ui.Run(Function() f.IsDisposed))
+        CloseMain(f)
+    End Sub
+
+    <Fact>
+    Public Sub LogoShowsAboutWithNameAndVersion()
+        Dim f = NewMain()
+        Ui.Run(Sub() f.BeginInvoke(New Action(Sub() Click(f, "btntbLiteAbout"))))
+        Assert.True(Ui.WaitUntil(Function() OpenForm(Of AboutForm)() IsNot Nothing))
+        Ui.Run(Sub()
+                   Dim a = OpenForm(Of AboutForm)()
+                   Assert.Contains(GetType(MainForm).Assembly.GetName().Version.ToString(), CType(Ctl(a, "lblVersion"), Label).Text)
+                   CType(Ctl(a, "btnOK"), Button).PerformClick()
+               End Sub)
+        Assert.True(Ui.WaitUntil(Function() OpenForm(Of AboutForm)() Is Nothing))
+        CloseMain(f)
+    End Sub
+
+    ' ---- job 6: upgrade check, "latest" and "new package" ----
+
+    <Fact>
+    Public Sub UpgradeCheckSaysLatestOrOffersTheNewPackage()
+        Environment.SetEnvironmentVariable("OBROTOR_URL_CHECKUPGRADE", V.Base & "vendor/version?v=")
+        Dim pkg As String = Path.Combine(Directory.GetCurrentDirectory(), "LiveUpdate.pkg")
+        File.Delete(pkg)
+        Dim f = NewMain()
+
+        ' Nothing newer at the service: no package, no update dialog, the tray icon stops turning.
+        Ui.Run(Sub() CType(Ctl(f, "menuItemUpgrade2"), ToolStripMenuItem).PerformClick())
+        Assert.True(Ui.WaitUntil(Function() Not CType(Ctl(f, "bgwCheckUpdate"), ComponentModel.BackgroundWorker).IsBusy))
+        Assert.False(File.Exists(pkg))
+        Assert.Null(Ui.Run(Function() OpenForm(Of LiveUpdateForm)()))
+
+        ' A newer package at the service is downloaded, unpacked and offered.
+        Dim zip As String = Path.Combine(V.Folder, "vendor", "update", "obroTor_99.1.2.zip")
+        Using z = ZipFile.Open(zip, ZipArchiveMode.Create)
+            Using w As New StreamWriter(z.CreateEntry("notes.txt").Open())
+                w.Write("new")
+            End Using
+        End Using
+        Try
+            Ui.Run(Sub() CType(Ctl(f, "menuItemUpgrade"), ToolStripMenuItem).PerformClick())
+            Assert.True(Ui.WaitUntil(Function() OpenForm(Of LiveUpdateForm)() IsNot Nothing))
+            Ui.Run(Sub()
+                       Dim u = OpenForm(Of LiveUpdateForm)()
+                       Assert.Contains("99.1.", CType(Ctl(u, "lblVersion"), Label).Text)
+                       Assert.Contains("notes.txt", CType(Ctl(u, "lstFiles"), ListBox).Items.Cast(Of String)())
+                       CType(Ctl(u, "btnLater"), Button).PerformClick()
+                   End Sub)
+            Assert.True(File.Exists(pkg))
+            Assert.True(Ui.WaitUntil(Function() OpenForm(Of LiveUpdateForm)() Is Nothing))
+        Finally
+            File.Delete(zip)
+            File.Delete(pkg)
+        End Try
+        CloseMain(f)
+    End Sub
+
+    ' ---- job 7: core module update after the start ----
+
+    <Fact>
+    Public Sub CoreModuleNewerAtTheServiceBecomesCoreModuleAtTheNextStart()
+        Environment.SetEnvironmentVariable("OBROTOR_URL_COREVERSION", V.Base & "vendor/core?v=")
+        Dim coreModule As String = Path.Combine(Folder.AppFolder, "CoreModule.r3")
+        Dim saved As String = coreModule & ".testsave"
+        If File.Exists(coreModule) Then File.Copy(coreModule, saved, True)
+        Try
+            ' The program's module is older (0.5) than the one the service holds (1.2.3.4).
+            V.MakeAssembly(coreModule, "0.5.0.0")
+            V.MakeAssembly(Path.Combine(V.Folder, "vendor", "core", "Core.zip"), "1.2.3.4")
+            ResetCoreHelper()
+            Dim f = NewMain()
+            Dim core As String = Path.Combine(Folder.ObroTorFolder, "Core.zip")
+            Assert.True(Ui.WaitUntil(Function() Not CType(Ctl(f, "bgwAnalyseAppSite"), ComponentModel.BackgroundWorker).IsBusy AndAlso File.Exists(core)))
+            CloseMain(f)
+            ResetCoreHelper()
+            CoreDownloadHelper.Instance()
+            Assert.Equal("1.2.3.4", FileVersionInfo.GetVersionInfo(coreModule).FileVersion)
+        Finally
+            If File.Exists(saved) Then File.Copy(saved, coreModule, True) : File.Delete(saved) Else File.Delete(coreModule)
+            ResetCoreHelper()
+        End Try
+    End Sub
+
+    ' ---- job 8: online search ----
+
+    <Fact>
+    Public Sub SearchOpensTheSearchPageForTheTypedTextOnly()
+        Dim f = NewMain()
+        V.Browsed.Clear()
+        Ui.Run(Sub()
+                   CType(Ctl(f, "txtSearchOut"), Control).Text = "  "
+                   Raise(Ctl(f, "txtSearchOut"), "OnKeyDown", New KeyEventArgs(Keys.Enter))
+                   CType(Ctl(f, "txtSearchOut"), Control).Text = " angry birds "
+                   Raise(Ctl(f, "txtSearchOut"), "OnKeyDown", New KeyEventArgs(Keys.Enter))
+               End Sub)
+        Assert.True(V.WaitBrowsed("http://pages.appsearch.example/pages/0/index?q=angry+birds"))
+        Ui.Run(Sub()
+                   CType(Ctl(f, "txtSearchOut"), Control).Text = "maps"
+                   Click(f, "btnSearchOut")
+                   CType(Ctl(f, "tbSearchOut"), Control).Text = "notes"
+                   Raise(Ctl(f, "tbSearchOut"), "OnKeyDown", New KeyEventArgs(Keys.Enter))
+               End Sub)
+        Assert.True(V.WaitBrowsed("http://pages.appsearch.example/pages/0/index?q=notes"))
+        Assert.Equal(3, V.Browsed.Count)
+        CloseMain(f)
+    End Sub
+
+    ' ---- job 9: reports ----
+
+    <Fact>
+    Public Sub InstallsAreReportedAndMarkedSentOnlyWhenTheServiceAccepted()
+        Dim db = SoftInstallDB.GetInstance()
+        Dim table = CType(GetType(SoftInstallDB).GetField("Table", BindingFlags.NonPublic Or BindingFlags.Instance).GetValue(db), DataTable)
+        Dim id As String = "com.example." & Guid.NewGuid().ToString("N")
+        SyncLock table
+            table.Rows.Add(id, "Example", "1.0", "device1", DateTime.Now, False)
+        End SyncLock
+        Dim f = NewMain()
+        Dim sendTick = Sub() Ui.Run(Sub() Raise(Ctl(f, "tmrSendData"), "OnTick", EventArgs.Empty))
+        Dim idle = Function() Ui.WaitUntil(Function() Not CType(Ctl(f, "bgwSendData"), ComponentModel.BackgroundWorker).IsBusy)
+
+        ' Refused (the service has no such page): the install stays unsent.
+        Environment.SetEnvironmentVariable("OBROTOR_URL_REPORTSOFTINSTALL", V.Base & "vendor/none")
+        sendTick()
+        Threading.Thread.Sleep(300)
+        Assert.True(idle())
+        Assert.Contains(db.GetAllSoftInfo(), Function(r) CType(r, DataRow)("Identifier").ToString() = id)
+
+        Environment.SetEnvironmentVariable("OBROTOR_URL_REPORTSOFTINSTALL", V.Base & "vendor/report/softinstall")
+        sendTick()
+        Dim log As String = Path.Combine(V.Folder, "vendor", "reports", "softinstall.log")
+        Assert.True(Ui.WaitUntil(Function() File.Exists(log) AndAlso File.ReadAllText(log).Contains(id)))
+        Assert.True(idle())
+        Assert.DoesNotContain(db.GetAllSoftInfo(), Function(r) CType(r, DataRow)("Identifier").ToString() = id)
+        CloseMain(f)
+    End Sub
+
+    ' ---- jobs 10, 11: recommend and jailbreak pages; the start's package-installer step ----
+
+    <Fact>
+    Public Sub RecommendAndJailbreakTabsLoadTheirPagesOnce()
+        Dim f = NewMain()
+        Ui.Run(Sub() CType(Ctl(f, "rbtnRecommend"), RadioButton).Checked = True)
+        Assert.True(CBool(Ui.Run(Function() Fld(f, "m_isLoadFeature"))))
+        Assert.Equal("Feature", Ui.Run(Function() Fld(f, "m_state").ToString()))
+        Ui.Run(Sub() CType(Ctl(f, "rbtnJailbreak"), RadioButton).Checked = True)
+        Assert.True(CBool(Ui.Run(Function() Fld(f, "m_isLoadJailbreak"))))
+        Assert.False(Ui.Run(Function() f.IsDisposed))
+        CloseMain(f)
+    End Sub
+
+    ' ---- helpers ----
+
+    Private Shared Function NewMain() As MainForm
+        Return Ui.Run(Function()
+                          Dim f As New MainForm()
+                          f.Show()
+                          Return f
+                      End Function)
+    End Function
+
+    Private Shared Sub CloseMain(f As MainForm)
+        Ui.Run(Sub()
+                   If Not f.IsDisposed Then CType(Ctl(f, "menuItemExit"), ToolStripMenuItem).PerformClick()
+               End Sub)
+    End Sub
+
+    Private Shared Function OpenForm(Of T As Form)() As T
+        Return Application.OpenForms.OfType(Of T)().FirstOrDefault()
+    End Function
+
+    Friend Shared Function Ctl(f As Object, name As String) As Object
+        Dim p = f.GetType().GetProperty(name, BindingFlags.NonPublic Or BindingFlags.Public Or BindingFlags.Instance)
+        If p IsNot Nothing Then Return p.GetValue(f)
+        Return Fld(f, name)
+    End Function
+
+    Friend Shared Function Fld(f As Object, name As String) As Object
+        Dim t As Type = f.GetType()
+        Do While t IsNot Nothing
+            Dim fi = t.GetField(name, BindingFlags.NonPublic Or BindingFlags.Public Or BindingFlags.Instance)
+            If fi IsNot Nothing Then Return fi.GetValue(f)
+            t = t.BaseType
+        Loop
+        Throw New MissingFieldException(name)
+    End Function
+
+    ''' <summary>Raises an event of a control or component the way user input does, through its On... method.</summary>
+    Friend Shared Sub Raise(target As Object, method As String, e As EventArgs)
+        Dim m = target.GetType().GetMethods(BindingFlags.NonPublic Or BindingFlags.Public Or BindingFlags.Instance).First(Function(x) x.Name = method AndAlso x.GetParameters().Length = 1)
+        m.Invoke(target, New Object() {e})
+    End Sub
+
+    Private Shared Sub Click(f As Object, name As String)
+        Raise(Ctl(f, name), "OnClick", EventArgs.Empty)
+    End Sub
+
+    ''' <summary>The next CoreDownloadHelper.Instance() is built anew, as at the next start.</summary>
+    Private Shared Sub ResetCoreHelper()
+        GetType(CoreDownloadHelper).GetField("ThisInstance", BindingFlags.NonPublic Or BindingFlags.Static).SetValue(Nothing, Nothing)
+    End Sub
+End Class
+
+''' <summary>Starts the web stand-in on a free port and a fake default browser recording what it is asked to open.</summary>
+Public Class VendorFixture
+    Implements IDisposable
+
+    Public ReadOnly Folder As String = Path.Combine(Ui.Root, "vendor-stand-in")
+    Public ReadOnly Base As String
+    Private ReadOnly BrowserLog As String = Path.Combine(Ui.Root, "browser.log")
+    Private ReadOnly Server As Process
+
+    Public Sub New()
+        Directory.CreateDirectory(Path.Combine(Folder, "vendor", "update"))
+        Directory.CreateDirectory(Path.Combine(Folder, "vendor", "core"))
+        Dim l As New Sockets.TcpListener(IPAddress.Loopback, 0)
+        l.Start()
+        Base = "http://127.0.0.1:" & CType(l.LocalEndpoint, IPEndPoint).Port & "/"
+        l.Stop()
+        Dim root As String = AppDomain.CurrentDomain.BaseDirectory
+        Do Until File.Exists(Path.Combine(root, "obroTor.slnx"))
+            root = Path.GetDirectoryName(root.TrimEnd("/"c))
+        Loop
+        Dim exe As String = Path.Combine(root, "stubs", "WebServer", "bin", "Debug", "net48", "WebServer.exe")
+        Server = Process.Start(New ProcessStartInfo("mono", """" & exe & """ """ & Folder & """ " & Base) With {.UseShellExecute = False, .RedirectStandardOutput = True})
+        Server.StandardOutput.ReadLine()
+        ' The default browser: xdg-open on the PATH, here one that writes down its argument.
+        Dim bin As String = Path.Combine(Ui.Root, "bin")
+        Directory.CreateDirectory(bin)
+        File.WriteAllText(Path.Combine(bin, "xdg-open"), "#!/bin/sh" & vbLf & "printf '%s\n' ""$1"" >> '" & BrowserLog & "'" & vbLf)
+        Process.Start("chmod", "+x """ & Path.Combine(bin, "xdg-open") & """").WaitForExit()
+        Environment.SetEnvironmentVariable("PATH", bin & ":" & Environment.GetEnvironmentVariable("PATH"))
+    End Sub
+
+    Public ReadOnly Property Browsed As New BrowsedList(Me)
+
+    Public Class BrowsedList
+        Private ReadOnly F As VendorFixture
+        Public Sub New(f As VendorFixture)
+            Me.F = f
+        End Sub
+        Public Function Lines() As String()
+            Return If(File.Exists(F.BrowserLog), File.ReadAllLines(F.BrowserLog), New String() {})
+        End Function
+        Public ReadOnly Property Count As Integer
+            Get
+                Return Lines().Length
+            End Get
+        End Property
+        Public Sub Clear()
+            File.Delete(F.BrowserLog)
+        End Sub
+    End Class
+
+    Public Function WaitBrowsed(url As String) As Boolean
+        Return Ui.WaitUntil(Function() Browsed.Lines().Contains(url), 10000)
+    End Function
+
+    ''' <summary>Builds a small assembly carrying the given file version.</summary>
+    Public Sub MakeAssembly(path As String, version As String)
+        Dim src As String = IO.Path.Combine(Ui.Root, "v" & version & ".cs")
+        File.WriteAllText(src, "[assembly: System.Reflection.AssemblyFileVersion(""" & version & """)] public class C {}")
+        Dim p = Process.Start(New ProcessStartInfo("mcs", "-target:library -out:""" & path & """ """ & src & """") With {.UseShellExecute = False})
+        p.WaitForExit()
+    End Sub
+
+    Public Sub Dispose() Implements IDisposable.Dispose
+        Try
+            Server.Kill()
+        Catch
+        End Try
+    End Sub
+End Class
