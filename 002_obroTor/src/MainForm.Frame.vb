@@ -24,15 +24,8 @@ Partial Public Class MainForm
         menuSet.Show(btnMenu, New Point(0, btnMenu.Height))
     End Sub
 
-    Private Sub menuItemExit_Click(ByVal sender As Object, ByVal e As EventArgs) Handles menuItemExit.Click
-        ExitAPP()
-    End Sub
-
     ''' <summary>Ends the program without the close prompt.</summary>
-    Private Sub ExitAPP()
-        If Not String.IsNullOrEmpty(Me.Error) Then
-            Common.Log(Me.Error)
-        End If
+    Private Sub menuItemExit_Click(ByVal sender As Object, ByVal e As EventArgs) Handles menuItemExit.Click
         _IsClose = True
         mNotifyIcon.Visible = False
         Me.Close()

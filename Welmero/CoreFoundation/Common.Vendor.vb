@@ -24,23 +24,5 @@ Namespace Welmero.CoreFoundation
                 Return WebUrl.CoreVersion
             End Get
         End Property
-
-        ''' <summary>Opens a web address, file or folder with the system's default program; a blank one opens nothing.</summary>
-        Public Shared Sub OpenExplorer(a0 As String)
-            If String.IsNullOrEmpty(a0) Then Return
-            Try
-                Process.Start(New ProcessStartInfo(a0) With {.UseShellExecute = True})
-            Catch ex As Exception
-                LogException(ex.ToString())
-            End Try
-        End Sub
-
-        ''' <summary>The open form of type a0, or Nothing.</summary>
-        Public Shared Function CheckFormExist(a0 As System.Type) As System.Windows.Forms.Form
-            For Each frm As System.Windows.Forms.Form In System.Windows.Forms.Application.OpenForms
-                If frm.GetType() Is a0 Then Return frm
-            Next
-            Return Nothing
-        End Function
     End Class
 End Namespace
