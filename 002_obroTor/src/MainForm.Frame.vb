@@ -7,7 +7,6 @@ Partial Public Class MainForm
     Inherits tbBaseGuiForm
 
     Private Sub MainForm_Shown(ByVal sender As Object, ByVal e As EventArgs) Handles Me.Shown
-        mNotifyIcon.Icon = My.Resources.notifyicon
         m_sizMainFormSize = Me.Size
         m_isFormReady = True
         ' The core module's update check runs once, in the background, after the start.

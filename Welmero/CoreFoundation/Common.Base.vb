@@ -23,6 +23,14 @@ Namespace Welmero.CoreFoundation
             Try
                 Process.Start(path)
             Catch ex As Exception
+                ' Mono's shell start finds no handler here; the desktop's opener takes the address.
+                If Environment.OSVersion.Platform = PlatformID.Unix Then
+                    Try
+                        Process.Start(New ProcessStartInfo("xdg-open", ControlChars.Quote & path & ControlChars.Quote) With {.UseShellExecute = False})
+                        Return
+                    Catch
+                    End Try
+                End If
                 LogException(ex)
             End Try
         End Sub

@@ -23,8 +23,11 @@ Public Class FrameTests
     Public Sub CloseAsksThenKeepsInTrayAndRemembers_TrayRestores_ExitEnds()
         File.Delete(Folder.ConfigIniFile)
         Dim f = NewMain()
-        Ui.Run(Sub() Click(f, "btn_minimize"))
-        Assert.Equal(FormWindowState.Minimized, Ui.Run(Function() f.WindowState))
+        ' Without a window manager (Xvfb) the window can't go to the taskbar: the state asked of it is checked.
+        Assert.Equal(FormWindowState.Minimized, Ui.Run(Function()
+                                                            Click(f, "btn_minimize")
+                                                            Return CType(GetType(Form).GetField("window_state", BindingFlags.NonPublic Or BindingFlags.Instance).GetValue(f), FormWindowState)
+                                                        End Function))
         Ui.Run(Sub() Raise(Ctl(f, "mNotifyIcon"), "OnMouseDoubleClick", New MouseEventArgs(MouseButtons.Left, 2, 0, 0, 0)))
         Assert.True(Ui.Run(Function() f.Visible AndAlso f.WindowState = FormWindowState.Normal))
 
