@@ -1,48 +1,44 @@
-Imports System.IO
-
 Namespace Welmero.CoreFoundation
     ''' <summary>
-    ''' The local table of installs (one row per app installed onto a device), a DataTable saved as
-    ''' XML in the data folder.
+    ''' The apps installed onto devices (a DataTable saved as XML in the data folder), with a mark for
+    ''' the records already reported.
     ''' </summary>
     Partial Public Class SoftInstallDB
-        Private Shared ThisInstance As SoftInstallDB
-        Private Shared ReadOnly SynObject As New Object
-        Protected ReadOnly Table As DataTable
-
-        Private Sub New()
-            Table = New DataTable("SoftInstall")
-            Table.Columns.Add("Identifier", GetType(String))
-            Table.Columns.Add("Name", GetType(String))
-            Table.Columns.Add("Version", GetType(String))
-            Table.Columns.Add("Device", GetType(String))
-            Table.Columns.Add("InstallTime", GetType(DateTime))
-            Table.Columns.Add("Uploaded", GetType(Boolean))
-            Try
-                If File.Exists(DataFile) Then Table.ReadXml(DataFile)
-            Catch ex As Exception
-                Common.LogException(ex.ToString())
-            End Try
-        End Sub
-
-        Private Shared ReadOnly Property DataFile As String
-            Get
-                Return Path.Combine(Folder.ObroTorFolder, "SoftInstallDB.xml")
-            End Get
-        End Property
-
-        Public Sub SaveDataTable()
-            SyncLock Table
-                Folder.CheckFolder(Path.GetDirectoryName(DataFile))
-                Table.WriteXml(DataFile, XmlWriteMode.WriteSchema)
-            End SyncLock
-        End Sub
+        Private Shared _instance As SoftInstallDB
+        Private ReadOnly _table As DataTable = Database.LoadTable("SoftInstall", "Identifier", "Name", "Version", "PhoneIdentifier", "InstallTime", "Uploaded")
 
         Public Shared Function GetInstance() As SoftInstallDB
-            SyncLock SynObject
-                If ThisInstance Is Nothing Then ThisInstance = New SoftInstallDB()
-                Return ThisInstance
+            If _instance Is Nothing Then _instance = New SoftInstallDB()
+            Return _instance
+        End Function
+
+        Public Sub AddSoftInfo(info As PackageInfo, phoneIdentifier As String)
+            SyncLock _table
+                _table.Rows.Add(info.Identifier, info.Name, info.Version, phoneIdentifier, DateTime.Now.ToString("s"), "0")
+                SaveDataTable()
+            End SyncLock
+        End Sub
+
+        ''' <summary>The records not yet reported.</summary>
+        Public Function GetAllSoftInfo() As Object()
+            SyncLock _table
+                Return (From row As DataRow In _table.Rows Where CStr(row("Uploaded")) = "0").ToArray()
             End SyncLock
         End Function
+
+        Public Sub UpdateUploadedSoftInfo(arr As Object())
+            SyncLock _table
+                For Each row As DataRow In arr
+                    row("Uploaded") = "1"
+                Next
+                SaveDataTable()
+            End SyncLock
+        End Sub
+
+        Public Sub SaveDataTable()
+            SyncLock _table
+                Database.SaveTable(_table)
+            End SyncLock
+        End Sub
     End Class
 End Namespace

@@ -204,28 +204,21 @@ Public Class FrameTests
     <Fact>
     Public Sub InstallsAreReportedAndMarkedSentOnlyWhenTheServiceAccepted()
         Dim db = SoftInstallDB.GetInstance()
-        Dim table = CType(GetType(SoftInstallDB).GetField("Table", BindingFlags.NonPublic Or BindingFlags.Instance).GetValue(db), DataTable)
         Dim id As String = "com.example." & Guid.NewGuid().ToString("N")
-        SyncLock table
-            table.Rows.Add(id, "Example", "1.0", "device1", DateTime.Now, False)
-        End SyncLock
-        Dim f = NewMain()
-        Dim sendTick = Sub() Ui.Run(Sub() Raise(Ctl(f, "tmrSendData"), "OnTick", EventArgs.Empty))
-        Dim idle = Function() Ui.WaitUntil(Function() Not CType(Ctl(f, "bgwSendData"), ComponentModel.BackgroundWorker).IsBusy)
-
+        db.AddSoftInfo(New PackageInfo With {.Identifier = id, .Name = "Example", .Version = "1.0"}, "device1")
+        ' The send timer runs from the start (the device manager's connect).
         ' Refused (the service has no such page): the install stays unsent.
         Environment.SetEnvironmentVariable("OBROTOR_URL_REPORTSOFTINSTALL", V.Base & "vendor/none")
-        sendTick()
-        Threading.Thread.Sleep(300)
-        Assert.True(idle())
+        Dim f = NewMain()
+        Assert.True(Ui.Run(Function() CType(Ctl(f, "tmrSendData"), Timer).Enabled))
+        Threading.Thread.Sleep(2500)
+        Assert.True(Ui.WaitUntil(Function() Not CType(Ctl(f, "bgwSendData"), ComponentModel.BackgroundWorker).IsBusy))
         Assert.Contains(db.GetAllSoftInfo(), Function(r) CType(r, DataRow)("Identifier").ToString() = id)
 
         Environment.SetEnvironmentVariable("OBROTOR_URL_REPORTSOFTINSTALL", V.Base & "vendor/report/softinstall")
-        sendTick()
         Dim log As String = Path.Combine(V.Folder, "vendor", "reports", "softinstall.log")
         Assert.True(Ui.WaitUntil(Function() File.Exists(log) AndAlso File.ReadAllText(log).Contains(id)))
-        Assert.True(idle())
-        Assert.DoesNotContain(db.GetAllSoftInfo(), Function(r) CType(r, DataRow)("Identifier").ToString() = id)
+        Assert.True(Ui.WaitUntil(Function() Not db.GetAllSoftInfo().Any(Function(r) CType(r, DataRow)("Identifier").ToString() = id)))
         CloseMain(f)
     End Sub
 
