@@ -44,10 +44,12 @@ Namespace Welmero.Components
         End Sub
 
         Protected Overrides Sub OnFormClosing(e As System.Windows.Forms.FormClosingEventArgs)
+            ' The FormClosing handlers (a close prompt) decide first; the shutdown runs only for a close that goes on.
+            MyBase.OnFormClosing(e)
+            If e.Cancel Then Return
             Dim cancel As Boolean = e.Cancel
             Me.BeforeFormClose(cancel)
             e.Cancel = cancel
-            MyBase.OnFormClosing(e)
         End Sub
     End Class
 End Namespace

@@ -42,6 +42,8 @@ Public Class FrameTests
                End Sub)
         Assert.True(Ui.WaitUntil(Function() Not f.Visible AndAlso Not f.IsDisposed))
         Assert.Equal(1, ExitForm.CloseSetting)
+        ' Kept running: the shutdown (BeforeFormClose) has not run, its timers go on.
+        Assert.True(Ui.Run(Function() CType(Ctl(f, "tmrSendData"), Timer).Enabled))
 
         ' The tray's "Show main" brings it back; the next close uses the stored choice, no prompt.
         Ui.Run(Sub() CType(Ctl(f, "menuItemShowMain"), ToolStripMenuItem).PerformClick())
