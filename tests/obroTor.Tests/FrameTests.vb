@@ -224,11 +224,20 @@ Public Class FrameTests
         CloseMain(f)
     End Sub
 
-    ' ---- jobs 10, 11: recommend and jailbreak pages; the start's package-installer step ----
+    ' ---- jobs 11, 10: the start's package-installer step; recommend and jailbreak pages ----
 
     <Fact>
-    Public Sub RecommendAndJailbreakTabsLoadTheirPagesOnce()
-        Dim f = NewMain()
+    Public Sub PackageInstallerStepWithoutSandBoxAndTheRecommendAndJailbreakTabs()
+        ' The Package Installer step of OnShown runs with the setting on and no SandBox.dll.
+        IniClass.SetIniSectionKey("Setting", "OpenPkgInstaller", "1", Folder.ConfigIniFile)
+        Assert.False(File.Exists(Path.Combine(Folder.AppFolder, "SandBox.dll")))
+        Dim f As MainForm
+        Try
+            f = NewMain()
+            Assert.True(Ui.WaitUntil(Function() CBool(Fld(f, "InitFinished"))))
+        Finally
+            IniClass.SetIniSectionKey("Setting", "OpenPkgInstaller", "0", Folder.ConfigIniFile)
+        End Try
         Ui.Run(Sub() CType(Ctl(f, "rbtnRecommend"), RadioButton).Checked = True)
         Assert.True(CBool(Ui.Run(Function() Fld(f, "m_isLoadFeature"))))
         Assert.Equal("Feature", Ui.Run(Function() Fld(f, "m_state").ToString()))
