@@ -25,49 +25,51 @@ Public Class FrameTests
         Dim f = NewMain()
         ' Without a window manager (Xvfb) the window can't go to the taskbar: the state asked of it is checked.
         Assert.Equal(FormWindowState.Minimized, Ui.Run(Function()
-                                                            Click(f, "btn_minimize")
+                                                            Click(f.btn_minimize)
                                                             Return CType(GetType(Form).GetField("window_state", BindingFlags.NonPublic Or BindingFlags.Instance).GetValue(f), FormWindowState)
                                                         End Function))
-        Ui.Run(Sub() Raise(Ctl(f, "mNotifyIcon"), "OnMouseDoubleClick", New MouseEventArgs(MouseButtons.Left, 2, 0, 0, 0)))
+        Ui.Run(Sub() Raise(f.mNotifyIcon, "OnMouseDoubleClick", New MouseEventArgs(MouseButtons.Left, 2, 0, 0, 0)))
         Assert.True(Ui.Run(Function() f.Visible AndAlso f.WindowState = FormWindowState.Normal))
 
         ' The close button asks; "keep running" with "remember" hides the window.
-        Ui.Run(Sub() f.BeginInvoke(New Action(Sub() Click(f, "btn_close"))))
+        Ui.Run(Sub() f.BeginInvoke(New Action(Sub() Click(f.btn_close))))
         Assert.True(Ui.WaitUntil(Function() OpenForm(Of ExitForm)() IsNot Nothing))
         Ui.Run(Sub()
                    Dim ex = OpenForm(Of ExitForm)()
-                   CType(Ctl(ex, "rdbTray"), RadioButton).Checked = True
-                   CType(Ctl(ex, "chkRemember"), CheckBox).Checked = True
-                   CType(Ctl(ex, "btnOK"), Button).PerformClick()
+                   ex.rdbTray.Checked = True
+                   ex.chkRemember.Checked = True
+                   ex.btnOK.PerformClick()
                End Sub)
         Assert.True(Ui.WaitUntil(Function() Not f.Visible AndAlso Not f.IsDisposed))
         Assert.Equal(1, ExitForm.CloseSetting)
         ' Kept running: the shutdown (BeforeFormClose) has not run, its timers go on.
-        Assert.True(Ui.Run(Function() CType(Ctl(f, "tmrSendData"), Timer).Enabled))
+        Assert.True(Ui.Run(Function() f.tmrSendData.Enabled))
 
         ' The tray's "Show main" brings it back; the next close uses the stored choice, no prompt.
-        Ui.Run(Sub() CType(Ctl(f, "menuItemShowMain"), ToolStripMenuItem).PerformClick())
+        Ui.Run(Sub() f.menuItemShowMain.PerformClick())
         Assert.True(Ui.Run(Function() f.Visible))
-        Ui.Run(Sub() Click(f, "btn_close"))
+        Ui.Run(Sub() Click(f.btn_close))
         Assert.Null(Ui.Run(Function() OpenForm(Of ExitForm)()))
         Assert.True(Ui.Run(Function() Not f.Visible AndAlso Not f.IsDisposed))
 
-        ' The tray's Exit ends the program without the prompt, through BeforeFormClose.
-        Ui.Run(Sub() CType(Ctl(f, "menuItemExit"), ToolStripMenuItem).PerformClick())
+        ' The tray's Exit ends the program without the prompt, through BeforeFormClose (which removes tmp.dat).
+        Dim tmp As String = Path.Combine(Path.GetDirectoryName(GetType(MainForm).Assembly.Location), "tmp.dat")
+        File.WriteAllText(tmp, "")
+        Ui.Run(Sub() f.menuItemExit.PerformClick())
         Assert.True(Ui.Run(Function() f.IsDisposed))
-        Assert.False(Ui.Run(Function() CType(Ctl(f, "tmrUpgrade"), Timer).Enabled))
+        Assert.False(File.Exists(tmp))
     End Sub
 
     <Fact>
     Public Sub ClosePromptCancelKeepsTheWindowAndStoresNothing()
         File.Delete(Folder.ConfigIniFile)
         Dim f = NewMain()
-        Ui.Run(Sub() f.BeginInvoke(New Action(Sub() Click(f, "btn_close"))))
+        Ui.Run(Sub() f.BeginInvoke(New Action(Sub() Click(f.btn_close))))
         Assert.True(Ui.WaitUntil(Function() OpenForm(Of ExitForm)() IsNot Nothing))
         Ui.Run(Sub()
                    Dim ex = OpenForm(Of ExitForm)()
-                   CType(Ctl(ex, "chkRemember"), CheckBox).Checked = True
-                   CType(Ctl(ex, "btnCancel"), Button).PerformClick()
+                   ex.chkRemember.Checked = True
+                   ex.btnCancel.PerformClick()
                End Sub)
         Assert.True(Ui.WaitUntil(Function() OpenForm(Of ExitForm)() Is Nothing))
         Assert.True(Ui.Run(Function() f.Visible))
@@ -80,17 +82,17 @@ Public Class FrameTests
     <Fact>
     Public Sub MenuButtonShowsMenuAndItsPagesOpenInTheBrowser()
         Dim f = NewMain()
-        Ui.Run(Sub() Click(f, "btnMenu"))
-        Assert.True(Ui.Run(Function() CType(Ctl(f, "menuSet"), ContextMenuStrip).Visible))
-        Ui.Run(Sub() CType(Ctl(f, "menuSet"), ContextMenuStrip).Close())
+        Ui.Run(Sub() Click(f.btnMenu))
+        Assert.True(Ui.Run(Function() f.menuSet.Visible))
+        Ui.Run(Sub() f.menuSet.Close())
 
         Environment.SetEnvironmentVariable("OBROTOR_URL_BBS", V.Base & "bbs")
         Environment.SetEnvironmentVariable("OBROTOR_URL_WEIBO", Nothing)
         V.Browsed.Clear()
-        Ui.Run(Sub() CType(Ctl(f, "menuItemBBS2"), ToolStripMenuItem).PerformClick())
+        Ui.Run(Sub() f.menuItemBBS2.PerformClick())
         Assert.True(V.WaitBrowsed(V.Base & "bbs"))
         ' A blank address opens nothing and ends nothing.
-        Ui.Run(Sub() CType(Ctl(f, "menuItemWeibo"), ToolStripMenuItem).PerformClick())
+        Ui.Run(Sub() f.menuItemWeibo.PerformClick())
         Threading.Thread.Sleep(500)
         Assert.Equal(1, V.Browsed.Count)
         Assert.False(Ui.Run(Function() f.IsDisposed))
@@ -100,12 +102,13 @@ Public Class FrameTests
     <Fact>
     Public Sub LogoShowsAboutWithNameAndVersion()
         Dim f = NewMain()
-        Ui.Run(Sub() f.BeginInvoke(New Action(Sub() Click(f, "btntbLiteAbout"))))
+        Ui.Run(Sub() f.BeginInvoke(New Action(Sub() Click(f.btntbLiteAbout))))
         Assert.True(Ui.WaitUntil(Function() OpenForm(Of AboutForm)() IsNot Nothing))
         Ui.Run(Sub()
                    Dim a = OpenForm(Of AboutForm)()
-                   Assert.Contains(GetType(MainForm).Assembly.GetName().Version.ToString(), CType(Ctl(a, "lblVersion"), Label).Text)
-                   CType(Ctl(a, "btnOK"), Button).PerformClick()
+                   Assert.Equal("obroTor", a.lblName.Text)
+                   Assert.Contains(GetType(MainForm).Assembly.GetName().Version.ToString(), a.lblVersion.Text)
+                   a.btnOK.PerformClick()
                End Sub)
         Assert.True(Ui.WaitUntil(Function() OpenForm(Of AboutForm)() Is Nothing))
         CloseMain(f)
@@ -121,8 +124,8 @@ Public Class FrameTests
         Dim f = NewMain()
 
         ' Nothing newer at the service: no package, no update dialog, the tray icon stops turning.
-        Ui.Run(Sub() CType(Ctl(f, "menuItemUpgrade2"), ToolStripMenuItem).PerformClick())
-        Assert.True(Ui.WaitUntil(Function() Not CType(Ctl(f, "bgwCheckUpdate"), ComponentModel.BackgroundWorker).IsBusy))
+        Ui.Run(Sub() f.menuItemUpgrade2.PerformClick())
+        Assert.True(Ui.WaitUntil(Function() Not f.bgwCheckUpdate.IsBusy))
         Assert.False(File.Exists(pkg))
         Assert.Null(Ui.Run(Function() OpenForm(Of LiveUpdateForm)()))
 
@@ -134,13 +137,13 @@ Public Class FrameTests
             End Using
         End Using
         Try
-            Ui.Run(Sub() CType(Ctl(f, "menuItemUpgrade"), ToolStripMenuItem).PerformClick())
+            Ui.Run(Sub() f.menuItemUpgrade.PerformClick())
             Assert.True(Ui.WaitUntil(Function() OpenForm(Of LiveUpdateForm)() IsNot Nothing))
             Ui.Run(Sub()
                        Dim u = OpenForm(Of LiveUpdateForm)()
-                       Assert.Contains("99.1.", CType(Ctl(u, "lblVersion"), Label).Text)
-                       Assert.Contains("notes.txt", CType(Ctl(u, "lstFiles"), ListBox).Items.Cast(Of String)())
-                       CType(Ctl(u, "btnLater"), Button).PerformClick()
+                       Assert.Contains("99.1.", u.lblVersion.Text)
+                       Assert.Contains("notes.txt", u.lstFiles.Items.Cast(Of String)())
+                       u.btnLater.PerformClick()
                    End Sub)
             Assert.True(File.Exists(pkg))
             Assert.True(Ui.WaitUntil(Function() OpenForm(Of LiveUpdateForm)() Is Nothing))
@@ -166,7 +169,7 @@ Public Class FrameTests
             ResetCoreHelper()
             Dim f = NewMain()
             Dim core As String = Path.Combine(Folder.ObroTorFolder, "Core.zip")
-            Assert.True(Ui.WaitUntil(Function() Not CType(Ctl(f, "bgwAnalyseAppSite"), ComponentModel.BackgroundWorker).IsBusy AndAlso File.Exists(core)))
+            Assert.True(Ui.WaitUntil(Function() Not f.bgwAnalyseAppSite.IsBusy AndAlso File.Exists(core)))
             CloseMain(f)
             ResetCoreHelper()
             CoreDownloadHelper.Instance()
@@ -184,17 +187,17 @@ Public Class FrameTests
         Dim f = NewMain()
         V.Browsed.Clear()
         Ui.Run(Sub()
-                   CType(Ctl(f, "txtSearchOut"), Control).Text = "  "
-                   Raise(Ctl(f, "txtSearchOut"), "OnKeyDown", New KeyEventArgs(Keys.Enter))
-                   CType(Ctl(f, "txtSearchOut"), Control).Text = " angry birds "
-                   Raise(Ctl(f, "txtSearchOut"), "OnKeyDown", New KeyEventArgs(Keys.Enter))
+                   f.txtSearchOut.Text = "  "
+                   Raise(f.txtSearchOut, "OnKeyDown", New KeyEventArgs(Keys.Enter))
+                   f.txtSearchOut.Text = " angry birds "
+                   Raise(f.txtSearchOut, "OnKeyDown", New KeyEventArgs(Keys.Enter))
                End Sub)
         Assert.True(V.WaitBrowsed("http://pages.appsearch.example/pages/0/index?q=angry+birds"))
         Ui.Run(Sub()
-                   CType(Ctl(f, "txtSearchOut"), Control).Text = "maps"
-                   Click(f, "btnSearchOut")
-                   CType(Ctl(f, "tbSearchOut"), Control).Text = "notes"
-                   Raise(Ctl(f, "tbSearchOut"), "OnKeyDown", New KeyEventArgs(Keys.Enter))
+                   f.txtSearchOut.Text = "maps"
+                   Click(f.btnSearchOut)
+                   f.tbSearchOut.Text = "notes"
+                   Raise(f.tbSearchOut, "OnKeyDown", New KeyEventArgs(Keys.Enter))
                End Sub)
         Assert.True(V.WaitBrowsed("http://pages.appsearch.example/pages/0/index?q=notes"))
         Assert.Equal(3, V.Browsed.Count)
@@ -212,9 +215,9 @@ Public Class FrameTests
         ' Refused (the service has no such page): the install stays unsent.
         Environment.SetEnvironmentVariable("OBROTOR_URL_REPORTSOFTINSTALL", V.Base & "vendor/none")
         Dim f = NewMain()
-        Assert.True(Ui.Run(Function() CType(Ctl(f, "tmrSendData"), Timer).Enabled))
+        Assert.True(Ui.Run(Function() f.tmrSendData.Enabled))
         Threading.Thread.Sleep(2500)
-        Assert.True(Ui.WaitUntil(Function() Not CType(Ctl(f, "bgwSendData"), ComponentModel.BackgroundWorker).IsBusy))
+        Assert.True(Ui.WaitUntil(Function() Not f.bgwSendData.IsBusy))
         Assert.Contains(db.GetAllSoftInfo(), Function(r) CType(r, DataRow)("Identifier").ToString() = id)
 
         Environment.SetEnvironmentVariable("OBROTOR_URL_REPORTSOFTINSTALL", V.Base & "vendor/report/softinstall")
@@ -238,10 +241,10 @@ Public Class FrameTests
         Finally
             IniClass.SetIniSectionKey("Setting", "OpenPkgInstaller", "0", Folder.ConfigIniFile)
         End Try
-        Ui.Run(Sub() CType(Ctl(f, "rbtnRecommend"), RadioButton).Checked = True)
+        Ui.Run(Sub() f.rbtnRecommend.Checked = True)
         Assert.True(CBool(Ui.Run(Function() Fld(f, "m_isLoadFeature"))))
         Assert.Equal("Feature", Ui.Run(Function() Fld(f, "m_state").ToString()))
-        Ui.Run(Sub() CType(Ctl(f, "rbtnJailbreak"), RadioButton).Checked = True)
+        Ui.Run(Sub() f.rbtnJailbreak.Checked = True)
         Assert.True(CBool(Ui.Run(Function() Fld(f, "m_isLoadJailbreak"))))
         Assert.False(Ui.Run(Function() f.IsDisposed))
         CloseMain(f)
@@ -259,18 +262,12 @@ Public Class FrameTests
 
     Private Shared Sub CloseMain(f As MainForm)
         Ui.Run(Sub()
-                   If Not f.IsDisposed Then CType(Ctl(f, "menuItemExit"), ToolStripMenuItem).PerformClick()
+                   If Not f.IsDisposed Then f.menuItemExit.PerformClick()
                End Sub)
     End Sub
 
     Private Shared Function OpenForm(Of T As Form)() As T
         Return Application.OpenForms.OfType(Of T)().FirstOrDefault()
-    End Function
-
-    Friend Shared Function Ctl(f As Object, name As String) As Object
-        Dim p = f.GetType().GetProperty(name, BindingFlags.NonPublic Or BindingFlags.Public Or BindingFlags.Instance)
-        If p IsNot Nothing Then Return p.GetValue(f)
-        Return Fld(f, name)
     End Function
 
     Friend Shared Function Fld(f As Object, name As String) As Object
@@ -289,8 +286,8 @@ Public Class FrameTests
         m.Invoke(target, New Object() {e})
     End Sub
 
-    Private Shared Sub Click(f As Object, name As String)
-        Raise(Ctl(f, name), "OnClick", EventArgs.Empty)
+    Private Shared Sub Click(c As Control)
+        Raise(c, "OnClick", EventArgs.Empty)
     End Sub
 
     ''' <summary>The next CoreDownloadHelper.Instance() is built anew, as at the next start.</summary>
