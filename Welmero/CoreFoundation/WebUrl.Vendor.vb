@@ -63,13 +63,6 @@ Namespace Welmero.CoreFoundation
             End Get
         End Property
 
-        ''' <summary>Account service for the 115 sign-in (reply: "account\npassword").</summary>
-        Public Shared ReadOnly Property AccountService As String
-            Get
-                Return Setting("AccountService")
-            End Get
-        End Property
-
         Private Shared Function Setting(name As String) As String
             Dim value As String = Environment.GetEnvironmentVariable("OBROTOR_URL_" & name.ToUpperInvariant())
             If String.IsNullOrEmpty(value) Then

@@ -1,9 +1,8 @@
 ' Stand-in for the vendor's web services (not the real ones): the program's version check and its
-' update packages, the core module's version check and Core.zip, the report uploads and the
-' account service for the 115 sign-in. Every reply is computed from the request and the folder:
+' update packages, the core module's version check and Core.zip, and the report uploads. Every
+' reply is computed from the request and the folder:
 '   <folder>/vendor/update/<name>_<x.y.z>.zip   program packages; the highest version is offered
 '   <folder>/vendor/core/Core.zip               the core module (an assembly); its FileVersion is offered
-'   <folder>/vendor/accounts.txt                "account<TAB>password" lines for the account service
 '   <folder>/vendor/reports/<kind>.log          every report received is appended here
 Imports System.Net
 Imports System.IO
@@ -102,24 +101,8 @@ Partial Public Module Program
             Return True
         End If
 
-        If rest = "account" Then
-            ' Gives the accounts of accounts.txt in turn, one per request: "account\npassword".
-            Dim f As String = IO.Path.Combine(root, "accounts.txt")
-            Dim lines = If(File.Exists(f), File.ReadAllLines(f).Where(Function(l) l.Contains(vbTab)).ToArray(), New String() {})
-            If lines.Length = 0 Then
-                Reply(ctx, 404, "text/plain", "")
-            Else
-                Dim i As Integer = Threading.Interlocked.Increment(accountTurn) - 1
-                Dim parts = lines(i Mod lines.Length).Split(New Char() {ControlChars.Tab}, 2)
-                Reply(ctx, 200, "text/plain", parts(0) & vbLf & parts(1))
-            End If
-            Return True
-        End If
-
         Return False
     End Function
-
-    Private accountTurn As Integer
 
     Private Function ParseVersion(s As String) As Version
         If String.IsNullOrEmpty(s) Then Return Nothing
