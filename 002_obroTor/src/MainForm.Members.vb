@@ -28,13 +28,6 @@ Partial Public Class MainForm
         Return Nothing
     End Function
 
-    Private Sub OpenWebUrl(url As String, isFormAtStartup As Boolean)
-    End Sub
-
-    Private Function IsWinxp(frm As Form) As Boolean
-        Return Nothing
-    End Function
-
     Private Sub lstDownloaded_CellDoubleClick(sender As Object, e As DataGridViewCellEventArgs)
     End Sub
 
@@ -63,22 +56,8 @@ Partial Public Class MainForm
         Return Nothing
     End Function
 
-    Private Sub RefreshPage(state As PageState)
-    End Sub
-
     Private Sub ShowFileSharing(b As Boolean)
     End Sub
-
-    Private Sub LoadJailbreakData()
-    End Sub
-
-    Private Function CheckMobileClientUpgrade() As Boolean
-        Return Nothing
-    End Function
-
-    Private Function GetParentProcess() As Object
-        Return Nothing
-    End Function
 
     Private Sub ShowForm(frm As Form)
     End Sub

@@ -1,6 +1,5 @@
 Namespace Welmero.CoreFoundation
     Partial Public Class Common
-        Public Shared Property REQ_GET_VERSION_URL_PREFIX As String
         Public Shared Function DecryptDES(a0 As String, a1 As String, a2 As String) As String
             Return Nothing
         End Function

@@ -16,6 +16,7 @@ Partial Public Module Program
         Console.WriteLine("listening on " & prefix & " serving " & folder)
         RegisterHandlers()
         RegisterShare115()
+        RegisterVendor()
         Do
             Dim ctx As HttpListenerContext = listener.GetContext()
             Threading.ThreadPool.QueueUserWorkItem(Sub() Serve(ctx, folder))
