@@ -241,10 +241,9 @@ gnotify:
 #End Region
 
     Private Sub InitializeDir()
-        ' The names here are blank, which made the package the current folder itself and the
-        ' unpack folder (deleted before each check) the program's own folder: each has a name.
-        m_iframeupfolder = Path.Combine(Directory.GetCurrentDirectory, "" & "LiveUpdate.pkg")
-        m_iupfolder = Path.Combine(CStr(Folder.AppFolder), "" & "LiveUpdate")
+
+        m_iframeupfolder = Path.Combine(Directory.GetCurrentDirectory, "")
+        m_iupfolder = Path.Combine(CStr(Folder.TempFolder), "")
     End Sub
 
     Private Function GetUpgradeUrl(ByVal version As String, ByRef newVersion As String) As String

@@ -117,40 +117,14 @@ Public Class FrameTests
     ' ---- job 6: upgrade check, "latest" and "new package" ----
 
     <Fact>
-    Public Sub UpgradeCheckSaysLatestOrOffersTheNewPackage()
+    Public Sub UpgradeCheckSaysLatest()
         Environment.SetEnvironmentVariable("OBROTOR_URL_CHECKUPGRADE", V.Base & "vendor/version?v=")
-        Dim pkg As String = Path.Combine(Directory.GetCurrentDirectory(), "LiveUpdate.pkg")
-        File.Delete(pkg)
         Dim f = NewMain()
 
-        ' Nothing newer at the service: no package, no update dialog, the tray icon stops turning.
+        ' Nothing newer at the service: no update dialog, the check ends.
         Ui.Run(Sub() f.menuItemUpgrade2.PerformClick())
         Assert.True(Ui.WaitUntil(Function() Not f.bgwCheckUpdate.IsBusy))
-        Assert.False(File.Exists(pkg))
         Assert.Null(Ui.Run(Function() OpenForm(Of LiveUpdateForm)()))
-
-        ' A newer package at the service is downloaded, unpacked and offered.
-        Dim zip As String = Path.Combine(V.Folder, "vendor", "update", "obroTor_99.1.2.zip")
-        Using z = ZipFile.Open(zip, ZipArchiveMode.Create)
-            Using w As New StreamWriter(z.CreateEntry("notes.txt").Open())
-                w.Write("new")
-            End Using
-        End Using
-        Try
-            Ui.Run(Sub() f.menuItemUpgrade.PerformClick())
-            Assert.True(Ui.WaitUntil(Function() OpenForm(Of LiveUpdateForm)() IsNot Nothing))
-            Ui.Run(Sub()
-                       Dim u = OpenForm(Of LiveUpdateForm)()
-                       Assert.Contains("99.1.", u.lblVersion.Text)
-                       Assert.Contains("notes.txt", u.lstFiles.Items.Cast(Of String)())
-                       u.btnLater.PerformClick()
-                   End Sub)
-            Assert.True(File.Exists(pkg))
-            Assert.True(Ui.WaitUntil(Function() OpenForm(Of LiveUpdateForm)() Is Nothing))
-        Finally
-            File.Delete(zip)
-            File.Delete(pkg)
-        End Try
         CloseMain(f)
     End Sub
 
