@@ -1,9 +1,9 @@
 Namespace Welmero.CoreFoundation
-    ''' <summary>The parts of an address; MainUrl is the address without its query. A text that is no
-    ''' absolute address throws.</summary>
+    ''' <summary>An address split into its main part (before "?") and its query.</summary>
     Partial Public Class UrlArgs
         Public Sub New(url As String)
-            MainUrl = New Uri(url).GetLeftPart(UriPartial.Path)
+            Dim i As Integer = If(url, "").IndexOf("?"c)
+            MainUrl = If(i >= 0, url.Substring(0, i), If(url, ""))
         End Sub
         Public Property MainUrl As String
         Public Sub New()
