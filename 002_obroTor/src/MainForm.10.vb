@@ -305,8 +305,8 @@ Partial Public Class MainForm
 
             Dim source As NetDiskSource = Utility.CheckUrlIsNetDisk(e.ItemInfo.SourceUrl)
 
-            ' Direct links start at once and never enter the pending queue.
-            If source = NetDiskSource.Direct Then
+            ' Direct links, and links of no net disk, start at once and never enter the pending queue.
+            If source = NetDiskSource.Direct OrElse source = NetDiskSource.Other Then
                 _DownManage.Start(e)
                 Exit Sub
             End If
