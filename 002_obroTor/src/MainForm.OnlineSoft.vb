@@ -289,6 +289,7 @@ Partial Public Class MainForm
         ' are neither stored nor added to the grid.
         If Not Me._dicPackage.ContainsKey(identifier) Then
             Me._dicPackage.Add(identifier, pkg)
+            Me.m_dicSoftPackage(pkg.PackagePath) = pkg
             Dim di As New Dictionary(Of String, FileSharingPackageInfo)
             di.Add(identifier, pkg)
             Me.AddPackagesToGrid(di)

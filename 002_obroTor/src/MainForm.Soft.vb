@@ -16,6 +16,7 @@ Partial Public Class MainForm
         If _dicSoftDgvEX Is Nothing Then _dicSoftDgvEX = New Dictionary(Of String, tbDataGridViewEX)
         If _dicInstallHelper Is Nothing Then _dicInstallHelper = New Dictionary(Of String, iPhoneInstallHelper)
         If _dicPackage Is Nothing Then _dicPackage = New Dictionary(Of String, FileSharingPackageInfo)
+        If m_dicSoftPackage Is Nothing Then m_dicSoftPackage = New Dictionary(Of String, FileSharingPackageInfo)
         If txtOutNum Is Nothing Then txtOutNum = New TextBox()
         If txtStatus Is Nothing Then txtStatus = New TextBox()
         iShortTextLen = btnSelectDeviceDownload.Width - 40
@@ -231,6 +232,9 @@ Partial Public Class MainForm
         If grid Is dgvSoft Then
             For Each key As String In _dicPackage.Keys.ToList()
                 If dgvSoft.FindRow(_dicPackage(key).PackagePath) Is Nothing Then _dicPackage.Remove(key)
+            Next
+            For Each pkgPath As String In m_dicSoftPackage.Keys.ToList()
+                If dgvSoft.FindRow(pkgPath) Is Nothing Then m_dicSoftPackage.Remove(pkgPath)
             Next
         End If
         RefreshSoftGrid(grid)
