@@ -27,8 +27,4 @@ Partial Public Class MainForm
         End If
     End Sub
 
-    Private Function GetMaxDownloadCount() As Integer
-        Return IniSetting.GetMaxDownloadCount()
-    End Function
-
 End Class

@@ -51,16 +51,9 @@ Namespace Welmero.CoreFoundation
             SetBool("LinkIPA", value)
         End Sub
 
-        ''' <summary>The download manager's number of simultaneous tasks, 3 until one is saved.</summary>
-        Public Shared Function GetMaxDownloadCount() As Integer
-            Dim count As Integer
-            If Integer.TryParse(IniClass.GetIniSectionKey(Section, "MaxDownloadCount", Folder.ConfigIniFile), count) AndAlso count > 0 Then
-                Return count
-            End If
-            Return 3
-        End Function
+        ''' <summary>The download manager's number of simultaneous tasks, read by GetMaxDownloadCount.</summary>
         Public Shared Sub SetMaxDownloadCount(value As Integer)
-            IniClass.SetIniSectionKey(Section, "MaxDownloadCount", value.ToString(), Folder.ConfigIniFile)
+            IniClass.SetIniSectionKey(Section, "DownloadTaskCount", value.ToString(), Folder.ConfigIniFile)
         End Sub
 
         ''' <summary>The main window's close action as a CloseAction value; -1 while none is stored.</summary>

@@ -1,7 +1,8 @@
 Namespace Welmero.CoreFoundation
     ''' <summary>
     ''' Values shared with the core module that the settings dialog edits (download folder,
-    ''' net-disk accounts), kept in the section "Common" of Folder.ConfigIniFile.
+    ''' net-disk accounts), kept in the section "Common" of Folder.ConfigIniFile (the 115 account in
+    ''' the section of the other 115 values).
     ''' </summary>
     Partial Public Class IniSettingCommon
         Private Const CommonSection As String = "Common"
@@ -10,14 +11,10 @@ Namespace Welmero.CoreFoundation
             IniClass.SetIniSectionKey(CommonSection, "DownloadFolder", value, Folder.ConfigIniFile)
         End Sub
 
-        ''' <summary>The user's 115 account: Key is the account name, Value the password.</summary>
-        Public Shared Function GetUser115Account() As KeyValuePair(Of String, String)
-            Return New KeyValuePair(Of String, String)(IniClass.GetIniSectionKey(CommonSection, "User115Account", Folder.ConfigIniFile),
-                                                       IniClass.GetIniSectionKey(CommonSection, "User115Password", Folder.ConfigIniFile))
-        End Function
+        ''' <summary>The user's 115 account, read by GetUser115Account: Key is the account name, Value the password.</summary>
         Public Shared Sub SetUser115Account(account As KeyValuePair(Of String, String))
-            IniClass.SetIniSectionKey(CommonSection, "User115Account", account.Key, Folder.ConfigIniFile)
-            IniClass.SetIniSectionKey(CommonSection, "User115Password", account.Value, Folder.ConfigIniFile)
+            IniClass.SetIniSectionKey(Section115, "Account", If(account.Key, ""), Folder.ConfigIniFile)
+            IniClass.SetIniSectionKey(Section115, "Password", If(account.Value, ""), Folder.ConfigIniFile)
         End Sub
 
         ''' <summary>The user's DBank account: Key is the account name, Value the password.</summary>
