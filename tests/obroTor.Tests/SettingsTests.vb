@@ -59,7 +59,10 @@ Public Class SettingsTests
                        Next
                    End Sub)
             Ui.WaitUntil(Function() Not Application.OpenForms.OfType(Of SetForm)().Any())
-            Ui.Run(Sub() main.Dispose())
+            Ui.Run(Sub()
+                       main._DownManage.AppExist()
+                       main.Dispose()
+                   End Sub)
         End Try
     End Sub
 
@@ -193,8 +196,22 @@ Public Class SettingsTests
                          Threading.Thread.Sleep(1500)
                          IO.File.Move(ipa, IO.Path.Combine(folderPath, "Setting.ipa"))
 
-                         Dim info As MultiThreadDownloadItemInfo = CheckDownloadClass.GetNewDownloadInfo("http://127.0.0.1:1/app.ipa", "", "", "", "", False)
-                         Assert.Equal(folderPath, info.SavePath)
+                         ' The next download, added in the New Task dialog, saves its file there.
+                         Using srv As New DownloadServer()
+                             Dim url As String = srv.Add("setting.bin", 40000)
+                             Ui.Run(Sub() main.BeginInvoke(Sub() Click(main.btnNewTask)))
+                             Dim dlg As NewTaskForm = Nothing
+                             Assert.True(Ui.WaitUntil(Function()
+                                                          dlg = Application.OpenForms.OfType(Of NewTaskForm)().FirstOrDefault()
+                                                          Return dlg IsNot Nothing
+                                                      End Function), "NewTaskForm did not open")
+                             Ui.Run(Sub()
+                                        dlg.txtUrl.Text = url
+                                        dlg.btnOK.PerformClick()
+                                    End Sub)
+                             Dim saved As String = IO.Path.Combine(folderPath, "setting.bin")
+                             Assert.True(Ui.WaitUntil(Function() IO.File.Exists(saved) AndAlso IO.File.ReadAllBytes(saved).SequenceEqual(srv.Files("setting.bin"))), "the download is not in the folder set here")
+                         End Using
                          Assert.True(Ui.WaitUntil(Function() main._PackageReader.Packages.Any(Function(p) p.Identifier = "com.test.settingfolder")), "the package reader did not read the new folder")
                      End Sub)
     End Sub
