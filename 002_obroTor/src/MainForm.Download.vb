@@ -31,6 +31,7 @@ Partial Public Class MainForm
 
     Private Sub OnTaskAdd(item As MultiThreadDownloadItem)
         AddDownloadTask(item)
+        StartNetdiskTask(item)
     End Sub
 
     Private Sub OnTaskUpdate(item As MultiThreadDownloadItem)

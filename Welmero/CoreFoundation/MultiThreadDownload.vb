@@ -85,7 +85,8 @@ Namespace Welmero.CoreFoundation
                 Save()
             End SyncLock
             RaiseEvent TaskAdd(item)
-            Start(item)
+            ' A net-disk share link is resolved by the program's core module first, which starts it.
+            If Utility.CheckUrlIsNetDisk(info.Url) = NetDiskSource.Other Then Start(item)
         End Sub
 
         Public Function GetItems(cls As ResourceClass, type As ResourceType, state As TaskState, source As TaskSource) As List(Of MultiThreadDownloadItem)
