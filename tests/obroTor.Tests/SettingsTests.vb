@@ -47,12 +47,10 @@ Public Class SettingsTests
     ''' <summary>Runs a test on a started main window, then closes what is left open.</summary>
     Private Shared Sub WithMainForm(test As Action(Of MainForm))
         Dim main As MainForm = StartTests.StartMainForm()
-        Dim storedFolder As String = IniClass.GetIniSectionKey("Common", "DownloadFolder", Folder.ConfigIniFile)
+        Dim storedIni As Byte() = If(IO.File.Exists(Folder.ConfigIniFile), IO.File.ReadAllBytes(Folder.ConfigIniFile), Nothing)
         Try
             test(main)
         Finally
-            ' The other tests' download folder is left as it was.
-            IniSettingCommon.SetDownloadSoftFolder(storedFolder)
             Ui.Run(Sub()
                        For Each f As SetForm In Application.OpenForms.OfType(Of SetForm)().ToList()
                            f.Close()
@@ -63,6 +61,12 @@ Public Class SettingsTests
                        main._DownManage.AppExist()
                        main.Dispose()
                    End Sub)
+            ' The other tests find the settings as they were.
+            If storedIni IsNot Nothing Then
+                IO.File.WriteAllBytes(Folder.ConfigIniFile, storedIni)
+            ElseIf IO.File.Exists(Folder.ConfigIniFile) Then
+                IO.File.Delete(Folder.ConfigIniFile)
+            End If
         End Try
     End Sub
 
@@ -281,7 +285,6 @@ Public Class SettingsTests
                          Assert.Equal(folderPath, IniSettingCommon.GetDownloadSoftFolder())
                          ' The close keeps asking: the shown default close action is not stored.
                          Assert.Equal(-1, IniSetting.GetCloseAction())
-                         IniClass.SetIniSectionKey(MainForm.SysLanguageSectinKey, MainForm.SysLanguageKey, "", Folder.ConfigIniFile)
                      End Sub)
     End Sub
 End Class
