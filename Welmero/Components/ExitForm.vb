@@ -19,7 +19,7 @@ Namespace Welmero.Components
 
         ''' <summary>The stored choice when there is one; otherwise asks the user.</summary>
         Public Shared Function CheckClosingFromSetting(language As Welmero.CoreFoundation.LanguageInterface) As Object
-            Dim stored As Integer = CloseSetting
+            Dim stored As Integer = Welmero.CoreFoundation.IniSetting.GetCloseAction()
             If stored = ActionClose OrElse stored = ActionMinize Then
                 Return stored
             End If
@@ -29,7 +29,7 @@ Namespace Welmero.Components
                 End If
                 Dim choice As Integer = If(frm.rdbExit.Checked, ActionClose, ActionMinize)
                 If frm.chkRemember.Checked Then
-                    CloseSetting = choice
+                    Welmero.CoreFoundation.IniSetting.SetCloseAction(choice)
                 End If
                 Return choice
             End Using

@@ -41,7 +41,7 @@ Public Class FrameTests
                    ex.btnOK.PerformClick()
                End Sub)
         Assert.True(Ui.WaitUntil(Function() Not f.Visible AndAlso Not f.IsDisposed))
-        Assert.Equal(1, ExitForm.CloseSetting)
+        Assert.Equal(1, IniSetting.GetCloseAction())
         ' Kept running: the shutdown (BeforeFormClose) has not run, its timers go on.
         Assert.True(Ui.Run(Function() f.tmrSendData.Enabled))
 
@@ -73,7 +73,7 @@ Public Class FrameTests
                End Sub)
         Assert.True(Ui.WaitUntil(Function() OpenForm(Of ExitForm)() Is Nothing))
         Assert.True(Ui.Run(Function() f.Visible))
-        Assert.Equal(-1, ExitForm.CloseSetting)
+        Assert.Equal(-1, IniSetting.GetCloseAction())
         CloseMain(f)
     End Sub
 
