@@ -20,13 +20,13 @@ Partial Public Class MainForm
 
     Dim tbDownloadOffline As tbDataGridView
 
-    Dim lstAutoStartDown As List(Of Long)
-    Dim PendingDownloadQueue As Queue(Of MultiThreadDownloadItem)
+    Dim lstAutoStartDown As New List(Of Long)
+    Dim PendingDownloadQueue As New Queue(Of MultiThreadDownloadItem)
 
     Dim blLockCallBack As Boolean
 #End Region
 
-    Private Sub btnClearSuccessDownloadOffline_MouseDownExecute(ByVal sender As Object, ByVal e As System.EventArgs)
+    Private Sub btnClearSuccessDownloadOffline_MouseDownExecute(ByVal sender As Object, ByVal e As System.EventArgs) Handles lblClearDownloaded.Click
 
         ' The confirmation appears only when the grid has rows. An empty grid clears with no
         ' prompt, and the loop below finds nothing.
@@ -173,7 +173,7 @@ Partial Public Class MainForm
 #End Region
 
 
-    Private Sub TbTextBox2_KeyDown(ByVal sender As Object, ByVal e As System.Windows.Forms.KeyEventArgs)
+    Private Sub TbTextBox2_KeyDown(ByVal sender As Object, ByVal e As System.Windows.Forms.KeyEventArgs) Handles tbSearchOut.KeyDown
 
         Dim str As String
 
@@ -205,7 +205,7 @@ Partial Public Class MainForm
 
     End Sub
 
-    Private Sub txtTemp_KeyDown(ByVal sender As Object, ByVal e As System.Windows.Forms.KeyEventArgs)
+    Private Sub txtTemp_KeyDown(ByVal sender As Object, ByVal e As System.Windows.Forms.KeyEventArgs) Handles txtSearchOut.KeyDown
 
         Dim strSearchKeyWord As String
 
@@ -221,7 +221,7 @@ Partial Public Class MainForm
 
     End Sub
 
-    Private Sub ts_tridacna_Click(ByVal sender As Object, ByVal e As System.EventArgs)
+    Private Sub ts_tridacna_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles btnSearchOut.Click
 
         Dim strSearchKeyWord As String = CStr(txtSearchOut.Text).Trim
 
@@ -281,7 +281,7 @@ Partial Public Class MainForm
     ''' <summary>
     ''' Only selected rows are handled, and only paused or failed ones are restarted.
     ''' </summary>
-    Private Sub ClearStoppedDownload(ByVal sender As Object, ByVal e As System.EventArgs)
+    Private Sub ClearStoppedDownload(ByVal sender As Object, ByVal e As System.EventArgs) Handles menuItemRedownload.Click
         '停止的也是等待下载
         For Each row As DataGridViewRow In tbDownloadOffline.SelectedRows
 
@@ -305,8 +305,8 @@ Partial Public Class MainForm
 
             Dim source As NetDiskSource = Utility.CheckUrlIsNetDisk(e.ItemInfo.SourceUrl)
 
-            ' Direct links start at once and never enter the pending queue.
-            If source = NetDiskSource.Direct Then
+            ' Direct links, and links of no net disk, start at once and never enter the pending queue.
+            If source = NetDiskSource.Direct OrElse source = NetDiskSource.Other Then
                 _DownManage.Start(e)
                 Exit Sub
             End If
@@ -328,7 +328,7 @@ Partial Public Class MainForm
 
             Dim nextItem As MultiThreadDownloadItem = PendingDownloadQueue.Dequeue()
 
-            StartDownload(e)
+            DownloadCheckNetdisk(nextItem)
 
         Catch ex As Exception
 

@@ -14,9 +14,9 @@ Partial Public Class MainForm
 	'下载管理
 	
 	'115地址,等待分析的任务id
-	Private download115Url_TaskIDList As List(Of Long)
+	Private download115Url_TaskIDList As New List(Of Long)
 	'115地址,等待分析的任务
-	Private download115Url_TaskQueue As Queue(Of MultiThreadDownloadItem)
+	Private download115Url_TaskQueue As New Queue(Of MultiThreadDownloadItem)
 	Private isAnalyzing115Url As Boolean
 
 	''' <summary>
@@ -40,13 +40,13 @@ Partial Public Class MainForm
 
 			If tmpMethod IsNot Nothing Then
 				Dim cnt As Integer = 0
-				' Take the first public method whose parameters are exactly (String,
+				' Take the first public method whose parameters are exactly (Object,
 				' MultiThreadDownloadItem); GetMethods returns methods in no fixed order, so if
 				' several match, which one is used is unspecified.
 				While cnt < tmpMethod.Length
 					Dim p As ParameterInfo() = tmpMethod(cnt).GetParameters()
 					If p IsNot Nothing AndAlso p.Length = 2 Then
-						If p(0).ParameterType Is GetType(String) AndAlso p(1).ParameterType Is GetType(MultiThreadDownloadItem) Then
+						If p(0).ParameterType Is GetType(Object) AndAlso p(1).ParameterType Is GetType(MultiThreadDownloadItem) Then
 							handlerName = tmpMethod(cnt).Name
 							Exit While
 						End If
@@ -97,15 +97,15 @@ Partial Public Class MainForm
 			Dim f As Object = sender
 			With f
 				' On success the resolved address replaces the item's URL and is passed as a
-				' single-entry list; on failure the item still starts with its original URL.
+				' single-entry list, and the item starts; without one nothing is downloaded.
 				If .CompleteAsyncAnalyseUrl() = True Then
 					item.ItemInfo.Url = .DownloadUrl
 					Dim downloadPageList As New List(Of KeyValuePair(Of String, String))
 					downloadPageList.Add(New KeyValuePair(Of String, String)(.DownloadUrl, ""))
 					_DownManage.Update115DownloadUrls(item, downloadPageList)
+					_DownManage.Start(item)
 				End If
 			End With
-			_DownManage.Start(item)
 		Catch ex As Exception
 			Common.LogException(ex.ToString())
 		End Try
@@ -119,12 +119,11 @@ Partial Public Class MainForm
 		End If
 	End Sub
 	
-	Private Sub menuItemStart_Click(sender As Object, e As EventArgs)
+	Private Sub menuItemStart_Click(sender As Object, e As EventArgs) Handles menuItemStart.Click
 		For Each r As DataGridViewRow In dgvTransfer.SelectedRows
-			Dim img As tbDataGridViewImageCellEX = DirectCast(r.Cells("DownloadStatus"), tbDataGridViewImageCellEX)
-			' Only rows showing Download or DownloadWaiting are started; every other status is
-			' skipped.
-			If img.tbImageStyle <> Status.Download AndAlso Status.DownloadWaiting <> img.tbImageStyle Then
+			Dim img As tbDataGridViewImageCellEX = DirectCast(r.Cells("m_cImageStyle"), tbDataGridViewImageCellEX)
+			' Only rows showing Pause or Fail are started; every other status is skipped.
+			If img.tbImageStyle <> Status.Pause AndAlso Status.Fail <> img.tbImageStyle Then
 				Continue For
 			End If
 			Dim item As MultiThreadDownloadItem = DirectCast(r.Tag, MultiThreadDownloadItem)
@@ -132,11 +131,11 @@ Partial Public Class MainForm
 		Next
 	End Sub
 	
-	Private Sub menuItemStop_Click(sender As Object, e As EventArgs)
+	Private Sub menuItemStop_Click(sender As Object, e As EventArgs) Handles menuItemStop.Click
 		Dim b As Boolean = False
 		' b becomes True if any selected row is Complete.
 		For Each r As tbDataGridViewRow In dgvTransfer.SelectedRows
-			Dim img As tbDataGridViewImageCellEX = DirectCast(r.Cells("DownloadStatus"), tbDataGridViewImageCellEX)
+			Dim img As tbDataGridViewImageCellEX = DirectCast(r.Cells("m_cImageStyle"), tbDataGridViewImageCellEX)
 			If img.tbImageStyle = Status.Complete Then
 				b = True
 				Exit For
@@ -150,7 +149,7 @@ Partial Public Class MainForm
 	''' </summary>
 	''' <param name="sender"></param>
 	''' <param name="e"></param>
-	Private Sub menuItemOpen_Click(sender As Object, e As EventArgs)
+	Private Sub menuItemOpen_Click(sender As Object, e As EventArgs) Handles menuItemOpen.Click
 		Dim fullName As String = String.Empty
 		Dim item As MultiThreadDownloadItem
 		Dim img As tbDataGridViewImageCellEX
@@ -165,7 +164,7 @@ Partial Public Class MainForm
 		
 		item = DirectCast(dgvTransfer.SelectedRows(0).Tag, MultiThreadDownloadItem)
 		
-		img = DirectCast(dgvTransfer.SelectedRows(0).Cells("DownloadStatus"), tbDataGridViewImageCellEX)
+		img = DirectCast(dgvTransfer.SelectedRows(0).Cells("m_cImageStyle"), tbDataGridViewImageCellEX)
 		fullName = ""
 		' An unfinished download exists only at its temp path.
 		If img.tbImageStyle <> Status.Complete Then
@@ -188,7 +187,7 @@ Partial Public Class MainForm
 	''' </summary>
 	''' <param name="sender"></param>
 	''' <param name="e"></param>
-	Private Sub cmsTransfer_Opening(sender As Object, e As CancelEventArgs)
+	Private Sub cmsTransfer_Opening(sender As Object, e As CancelEventArgs) Handles menuDownload.Opening
 		If dgvTransfer.Rows.Count > 0 Then
 			SetMenuItemState()
 		Else
@@ -248,7 +247,7 @@ Partial Public Class MainForm
 		Else
 			menuItemOpen.Enabled = True
 			menuItemCopyAddress.Enabled = True
-			Dim img As tbDataGridViewImageCellEX = DirectCast(dgvTransfer.SelectedRows(0).Cells("DownloadStatus"), tbDataGridViewImageCellEX)
+			Dim img As tbDataGridViewImageCellEX = DirectCast(dgvTransfer.SelectedRows(0).Cells("m_cImageStyle"), tbDataGridViewImageCellEX)
 			' A status not listed here leaves both items as they were on the last opening.
 			Select Case img.tbImageStyle
 				Case Status.Fail

@@ -173,7 +173,7 @@ Partial Public Class MainForm
                     Dim statusCell As Welmero.Components.tbDataGridViewStatusCell = CType(row.Cells("m_cStatus"), Welmero.Components.tbDataGridViewStatusCell)
                     statusCell.tbText = message
                     statusCell.tbStatus = Status.InstallNormal
-                    row.Cells("m_cAction").Tag = Nothing
+                    row.Cells("m_cButton").Tag = Nothing
                 End If
 
             Case InstallState.UnZipping
@@ -221,6 +221,7 @@ Partial Public Class MainForm
                 imageCell.tbImageStyle = Status.Download
                 btnCell.tbButtonState = ButtonState.Pause
                 btnCell.Value = Language.DownloadStartStatus
+                statusCell.tbText = ""
                 statusCell.tbProgressValue = progress
                 statusCell.tbSpeed = speed
                 statusCell.tbLeftTime = leftTime
@@ -229,6 +230,7 @@ Partial Public Class MainForm
                 imageCell.tbImageStyle = Status.Pause
                 btnCell.tbButtonState = ButtonState.Start
                 btnCell.Value = Language.RestoredDownloadStatusValue
+                statusCell.tbText = ""
                 statusCell.tbProgressValue = progress
                 statusCell.tbSpeed = speed
                 statusCell.tbLeftTime = leftTime

@@ -19,6 +19,7 @@ Partial Public Class MainForm
     Private Sub InitDownloadManager()
         _DownManage = New MultiThreadDownload()
         _DownManage.MaxDownloadCount = GetMaxDownloadCount()
+        PointDownloadGrid(lstDownloaded)
 
         ' VB's AddHandler does not check for an existing subscription, so each handler is removed
         ' first. Calling this method again then leaves exactly one subscription instead of raising
@@ -51,7 +52,7 @@ Partial Public Class MainForm
         AddHandler helper.InstallFinished, AddressOf OnInstallFinished
     End Sub
 
-    Private Sub MainForm_FormClosing(ByVal sender As Object, ByVal e As FormClosingEventArgs)
+    Private Sub MainForm_FormClosing(ByVal sender As Object, ByVal e As FormClosingEventArgs) Handles Me.FormClosing
         ' Closes from Windows shutdown, Task Manager or an unknown reason bypass the user's close
         ' setting and proceed without prompting.
         If e.CloseReason = CloseReason.WindowsShutDown Then

@@ -8,7 +8,7 @@ Imports Welmero.Device
 Partial Public Class MainForm
     Inherits tbBaseGuiForm
     Private _SoftManager As tbDataGridViewEX
-    Private _dicPackage As Dictionary(Of String, FileSharingPackageInfo)
+    Private _dicPackage As New Dictionary(Of String, FileSharingPackageInfo)
     Private _DownloadCompleteSoundThread As Thread
     Private _DownloadNotifyForm As DownloadNotifyForm
     Private _SoftDataGridView As tbDataGridView
@@ -16,7 +16,7 @@ Partial Public Class MainForm
     ''' <summary>
     ''' Filled on the UI thread by the completion handler and emptied by the install queue thread.
     ''' </summary>
-    Private _CanInstallQueue As Queue(Of KeyValuePair(Of MultiThreadDownloadItem, FileSharingPackageInfo))
+    Private _CanInstallQueue As New Queue(Of KeyValuePair(Of MultiThreadDownloadItem, FileSharingPackageInfo))
 
     Private Sub _DownManage_BeginDownload(ByVal e As Object, ByVal g As CoreFoundation.MultiThreadDownloadEventArgs)
         If Me.InvokeRequired Then
@@ -38,7 +38,7 @@ Partial Public Class MainForm
                     Dim rowItem As MultiThreadDownloadItem = row.Tag
                     If rowItem.ItemInfo.TaskID = item.ItemInfo.TaskID Then
                         Me._SoftDataGridView.SuspendLayout()
-                        row.Cells("colstatus").Value = rowItem.ItemInfo.Name & "[" & Utility.FormatFileSize(g.CurPosition) & "/" _
+                        row.Cells("m_cImageStyle").Value = rowItem.ItemInfo.Name & "[" & Utility.FormatFileSize(g.CurPosition) & "/" _
                             & IIf(g.CurrentLength <= 0, "", Utility.FormatFileSize(g.ResourceSize))
 
                         ' A negative time left shows as an empty cell instead of a time.
@@ -92,11 +92,11 @@ Partial Public Class MainForm
                                     ' error text.
                                     If (i = ".ipa" OrElse i = ".solf") Then
                                         pkg = PackageInfoReader.GetPackageInfo(item.ItemInfo.FilePath)
-                                        ' Only items with a Source are queued for link reporting.
+                                        ' Only items with a source address are queued for link reporting.
                                         ' The cracked status is resolved first because
                                         ' DoInstallQueue reports only packages whose CrackedInfo
                                         ' is None.
-                                        If Len(item.ItemInfo.Source) > 0 Then
+                                        If Len(item.ItemInfo.SourceUrl) > 0 Then
                                             If pkg.CrackedInfo = CrakedInfo.Unknown Then
                                                 pkg.CrackedInfo = pkg.GetCrakedStatus(False)
                                             End If
@@ -124,7 +124,7 @@ Partial Public Class MainForm
                                 End If
                                 Me._SoftDataGridView.SuspendLayout()
                                 Dim rrow As DataGridViewRow = row
-                                rrow.Cells("colstatus").Value = rowItem.ItemInfo.Name & "[" & IIf(g.CurrentLength <= 0, "", Utility.FormatFileSize(g.ResourceSize))
+                                rrow.Cells("m_cImageStyle").Value = rowItem.ItemInfo.Name & "[" & IIf(g.CurrentLength <= 0, "", Utility.FormatFileSize(g.ResourceSize))
                                 SetDownloadRowStatus(rrow, Status.Complete, -1, "", "", strErr)
                                 rrow = Nothing
                                 Me._SoftDataGridView.ResumeLayout()
@@ -184,7 +184,7 @@ Partial Public Class MainForm
                                             Dim iih As iPhoneInstallHelper = _dicInstallHelper(Me.m_downloadDeviceChange.DeviceIdentifier)
                                             Dim al As New List(Of FileSharingPackageInfo)
                                             al.Add(pkg)
-                                            row.Cells("colinstall").Tag = Me.m_downloadDeviceChange
+                                            row.Cells("m_cDevice").Tag = Me.m_downloadDeviceChange
                                             iih.StartToInstallApp(al)
                                         End If
 
@@ -241,7 +241,7 @@ Partial Public Class MainForm
                 Dim i As KeyValuePair(Of MultiThreadDownloadItem, FileSharingPackageInfo) = _CanInstallQueue.Dequeue
                 Dim item As MultiThreadDownloadItem = i.Key
                 Dim url As String = item.ItemInfo.Url
-                Dim realurl As String = item.ItemInfo.Source
+                Dim realurl As String = item.ItemInfo.SourceUrl
                 ' The source address replaces the download address only when it is recognised as a
                 ' net disk source.
                 If realurl.Length > 0 Then
@@ -289,6 +289,7 @@ Partial Public Class MainForm
         ' are neither stored nor added to the grid.
         If Not Me._dicPackage.ContainsKey(identifier) Then
             Me._dicPackage.Add(identifier, pkg)
+            Me.m_dicSoftPackage(pkg.PackagePath) = pkg
             Dim di As New Dictionary(Of String, FileSharingPackageInfo)
             di.Add(identifier, pkg)
             Me.AddPackagesToGrid(di)

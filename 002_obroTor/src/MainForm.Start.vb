@@ -6,8 +6,8 @@ Partial Public Class MainForm
     Inherits Welmero.Components.tbBaseGuiForm
 
     ''' <summary>The ini section and key of the language chosen in the settings.</summary>
-    Private Const SysLanguageSectinKey As String = "Setting"
-    Private Const SysLanguageKey As String = "Language"
+    Friend Const SysLanguageSectinKey As String = "Setting"
+    Friend Const SysLanguageKey As String = "Language"
 
     ''' <summary>The text of the error that ended the start, written to the log by ExitAPP.</summary>
     Private [Error] As String

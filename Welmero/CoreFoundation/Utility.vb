@@ -1,9 +1,5 @@
 Namespace Welmero.CoreFoundation
     Partial Public Class Utility
-        Public Shared Function CheckUrlIsNetDisk(a0 As String) As NetDiskSource
-            Return Nothing
-        End Function
-
         ''' <summary>Waits the given seconds while the window goes on answering.</summary>
         Public Shared Sub WaitSeconds(ByVal seconds As Single)
             Dim until As DateTime = DateTime.Now.AddSeconds(seconds)
