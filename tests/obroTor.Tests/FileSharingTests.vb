@@ -7,8 +7,9 @@ Imports Welmero.Device
 ''' stand-in's layout: &lt;udid&gt;/Device.txt and Applications/&lt;bundle id&gt;/ with Info.plist, icon and Documents/.
 ''' </summary>
 Public Class FileSharingTests
-    ' Run one by one these pass up to the window's first load; run together, that load waits forever once the
-    ' window is on the main window's page (LoadRootNodes, invoked from StartLoadThread, never runs). Skipped until mended.
+    ' With frmFile created directly every job here passed (browse, upload by dialog/paste/drop, clash, cancel, export,
+    ' open, delete, rename, new folder, search, thumbnails); opened through MainForm the window's first load (LoadRootNodes,
+    ' invoked from StartLoadThread) often never runs once it is on the page, so these are skipped until that is mended.
     Private Const Pending As String = "frmFile's first load does not finish on the main window's page when the tests run together"
     Private Const NI As BindingFlags = BindingFlags.NonPublic Or BindingFlags.Public Or BindingFlags.Instance
     Private Shared ReadOnly DeviceRoot As String = Path.Combine(Ui.Root, "devices")
