@@ -27,19 +27,14 @@ Public Class NetDisk115Tests
             IO.File.WriteAllBytes(IO.Path.Combine(dir, "115", "app.ipa"), data)
             IO.File.WriteAllText(IO.Path.Combine(dir, "115", "removed.txt"), "old.ipa")
             IO.File.WriteAllText(IO.Path.Combine(dir, "115", "isp.txt"), "中国电信")
-            Dim probe As New Sockets.TcpListener(IPAddress.Loopback, 0)
-            probe.Start()
-            Dim port As Integer = CType(probe.LocalEndpoint, IPEndPoint).Port
-            probe.Stop()
             Dim root As String = AppDomain.CurrentDomain.BaseDirectory
             Do Until IO.File.Exists(IO.Path.Combine(root, "obroTor.slnx"))
                 root = IO.Path.GetDirectoryName(root.TrimEnd("/"c))
             Loop
             Dim exe As String = IO.Path.Combine(root, "stubs", "WebServer", "bin", "Debug", "net48", "WebServer.exe")
-            Url = "http://127.0.0.1:" & port
+            Url = Ui.Server115
             _process = Process.Start(New ProcessStartInfo("mono", """" & exe & """ """ & dir & """ " & Url & "/") With {.UseShellExecute = False, .RedirectStandardOutput = True})
             _process.StandardOutput.ReadLine()
-            Environment.SetEnvironmentVariable("OBROTOR_SERVER115", Url)
         End Sub
 
         Public Sub Dispose() Implements IDisposable.Dispose

@@ -8,6 +8,20 @@ Public Module Ui
     Private ReadOnly _lock As New Object()
     Private _host As Form
     Public ReadOnly Root As String = IO.Path.Combine(IO.Path.GetTempPath(), "obroTor.Tests." & Process.GetCurrentProcess().Id)
+    ''' <summary>
+    ''' The address of the 115 web stand-in (NetDisk115Tests starts it there), set as OBROTOR_SERVER115 before
+    ''' anything reads the 115 rules: they are read once per run, as in the program.
+    ''' </summary>
+    Public ReadOnly Server115 As String = FreeAddress115()
+
+    Private Function FreeAddress115() As String
+        Dim probe As New Net.Sockets.TcpListener(Net.IPAddress.Loopback, 0)
+        probe.Start()
+        Dim url As String = "http://127.0.0.1:" & CType(probe.LocalEndpoint, Net.IPEndPoint).Port
+        probe.Stop()
+        Environment.SetEnvironmentVariable("OBROTOR_SERVER115", url)
+        Return url
+    End Function
 
     Private Sub EnsureStarted()
         SyncLock _lock
