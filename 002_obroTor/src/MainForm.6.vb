@@ -382,7 +382,9 @@ gnotify:
             m_fileSharingDevice = device
 
             Dim loadFileIphone As frmFile = GetShowFileInstance(m_fileSharingDevice)
-            If m_enumUserFormType = UserFormType.FileSharingForm Then
+            ' Shown only on its own page: under Mono a window shown on the hidden (zero-width) page
+            ' overflows the stack when the page is laid out again.
+            If m_enumUserFormType = UserFormType.FileSharingForm AndAlso m_state = PageState.FileSharing Then
                 If Not loadFileIphone.Visible Then
                     loadFileIphone.Show()
                 End If

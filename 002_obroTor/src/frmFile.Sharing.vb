@@ -71,6 +71,7 @@ Partial Public Class frmFile
         CloudLinks = New Dictionary(Of String, FileSharingPackageInfo)
         mThreadList = New Dictionary(Of TreeNodeType, Thread)
         mThreadImageLoaderList = New Dictionary(Of String, Thread)
+        OnConnect(mDevice)
     End Sub
 
     Public Sub StartLoadThread()

@@ -7,10 +7,6 @@ Imports Welmero.Device
 ''' stand-in's layout: &lt;udid&gt;/Device.txt and Applications/&lt;bundle id&gt;/ with Info.plist, icon and Documents/.
 ''' </summary>
 Public Class FileSharingTests
-    ' With frmFile created directly every job here passed (browse, upload by dialog/paste/drop, clash, cancel, export,
-    ' open, delete, rename, new folder, search, thumbnails); opened through MainForm the window's first load (LoadRootNodes,
-    ' invoked from StartLoadThread) often never runs once it is on the page, so these are skipped until that is mended.
-    Private Const Pending As String = "frmFile's first load does not finish on the main window's page when the tests run together"
     Private Const NI As BindingFlags = BindingFlags.NonPublic Or BindingFlags.Public Or BindingFlags.Instance
     Private Shared ReadOnly DeviceRoot As String = Path.Combine(Ui.Root, "devices")
 
@@ -112,24 +108,18 @@ Public Class FileSharingTests
             Dim p = d.Split(":"c)
             MakeDevice(p(0), If(p.Length > 1, p(1).Split(New Char() {";"c}, StringSplitOptions.RemoveEmptyEntries), TwoApps))
         Next
-        IO.File.AppendAllText("/tmp/h5/trace", "start" & vbLf)
         Dim w As New Win With {.Main = StartTests.StartMainForm()}
-        IO.File.AppendAllText("/tmp/h5/trace", "started" & vbLf)
         Dim mgr = Field(Of MobileDeviceManager)(w.Main, "_deviceManager")
         Assert.True(Ui.WaitUntil(Function() mgr.ConnectedDevices.Count = devs.Length))
-        IO.File.AppendAllText("/tmp/h5/trace", "connected" & vbLf)
         Ui.Run(Sub() w.Main.rbtnFileSharing.Checked = True)
-        IO.File.AppendAllText("/tmp/h5/trace", "tab" & vbLf)
         If devs.Length = 0 Then Return w
         Dim udid = devs(0).Split(":"c)(0)
         w.Docs = Path.Combine(DeviceRoot, udid, "Applications", "com.test.notes", "Documents")
         Assert.True(Ui.WaitUntil(Function() w.Main.pnlFileSharing.Controls.OfType(Of obroTor.frmFile).Any(Function(f) f.Visible AndAlso f.Name = udid)))
         w.Frm = Ui.Run(Function() w.Main.pnlFileSharing.Controls.OfType(Of obroTor.frmFile).First(Function(f) f.Visible))
-        IO.File.AppendAllText("/tmp/h5/trace", "frm" & vbLf)
         If devs(0).EndsWith(":;") Then Return w
         Assert.True(Ui.WaitUntil(Function() w.Frm.tvwLeft.Nodes.Count > 0 AndAlso w.Frm.GetCurrentListView() IsNot Nothing AndAlso w.Frm.GetCurrentListView().Items.Count > 0),
                     Ui.Run(Function() String.Format("loading {0}, nodes {1}, list {2}; log: {3}", w.Frm.pnlLoading.Visible, w.Frm.tvwLeft.Nodes.Count, w.Frm.GetCurrentListView() IsNot Nothing, If(File.Exists(Path.Combine(Folder.ObroTorFolder, "obroTor.log")), File.ReadAllText(Path.Combine(Folder.ObroTorFolder, "obroTor.log")), ""))))
-        IO.File.AppendAllText("/tmp/h5/trace", "loaded" & vbLf)
         Return w
     End Function
 
@@ -194,7 +184,7 @@ Public Class FileSharingTests
         Return src
     End Function
 
-    <Fact(Skip:=Pending)>
+    <Fact>
     Public Sub Job1_ListsTheAppsWithIconsAndSwitchesDevice()
         Using w = Open("one", "two:com.test.other|Other")
             Ui.Run(Sub()
@@ -211,7 +201,7 @@ Public Class FileSharingTests
         End Using
     End Sub
 
-    <Fact(Skip:=Pending)>
+    <Fact>
     Public Sub Job1_NoAppPanelAndNoDeviceNote()
         Using w = Open("empty:;")
             Assert.True(Ui.WaitUntil(Function() w.Frm.pnlNoApp.Visible))
@@ -221,7 +211,7 @@ Public Class FileSharingTests
         End Using
     End Sub
 
-    <Fact(Skip:=Pending)>
+    <Fact>
     Public Sub Job2_BrowsesFoldersGoesUpAndRefreshes()
         Using w = Open("browse")
             Ui.Run(Sub() w.Frm.tvwLeft.SelectedNode = w.Frm.tvwLeft.Nodes(1))
@@ -241,7 +231,7 @@ Public Class FileSharingTests
         End Using
     End Sub
 
-    <Fact(Skip:=Pending)>
+    <Fact>
     Public Sub Job3_UploadsByDialogPasteAndDrop()
         Using w = Open("upload")
             Dim src = PcFolder()
@@ -270,7 +260,7 @@ Public Class FileSharingTests
         End Using
     End Sub
 
-    <Fact(Skip:=Pending)>
+    <Fact>
     Public Sub Upload_NameClashGetsANumberAndCancelStopsMidway()
         Using w = Open("clash")
             Dim src = PcFolder()
@@ -295,7 +285,7 @@ Public Class FileSharingTests
         End Using
     End Sub
 
-    <Fact(Skip:=Pending)>
+    <Fact>
     Public Sub Job4_ExportsToAChosenFolderAndOpensAFile()
         Using w = Open("export")
             Dim dest = PcFolder()
@@ -313,7 +303,7 @@ Public Class FileSharingTests
         End Using
     End Sub
 
-    <Fact(Skip:=Pending)>
+    <Fact>
     Public Sub Job5_DeletesRenamesAndCreatesFolders()
         Using w = Open("edit")
             ' A file and a non-empty folder, after the confirmation.
@@ -338,7 +328,7 @@ Public Class FileSharingTests
         End Using
     End Sub
 
-    <Fact(Skip:=Pending)>
+    <Fact>
     Public Sub NewFolder_NestedPathAndNameClash()
         Using w = Open("nested")
             w.SelectItems("sub")
@@ -356,7 +346,7 @@ Public Class FileSharingTests
         End Using
     End Sub
 
-    <Fact(Skip:=Pending)>
+    <Fact>
     Public Sub Job7_SearchesFileNamesAndMovesThroughResults()
         Using w = Open("search")
             Dim box = w.Frm.mfrmHeadFront
@@ -375,7 +365,7 @@ Public Class FileSharingTests
         End Using
     End Sub
 
-    <Fact(Skip:=Pending)>
+    <Fact>
     Public Sub Job8_ThumbnailsForPicturesIconsForOtherFiles()
         Using w = Open("thumbs")
             Assert.True(Ui.WaitUntil(Function() w.Item("pic.png").ImageKey = "/Documents/pic.png"))
