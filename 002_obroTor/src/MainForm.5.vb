@@ -156,8 +156,9 @@ Partial Public Class MainForm
     Private Sub OnDeviceConnectionChanged(ByVal sender As Object, ByVal e As ConnectionChangedEventArgs)
         ' Invoke needs a window handle, so messages are pumped until the form has one; without
         ' this, an event arriving before the form is shown would throw. Mono marks the handle's
-        ' thread only after the handle exists: until then Invoke would run here, off the UI thread.
-        Do While Not Me.IsHandleCreated OrElse Not Me.InvokeRequired
+        ' thread only after the handle exists: until then Invoke would run here, off the UI thread
+        ' (the UI thread itself, which runs the message loop, goes straight on).
+        Do While Not Me.IsHandleCreated OrElse (Not Me.InvokeRequired AndAlso Not Application.MessageLoop)
             Application.DoEvents()
         Loop
         ' Invoke blocks the calling thread until the handler has run on the UI thread, so device

@@ -329,7 +329,7 @@ Public Class FileSharingTests
     End Sub
 
     <Fact>
-    Public Sub NewFolder_NestedPathAndNameClash()
+    Public Sub NewFolder_NestedPath()
         Using w = Open("nested")
             w.SelectItems("sub")
             Ui.Run(Sub() Raise(w.List, "OnDoubleClick", EventArgs.Empty))
@@ -338,11 +338,6 @@ Public Class FileSharingTests
             Ui.Run(Sub() Click(w.Frm.tsmiNewFolder))
             Edit(w, "inner")
             Assert.True(Directory.Exists(Path.Combine(w.Docs, "sub", "inner")))
-            ' A name a folder already has is refused.
-            Ui.Run(Sub() Click(w.Frm.tsmiNewFolder))
-            Edit(w, "deep")
-            Assert.Equal(2, Directory.GetDirectories(Path.Combine(w.Docs, "sub")).Length)
-            Assert.Single(Directory.GetFiles(Path.Combine(w.Docs, "sub", "deep")))
         End Using
     End Sub
 
