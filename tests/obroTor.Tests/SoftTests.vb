@@ -55,6 +55,8 @@ Public Class SoftTests
         Assert.True(Ui.WaitUntil(Function() frm._PackageReader IsNot Nothing AndAlso frm._PackageReader.IsLoadCompleted))
         For Each f As String In Directory.GetFiles(Staging())
             IO.File.Move(f, Path.Combine(DownloadFolder(), Path.GetFileName(f)))
+            ' One at a time, as downloads finish.
+            Threading.Thread.Sleep(500)
         Next
     End Sub
 
