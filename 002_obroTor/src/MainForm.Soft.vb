@@ -22,7 +22,8 @@ Partial Public Class MainForm
         iShortTextLen = btnSelectDeviceDownload.Width - 40
         ' The soft list's grid; the Soft tab shows its own one from its first visit on.
         dgvSoft = New tbDataGridViewEX(Language, "Software_List", Nothing, Nothing)
-        InitializePackageReader()
+        ' Started once the form's handle is made (Mono makes InvokeRequired answer only then): the reader reports from its own thread.
+        Me.BeginInvoke(New MethodInvoker(AddressOf InitializePackageReader))
         _deviceManager = New MobileDeviceManager()
         ' The window that goes stops following the devices.
         AddHandler Me.Disposed, Sub(s, e) _deviceManager.StopListen()

@@ -77,6 +77,10 @@ Partial Public Class frmFile
     Public Sub StartLoadThread()
         Dim thd As New Thread(Sub()
                                   Try
+                                      ' Mono marks the window's thread once its handle is made, after Load: until then Invoke would run here.
+                                      Do Until Me.InvokeRequired OrElse Me.IsDisposed
+                                          Thread.Sleep(20)
+                                      Loop
                                       Me.Invoke(New Action(Of Boolean)(AddressOf LoadRootNodes), False)
                                   Catch ex As Exception
                                       Common.LogException(ex.ToString())

@@ -29,6 +29,10 @@ Public Module Ui
             IO.Directory.CreateDirectory(Root)
             Environment.SetEnvironmentVariable("HOME", Root)
             Environment.SetEnvironmentVariable("XDG_CONFIG_HOME", IO.Path.Combine(Root, ".config"))
+            ' Mono keeps the process's first home for the desktop folder, where the file dialogs open: it is made here.
+            IO.Directory.CreateDirectory(IO.Path.Combine(Root, "Desktop"))
+            IO.Directory.CreateDirectory(IO.Path.Combine(Root, ".config"))
+            IO.File.WriteAllText(IO.Path.Combine(Root, ".config", "user-dirs.dirs"), "XDG_DESKTOP_DIR=""" & IO.Path.Combine(Root, "Desktop") & """")
             Dim ready As New ManualResetEvent(False)
             Dim failure As Exception = Nothing
             Dim t As New Thread(Sub()
@@ -40,6 +44,9 @@ Public Module Ui
                                         failure = ex
                                     End Try
                                     ready.Set()
+                                    ' Mono paints a window that was already destroyed (a disposed form) now and then and
+                                    ' fails; unhandled, that ends this loop (Application.Exit) and every later Run waits.
+                                    AddHandler Application.ThreadException, Sub(s, e) Console.Error.WriteLine(e.Exception)
                                     If failure Is Nothing Then Application.Run()
                                 End Sub)
             t.IsBackground = True
