@@ -342,6 +342,34 @@ Public Class FileSharingTests
     End Sub
 
     <Fact>
+    Public Sub Rename_OntoAFolderIsRefusedAndTheEditorReopens()
+        Using w = Open("renameclash")
+            w.SelectItems("pic.png")
+            Ui.Run(Sub() Click(w.Frm.tsmiRename))
+            Edit(w, "sub")
+            Assert.True(File.Exists(Path.Combine(w.Docs, "pic.png")))
+            Assert.True(Ui.Run(Function() Application.OpenForms.OfType(Of obroTor.MessageForm).Any()))
+            Edit(w, "photo.png")
+            Assert.True(File.Exists(Path.Combine(w.Docs, "photo.png")))
+        End Using
+    End Sub
+
+    <Fact>
+    Public Sub Job9_InstallAndUninstallAddAndRemoveTheAppsNode()
+        Using w = Open("apps")
+            Dim ipa = Path.Combine(PcFolder(), "alpha.ipa")
+            SoftTests.MakeIpa(ipa, "com.test.alpha", "Alpha", "1.0")
+            Dim dev = Field(Of MobileDeviceManager)(w.Main, "_deviceManager").ConnectedDevices.First()
+            dev.InstallApplication(ipa)
+            Assert.True(Ui.WaitUntil(Function() w.Frm.tvwLeft.Nodes.ContainsKey("com.test.alpha")))
+            Assert.Equal("Alpha", Ui.Run(Function() w.Frm.tvwLeft.Nodes("com.test.alpha").Text))
+            dev.UninstallApplication("com.test.alpha")
+            Assert.True(Ui.WaitUntil(Function() Not w.Frm.tvwLeft.Nodes.ContainsKey("com.test.alpha")))
+            Assert.Equal(2, Ui.Run(Function() w.Frm.tvwLeft.Nodes.Count))
+        End Using
+    End Sub
+
+    <Fact>
     Public Sub Job7_SearchesFileNamesAndMovesThroughResults()
         Using w = Open("search")
             Dim box = w.Frm.mfrmHeadFront
