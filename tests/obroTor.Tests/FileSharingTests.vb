@@ -174,6 +174,11 @@ Public Class FileSharingTests
                End Sub)
     End Sub
 
+    ''' <summary>A key pressed on the list, before the list takes it: a menu's shortcut.</summary>
+    Private Shared Sub Shortcut(w As Win, key As Keys)
+        Ui.Run(Sub() w.List.PreProcessControlMessage(Message.Create(w.List.Handle, &H100, New IntPtr(key), IntPtr.Zero)))
+    End Sub
+
     Private Shared Function DropFiles(ParamArray files As String()) As DragEventArgs
         Return New DragEventArgs(New DataObject(DataFormats.FileDrop, files), 0, 0, 0, DragDropEffects.Copy, DragDropEffects.Copy)
     End Function
@@ -314,9 +319,9 @@ Public Class FileSharingTests
             Assert.False(Directory.Exists(Path.Combine(w.Docs, "sub")))
             Assert.False(File.Exists(Path.Combine(w.Docs, "a.txt")))
             Assert.Equal(0, Ui.Run(Function() w.Frm.tvwLeft.SelectedNode.Nodes.Count))
-            ' Rename in place.
+            ' Rename in place, with F2.
             w.SelectItems("pic.png")
-            Ui.Run(Sub() Click(w.Frm.tsmiRename))
+            Shortcut(w, Keys.F2)
             Edit(w, "photo.png")
             Assert.True(File.Exists(Path.Combine(w.Docs, "photo.png")))
             Assert.Equal("photo.png", w.Names())
