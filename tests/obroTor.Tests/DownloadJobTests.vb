@@ -12,7 +12,7 @@ Public Class DownloadJobTests
     Public Sub New()
         IniClass.SetIniSectionKey("Setting", "Form", "0", Folder.ConfigIniFile)
         frm = StartTests.StartMainForm()
-        grid = StartTests.Field(Of tbDataGridView)(frm, "lstDownloaded")
+        grid = Field(Of tbDataGridView)(frm, "lstDownloaded")
     End Sub
 
     Public Sub Dispose() Implements IDisposable.Dispose
@@ -53,10 +53,6 @@ Public Class DownloadJobTests
         Return found
     End Function
 
-    ''' <summary>A mouse click on a control, as the user gives it.</summary>
-    Friend Shared Sub ClickOn(c As Control)
-        GetType(Control).GetMethod("OnClick", BindingFlags.Instance Or BindingFlags.NonPublic).Invoke(c, {EventArgs.Empty})
-    End Sub
 
     Private Sub Select1(url As String)
         Ui.Run(Sub()
@@ -81,7 +77,7 @@ Public Class DownloadJobTests
     End Sub
 
     Private Function AddByDialog(url As String, Optional name As String = "") As String
-        Dim dlg = ClickTo(Of NewTaskForm)(Sub() ClickOn(frm.btnNewTask))
+        Dim dlg = ClickTo(Of NewTaskForm)(Sub() Click(frm.btnNewTask))
         Ui.Run(Sub()
                    dlg.txtUrl.Text = url
                    dlg.txtName.Text = name
@@ -95,7 +91,7 @@ Public Class DownloadJobTests
     Public Sub NewTaskDialogAddsARowWithLiveProgressAndTheFile()
         srv.Delay = 40
         Dim url = srv.Add("new.bin", 3000000)
-        Dim dlg = ClickTo(Of NewTaskForm)(Sub() ClickOn(frm.btnNewTaskCenter))
+        Dim dlg = ClickTo(Of NewTaskForm)(Sub() Click(frm.btnNewTaskCenter))
         Ui.Run(Sub() dlg.btnOK.PerformClick())
         Assert.True(Ui.Run(Function() dlg.Visible AndAlso dlg.lblTip.Text.Length > 0), "an empty address must be refused")
         Ui.Run(Sub() dlg.txtUrl.Text = url)
@@ -207,7 +203,7 @@ Public Class DownloadJobTests
         Assert.True(WaitState(done, Status.Complete))
         Dim failed = AddByDialog(srv.Prefix & "clear-missing.bin")
         Assert.True(WaitState(failed, Status.Fail))
-        Dim click As Action = Sub() ClickOn(frm.lblClearDownloaded)
+        Dim click As Action = Sub() Ui.Click(frm.lblClearDownloaded)
         Dim ask = ClickTo(Of MessageForm)(click)
         Ui.Run(Sub() ask.btnCancel.PerformClick())
         Assert.NotNull(Row(done))
@@ -222,7 +218,7 @@ Public Class DownloadJobTests
     Public Sub SameAddressAgainAsksAndRedownloadsOnYes()
         Dim url = AddByDialog(srv.Add("twice.bin", 3000))
         Assert.True(WaitState(url, Status.Complete))
-        Dim dlg = ClickTo(Of NewTaskForm)(Sub() ClickOn(frm.btnNewTask))
+        Dim dlg = ClickTo(Of NewTaskForm)(Sub() Click(frm.btnNewTask))
         Ui.Run(Sub() dlg.txtUrl.Text = url)
         Dim ask = ClickTo(Of MessageForm)(Sub() dlg.btnOK.PerformClick())
         ' A finished task offers no redownload.
@@ -235,7 +231,7 @@ Public Class DownloadJobTests
         Dim slow = AddByDialog(srv.Add("twice-slow.bin", 3000000))
         Assert.True(WaitState(slow, Status.Download))
         srv.Delay = 0
-        dlg = ClickTo(Of NewTaskForm)(Sub() ClickOn(frm.btnNewTask))
+        dlg = ClickTo(Of NewTaskForm)(Sub() Click(frm.btnNewTask))
         Ui.Run(Sub() dlg.txtUrl.Text = slow)
         ask = ClickTo(Of MessageForm)(Sub() dlg.btnOK.PerformClick())
         Ui.Run(Sub() ask.btnYes.PerformClick())

@@ -38,30 +38,6 @@ Public Class FileSharingTests
 
     Private Shared ReadOnly TwoApps As String() = {"com.test.notes|Notes", "com.test.reader|Reader"}
 
-    ''' <summary>A private field of the window.</summary>
-    Private Shared Function Field(Of T)(o As Object, name As String) As T
-        Dim ty = o.GetType()
-        Do While ty IsNot Nothing
-            Dim f = ty.GetField(name, NI Or BindingFlags.DeclaredOnly)
-            If f IsNot Nothing Then Return CType(f.GetValue(o), T)
-            ty = ty.BaseType
-        Loop
-        Throw New MissingMemberException(name)
-    End Function
-
-    ''' <summary>Raises a control's event as the user's action does (OnClick, OnDoubleClick, OnKeyDown ...).</summary>
-    Private Shared Sub Raise(ctl As Object, onName As String, e As EventArgs)
-        ctl.GetType().GetMethod(onName, NI, Nothing, {e.GetType()}, Nothing).Invoke(ctl, {e})
-    End Sub
-
-    Private Shared Sub Click(ctl As Object)
-        If TypeOf ctl Is ToolStripItem Then
-            CType(ctl, ToolStripItem).PerformClick()
-        Else
-            Raise(ctl, "OnClick", EventArgs.Empty)
-        End If
-    End Sub
-
     ''' <summary>Clicks later, from the message loop, for a click that opens a modal dialog.</summary>
     Private Shared Sub ClickLater(w As Win, ctl As Object)
         Ui.Run(Sub() w.Frm.BeginInvoke(New Action(Sub() Click(ctl))))
@@ -132,36 +108,6 @@ Public Class FileSharingTests
                    m.Close()
                End Sub)
     End Sub
-
-    ''' <summary>Answers the next file dialog from inside its modal loop: the path typed in, then Open or Save.</summary>
-    Private Shared Sub AnswerFileDialog(file As String)
-        Ui.Run(Sub()
-                   Dim t As New Timer() With {.Interval = 200}
-                   AddHandler t.Tick, Sub()
-                                          For Each f As Form In Application.OpenForms.Cast(Of Form).ToList()
-                                              If TypeOf f Is obroTor.MainForm OrElse Not f.Modal Then Continue For
-                                              Dim all = AllControls(f)
-                                              Dim ok = all.OfType(Of Button).FirstOrDefault(Function(b) b.Text = "Open" OrElse b.Text = "Save")
-                                              If ok Is Nothing Then Continue For
-                                              t.Stop()
-                                              For Each c In all.OfType(Of ComboBox)()
-                                                  c.Text = file
-                                              Next
-                                              ok.PerformClick()
-                                          Next
-                                      End Sub
-                   t.Start()
-               End Sub)
-    End Sub
-
-    Private Shared Function AllControls(c As Control) As List(Of Control)
-        Dim l As New List(Of Control)
-        For Each ch As Control In c.Controls
-            l.Add(ch)
-            l.AddRange(AllControls(ch))
-        Next
-        Return l
-    End Function
 
     ''' <summary>Types into the list's open label editor and presses Enter.</summary>
     Private Shared Sub Edit(w As Win, label As String)

@@ -211,15 +211,15 @@ Public Class FrameTests
         Dim f As MainForm
         Try
             f = NewMain()
-            Assert.True(Ui.WaitUntil(Function() CBool(Fld(f, "InitFinished"))))
+            Assert.True(Ui.WaitUntil(Function() Field(Of Boolean)(f, "InitFinished")))
         Finally
             IniClass.SetIniSectionKey("Setting", "OpenPkgInstaller", "0", Folder.ConfigIniFile)
         End Try
         Ui.Run(Sub() f.rbtnRecommend.Checked = True)
-        Assert.True(CBool(Ui.Run(Function() Fld(f, "m_isLoadFeature"))))
-        Assert.Equal("Feature", Ui.Run(Function() Fld(f, "m_state").ToString()))
+        Assert.True(Ui.Run(Function() Field(Of Boolean)(f, "m_isLoadFeature")))
+        Assert.Equal("Feature", Ui.Run(Function() Field(Of Object)(f, "m_state").ToString()))
         Ui.Run(Sub() f.rbtnJailbreak.Checked = True)
-        Assert.True(CBool(Ui.Run(Function() Fld(f, "m_isLoadJailbreak"))))
+        Assert.True(Ui.Run(Function() Field(Of Boolean)(f, "m_isLoadJailbreak")))
         Assert.False(Ui.Run(Function() f.IsDisposed))
         CloseMain(f)
     End Sub
@@ -244,25 +244,8 @@ Public Class FrameTests
         Return Application.OpenForms.OfType(Of T)().FirstOrDefault()
     End Function
 
-    Friend Shared Function Fld(f As Object, name As String) As Object
-        Dim t As Type = f.GetType()
-        Do While t IsNot Nothing
-            Dim fi = t.GetField(name, BindingFlags.NonPublic Or BindingFlags.Public Or BindingFlags.Instance)
-            If fi IsNot Nothing Then Return fi.GetValue(f)
-            t = t.BaseType
-        Loop
-        Throw New MissingFieldException(name)
-    End Function
 
-    ''' <summary>Raises an event of a control or component the way user input does, through its On... method.</summary>
-    Friend Shared Sub Raise(target As Object, method As String, e As EventArgs)
-        Dim m = target.GetType().GetMethods(BindingFlags.NonPublic Or BindingFlags.Public Or BindingFlags.Instance).First(Function(x) x.Name = method AndAlso x.GetParameters().Length = 1)
-        m.Invoke(target, New Object() {e})
-    End Sub
 
-    Private Shared Sub Click(c As Control)
-        Raise(c, "OnClick", EventArgs.Empty)
-    End Sub
 
     ''' <summary>The next CoreDownloadHelper.Instance() is built anew, as at the next start.</summary>
     Private Shared Sub ResetCoreHelper()

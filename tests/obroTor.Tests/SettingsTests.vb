@@ -4,9 +4,6 @@ Imports obroTor
 ''' <summary>The settings dialog (SetForm) as the main window opens it: issue 6.</summary>
 Public Class SettingsTests
 
-    Private Shared Sub Click(c As Control)
-        GetType(Control).GetMethod("OnClick", BindingFlags.Instance Or BindingFlags.NonPublic).Invoke(c, {EventArgs.Empty})
-    End Sub
 
     ''' <summary>Types one character into a control as the window system delivers it (WM_CHAR).</summary>
     Private Shared Sub TypeChar(c As Control, ch As Char)

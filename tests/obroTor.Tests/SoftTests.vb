@@ -72,27 +72,7 @@ Public Class SoftTests
         Next
     End Sub
 
-    Friend Shared Function F(o As Object, name As String) As Object
-        Dim t As Type = o.GetType()
-        While t IsNot Nothing
-            Dim fi As FieldInfo = t.GetField(name, BindingFlags.Instance Or BindingFlags.NonPublic Or BindingFlags.Public Or BindingFlags.IgnoreCase)
-            If fi IsNot Nothing Then Return fi.GetValue(o)
-            Dim pi As PropertyInfo = t.GetProperty(name, BindingFlags.Instance Or BindingFlags.NonPublic Or BindingFlags.Public Or BindingFlags.DeclaredOnly)
-            If pi IsNot Nothing Then Return pi.GetValue(o)
-            t = t.BaseType
-        End While
-        Return Nothing
-    End Function
 
-    Friend Shared Function CallM(o As Object, name As String, ParamArray args() As Object) As Object
-        Dim t As Type = o.GetType()
-        While t IsNot Nothing
-            Dim mi As MethodInfo = t.GetMethod(name, BindingFlags.Instance Or BindingFlags.NonPublic Or BindingFlags.Public Or BindingFlags.DeclaredOnly)
-            If mi IsNot Nothing Then Return mi.Invoke(o, args)
-            t = t.BaseType
-        End While
-        Throw New MissingMethodException(name)
-    End Function
 
     ''' <summary>Starts the program's main window as My.Application does and opens the Soft tab.</summary>
     Private Shared Function StartForm() As obroTor.MainForm
@@ -110,37 +90,11 @@ Public Class SoftTests
     End Sub
 
     Private Shared Function Grid(frm As obroTor.MainForm) As obroTor.tbDataGridViewEX
-        Return CType(F(frm, "m_sftDLGridView"), obroTor.tbDataGridViewEX)
+        Return CType(Field(Of Object)(frm, "m_sftDLGridView"), obroTor.tbDataGridViewEX)
     End Function
 
     Private Shared Function Names(g As DataGridView) As String
         Return Ui.Run(Function() String.Join(",", g.Rows.Cast(Of DataGridViewRow).Where(Function(r) r.Visible).Select(Function(r) CStr(r.Cells("colName").Value)).OrderBy(Function(n) n)))
-    End Function
-
-    ''' <summary>Answers the next file dialog with the file: its name typed in, then Open.</summary>
-    Private Shared Sub AnswerFileDialog(file As String)
-        Dim t As New Timer() With {.Interval = 200}
-        AddHandler t.Tick, Sub()
-                               For Each f As Form In Application.OpenForms.Cast(Of Form).ToList()
-                                   If Not TypeOf f Is obroTor.MainForm AndAlso f.Modal Then
-                                       t.Stop()
-                                       For Each c As Control In AllControls(f).Where(Function(x) TypeOf x Is ComboBox)
-                                           c.Text = file
-                                       Next
-                                       CType(AllControls(f).First(Function(x) TypeOf x Is Button AndAlso x.Text = "Open"), Button).PerformClick()
-                                   End If
-                               Next
-                           End Sub
-        t.Start()
-    End Sub
-
-    Private Shared Function AllControls(c As Control) As List(Of Control)
-        Dim l As New List(Of Control)
-        For Each ch As Control In c.Controls
-            l.Add(ch)
-            l.AddRange(AllControls(ch))
-        Next
-        Return l
     End Function
 
     ' ---- jobs ----
@@ -154,12 +108,12 @@ Public Class SoftTests
         Try
             Arrive(frm)
             Assert.True(Ui.WaitUntil(Function() Names(Grid(frm)) = "Alpha,Beta"))
-            Assert.Equal("Software(2)", Ui.Run(Function() CType(F(frm, "lblSoftNum"), Label).Text))
+            Assert.Equal("Software(2)", Ui.Run(Function() CType(Field(Of Object)(frm, "lblSoftNum"), Label).Text))
             Assert.Equal("2.0", Ui.Run(Function() CStr(Grid(frm).Rows.Cast(Of DataGridViewRow).First(Function(r) CStr(r.Cells("colName").Value) = "Beta").Cells("colVersion").Value)))
             Assert.NotNull(Ui.Run(Function() Grid(frm).Rows(0).Cells("colImage").Value))
             MakeIpa(Path.Combine(DownloadFolder(), "Gamma.ipa"), "com.test.gamma", "Gamma", "3.0")
             Assert.True(Ui.WaitUntil(Function() Names(Grid(frm)) = "Alpha,Beta,Gamma"))
-            Assert.Equal("Software(3)", Ui.Run(Function() CType(F(frm, "lblSoftNum"), Label).Text))
+            Assert.Equal("Software(3)", Ui.Run(Function() CType(Field(Of Object)(frm, "lblSoftNum"), Label).Text))
             IO.File.Delete(Path.Combine(DownloadFolder(), "Alpha.ipa"))
             Assert.True(Ui.WaitUntil(Function() Names(Grid(frm)) = "Beta,Gamma"))
         Finally
@@ -181,7 +135,7 @@ Public Class SoftTests
             Ui.Run(Sub() frm.tbSearch.Text = "am")   ' initials of "Alpha Maps"
             Assert.True(Ui.WaitUntil(Function() Names(Grid(frm)) = "Alpha Maps"))
             ' The type menu opens from the search box's arrow.
-            Ui.Run(Sub() CType(F(frm.tbSearch, "MoreButton"), Button).PerformClick())
+            Ui.Run(Sub() CType(Field(Of Object)(frm.tbSearch, "MoreButton"), Button).PerformClick())
             Assert.True(Ui.Run(Function() frm.munSearch.Visible))
             Ui.Run(Sub() frm.munSearch.Close())
             Ui.Run(Sub() frm.tbSearch.Text = "ann@")
@@ -245,26 +199,26 @@ Public Class SoftTests
             Dim btn = frm.btnSelectDeviceDownload
             Dim menu = frm.menuSyncToDevice
             Dim one As String = MakeDevice("udid-4a", "Phone One")
-            Assert.True(Ui.WaitUntil(Function() F(frm, "m_downloadDeviceChange") IsNot Nothing))
+            Assert.True(Ui.WaitUntil(Function() Field(Of Object)(frm, "m_downloadDeviceChange") IsNot Nothing))
             Assert.StartsWith("P", Ui.Run(Function() btn.tbButtonText))
             Dim two As String = MakeDevice("udid-4b", "Phone Two")
             Assert.True(Ui.WaitUntil(Function() frm._dicInstallHelper.Count = 2))
             ' The status bar's device button: choose the device for downloads and installs.
-            Ui.Run(Sub() CallM(btn, "OnClick", EventArgs.Empty))
+            Ui.Run(Sub() Click(btn))
             Assert.Equal("Phone One|Phone Two", Ui.Run(Function() String.Join("|", From i As ToolStripItem In menu.Items Select i.Text)))
             Ui.Run(Sub() menu.Items(1).PerformClick())
-            Assert.Equal("udid-4b", CType(F(frm, "m_downloadDeviceChange"), iPhoneDevice).Identifier)
-            Assert.Same(frm._dicInstallHelper("udid-4b"), F(Grid(frm), "_installHelper"))
+            Assert.Equal("udid-4b", CType(Field(Of Object)(frm, "m_downloadDeviceChange"), iPhoneDevice).Identifier)
+            Assert.Same(frm._dicInstallHelper("udid-4b"), Field(Of Object)(Grid(frm), "_installHelper"))
             ' The soft list's device button lists this PC and both devices.
-            Ui.Run(Sub() CallM(frm.btnSelectDevice, "OnClick", EventArgs.Empty))
+            Ui.Run(Sub() Click(frm.btnSelectDevice))
             Assert.Equal(4, Ui.Run(Function() menu.Items.Count))
             Ui.Run(Sub() menu.Close())
             Directory.Delete(two, True)
-            Assert.True(Ui.WaitUntil(Function() F(frm, "m_downloadDeviceChange") Is Nothing AndAlso frm._deviceManager.ConnectedDevices.Count = 1))
+            Assert.True(Ui.WaitUntil(Function() Field(Of Object)(frm, "m_downloadDeviceChange") Is Nothing AndAlso frm._deviceManager.ConnectedDevices.Count = 1))
             Assert.Equal("", Ui.Run(Function() btn.tbButtonText))
             Directory.Delete(one, True)
             Assert.True(Ui.WaitUntil(Function() frm._deviceManager.ConnectedDevices.Count = 0 AndAlso frm._dicInstallHelper.Count = 0))
-            Ui.Run(Sub() CallM(btn, "OnClick", EventArgs.Empty))
+            Ui.Run(Sub() Click(btn))
             Assert.Equal(1, Ui.Run(Function() menu.Items.Count))   ' "no device"
             Ui.Run(Sub() menu.Close())
         Finally
@@ -287,21 +241,21 @@ Public Class SoftTests
             Directory.CreateDirectory(Path.Combine(dir, "Applications"))
             Directory.Move(Path.Combine(dir, "tmp", "Payload", "Alpha.app"), Path.Combine(dir, "Applications", "com.test.alpha"))
             Assert.True(Ui.WaitUntil(Function() frm._deviceManager.ConnectedDevices.Count = 1), "device connected")
-            Dim menu = CType(F(frm, "menuSyncToDevice"), ContextMenuStrip)
-            Ui.Run(Sub() CallM(F(frm, "btnSelectDevice"), "OnClick", EventArgs.Empty))
+            Dim menu = CType(Field(Of Object)(frm, "menuSyncToDevice"), ContextMenuStrip)
+            Ui.Run(Sub() Click(Field(Of Object)(frm, "btnSelectDevice")))
             Ui.Run(Sub() menu.Items.Cast(Of ToolStripItem).First(Function(i) i.Text = "Phone Five").PerformClick())
-            Dim pnl = CType(F(frm, "pnlSoft"), Control)
+            Dim pnl = CType(Field(Of Object)(frm, "pnlSoft"), Control)
             Assert.True(Ui.WaitUntil(Function() pnl.Controls.ContainsKey("udid-5") AndAlso pnl.Controls("udid-5").Visible AndAlso CType(pnl.Controls("udid-5"), DataGridView).Rows.Count = 2), "device list shown")
             Dim devGrid = CType(pnl.Controls("udid-5"), obroTor.tbDataGridViewEX)
             Assert.Equal(obroTor.ButtonState.InstallSucceed, ButtonOf(devGrid, "Alpha").tbButtonState)
             Assert.Equal(obroTor.ButtonState.Install, ButtonOf(devGrid, "Beta").tbButtonState)
-            Assert.Contains("1", Ui.Run(Function() CType(F(frm, "lblSoftNum"), Label).Text))
-            Ui.Run(Sub() CallM(F(frm, "btnSelectDevice"), "OnClick", EventArgs.Empty))
+            Assert.Contains("1", Ui.Run(Function() CType(Field(Of Object)(frm, "lblSoftNum"), Label).Text))
+            Ui.Run(Sub() Click(Field(Of Object)(frm, "btnSelectDevice")))
             Ui.Run(Sub() menu.Items(0).PerformClick())   ' this PC
             Assert.True(Ui.Run(Function() Grid(frm).Visible AndAlso Not devGrid.Visible))
-            Assert.Equal("Software(2)", Ui.Run(Function() CType(F(frm, "lblSoftNum"), Label).Text))
+            Assert.Equal("Software(2)", Ui.Run(Function() CType(Field(Of Object)(frm, "lblSoftNum"), Label).Text))
             ' Back to the device (already loaded), then it goes: its list goes too.
-            Ui.Run(Sub() CallM(F(frm, "btnSelectDevice"), "OnClick", EventArgs.Empty))
+            Ui.Run(Sub() Click(Field(Of Object)(frm, "btnSelectDevice")))
             Ui.Run(Sub() menu.Items.Cast(Of ToolStripItem).First(Function(i) i.Text = "Phone Five").PerformClick())
             Assert.True(Ui.Run(Function() devGrid.Visible AndAlso Not Grid(frm).Visible))
             Directory.Delete(dir, True)
@@ -327,7 +281,7 @@ Public Class SoftTests
                                                                                     End SyncLock
                                                                                 End Sub
             Dim g = Grid(frm)
-            Ui.Run(Sub() CallM(g, "OnCellContentClick", New DataGridViewCellEventArgs(g.Columns("colButton").Index, 0)))
+            Ui.Run(Sub() Raise(g, "OnCellContentClick", New DataGridViewCellEventArgs(g.Columns("colButton").Index, 0)))
             Assert.True(Ui.WaitUntil(Function() ButtonOf(g, "Alpha").tbButtonState = obroTor.ButtonState.InstallSucceed))
             Assert.True(IO.File.Exists(Path.Combine(dir, "Applications", "com.test.alpha", "Info.plist")))
             Assert.True(Directory.Exists(Path.Combine(dir, "Applications", "com.test.alpha", "Documents")))
@@ -338,7 +292,7 @@ Public Class SoftTests
             MakeIpa(picked, "com.test.delta", "Delta", "4.0")
             Ui.Run(Sub()
                        AnswerFileDialog(picked)
-                       CallM(F(frm, "btnInstall"), "OnClick", EventArgs.Empty)
+                       Click(Field(Of Object)(frm, "btnInstall"))
                    End Sub)
             Assert.True(Ui.WaitUntil(Function() g.FindRow(picked) IsNot Nothing AndAlso ButtonOf(g, "Delta").tbButtonState = obroTor.ButtonState.InstallSucceed))
             Assert.True(IO.File.Exists(Path.Combine(dir, "Applications", "com.test.delta", "Info.plist")))

@@ -1,9 +1,6 @@
 Imports System.Reflection
 
 Public Class StartTests
-    Friend Shared Function Field(Of T)(target As Object, name As String) As T
-        Return CType(target.GetType().GetField(name, BindingFlags.Instance Or BindingFlags.NonPublic Or BindingFlags.Public).GetValue(target), T)
-    End Function
 
     ''' <summary>The start as My.Application does it: the main form is made and shown.</summary>
     Friend Shared Function StartMainForm() As obroTor.MainForm

@@ -76,4 +76,63 @@ Public Module Ui
             Thread.Sleep(50)
         Loop
     End Function
+
+    Private Const Members As Reflection.BindingFlags = Reflection.BindingFlags.Instance Or Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Public Or Reflection.BindingFlags.DeclaredOnly
+
+    ''' <summary>A private field (or a WithEvents property) of an object, looked up through its base classes.</summary>
+    Public Function Field(Of T)(o As Object, name As String) As T
+        Dim ty As Type = o.GetType()
+        Do While ty IsNot Nothing
+            Dim f = ty.GetField(name, Members)
+            If f IsNot Nothing Then Return CType(f.GetValue(o), T)
+            Dim p = ty.GetProperty(name, Members)
+            If p IsNot Nothing Then Return CType(p.GetValue(o), T)
+            ty = ty.BaseType
+        Loop
+        Throw New MissingMemberException(name)
+    End Function
+
+    ''' <summary>Raises a control's event as the user's action does (OnClick, OnDoubleClick, OnKeyDown ...).</summary>
+    Public Sub Raise(ctl As Object, onName As String, e As EventArgs)
+        ctl.GetType().GetMethod(onName, Members And Not Reflection.BindingFlags.DeclaredOnly, Nothing, {e.GetType()}, Nothing).Invoke(ctl, {e})
+    End Sub
+
+    ''' <summary>A click as the user gives it: a menu item's, or a control's through OnClick.</summary>
+    Public Sub Click(ctl As Object)
+        If TypeOf ctl Is ToolStripItem Then
+            CType(ctl, ToolStripItem).PerformClick()
+        Else
+            Raise(ctl, "OnClick", EventArgs.Empty)
+        End If
+    End Sub
+
+    Public Function AllControls(c As Control) As List(Of Control)
+        Dim l As New List(Of Control)
+        For Each ch As Control In c.Controls
+            l.Add(ch)
+            l.AddRange(AllControls(ch))
+        Next
+        Return l
+    End Function
+
+    ''' <summary>Answers the next file dialog from inside its modal loop: the path typed in, then Open or Save.</summary>
+    Public Sub AnswerFileDialog(file As String)
+        Run(Sub()
+                Dim t As New Windows.Forms.Timer() With {.Interval = 200}
+                AddHandler t.Tick, Sub()
+                                       For Each f As Form In Application.OpenForms.Cast(Of Form).ToList()
+                                           If TypeOf f Is obroTor.MainForm OrElse Not f.Modal Then Continue For
+                                           Dim all = AllControls(f)
+                                           Dim ok = all.OfType(Of Button).FirstOrDefault(Function(b) b.Text = "Open" OrElse b.Text = "Save")
+                                           If ok Is Nothing Then Continue For
+                                           t.Stop()
+                                           For Each c In all.OfType(Of ComboBox)()
+                                               c.Text = file
+                                           Next
+                                           ok.PerformClick()
+                                       Next
+                                   End Sub
+                t.Start()
+            End Sub)
+    End Sub
 End Module
