@@ -1,6 +1,5 @@
 Imports System.IO
 Imports System.IO.Compression
-Imports System.Reflection
 Imports Welmero.Device
 
 ''' <summary>The Soft tab, the local packages and the folder device, run through MainForm.</summary>

@@ -1,4 +1,3 @@
-Imports System.Reflection
 
 Public Class StartTests
 
