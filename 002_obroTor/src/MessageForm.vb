@@ -70,8 +70,6 @@ Public Class MessageForm
     End Function
 
     Private Function GetText(key As String, fallback As String) As String
-        Dim s As String = Nothing
-        If Me.Language IsNot Nothing Then s = Me.Language.GetString(key)
-        Return If(String.IsNullOrEmpty(s) OrElse s = key, fallback, s)
+        Return LanguageInterface.GetText(Me.Language, key, fallback)
     End Function
 End Class

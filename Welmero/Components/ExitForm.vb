@@ -55,9 +55,7 @@ Namespace Welmero.Components
         End Sub
 
         Private Function GetText(key As String) As String
-            Dim s As String = Nothing
-            If Me.Language IsNot Nothing Then s = Me.Language.GetString(key)
-            Return If(String.IsNullOrEmpty(s), key, s)
+            Return Welmero.CoreFoundation.LanguageInterface.GetText(Me.Language, key, key)
         End Function
     End Class
 End Namespace

@@ -32,6 +32,12 @@ Namespace Welmero.CoreFoundation
             Return If(text, key)
         End Function
 
+        ''' <summary>The text for a key, or the fallback where there is no language or it has no text for the key.</summary>
+        Public Shared Function GetText(ByVal language As LanguageInterface, ByVal key As String, ByVal fallback As String) As String
+            Dim s As String = If(language Is Nothing, Nothing, language.GetString(key))
+            Return If(String.IsNullOrEmpty(s) OrElse s = key, fallback, s)
+        End Function
+
         Public Function StringByID(ByVal id As StringId) As String
             Return GetString(id.ToString())
         End Function
