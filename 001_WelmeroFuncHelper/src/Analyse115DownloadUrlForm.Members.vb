@@ -115,6 +115,11 @@ Partial Public Class Analyse115DownloadUrlForm
         CancelAnalyse()
     End Sub
 
+    ''' <summary>In the VerifyHaveCode view the button is Verify: it ends WaitForCheckCode, so that VerifyAndWait posts the typed code.</summary>
+    Private Sub OnGoToUrlClick(sender As Object, e As EventArgs) Handles btnGoToUrl.Click
+        If _currentView = View.VerifyHaveCode Then CodeRequired = True
+    End Sub
+
     ''' <summary>Analysis switched off or aborted: every wait loop leaves, nothing is chosen.</summary>
     Private Sub StopAnalyse()
         CodeSubmitted = True

@@ -11,7 +11,7 @@ Namespace Welmero.CoreFoundation
             CannotAnalyse
             InputCheckCode
             Analysed
-            NeedVerifyCode
+            NeedVerifyCode = InputCheckCode
         End Enum
     End Class
 End Namespace

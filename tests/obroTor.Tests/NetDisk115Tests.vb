@@ -146,6 +146,37 @@ Public Class NetDisk115Tests
     End Sub
 
     <Fact>
+    Public Sub PageAskingForACodeWaitsForItAndVerifyPostsIt()
+        Ui.Run(Sub() Return)   ' the run's HOME first: the ini file lies under it
+        IniClass.SetIniSectionKey("115", "Account", "user", Folder.ConfigIniFile)
+        IniClass.SetIniSectionKey("115", "Password", "pw", Folder.ConfigIniFile)
+        Try
+            Dim f As Object = Analyse(NetDiskSource.netDisk_115, Share("app.ipa", ""))
+            Dim find = Function(name As String) CType(f, Form).Controls.Find(name, True)(0)
+            Assert.True(Ui.WaitUntil(Function() Ui.Field(Of String)(f, "_fileName") IsNot Nothing))
+            Threading.Thread.Sleep(500)
+            ' No browser engine: the test hands LoginAndWait what RunAnalysis reads off a page asking for a code.
+            Ui.Run(Sub()
+                       CType(find("picCheckCode"), PictureBox).Image = New Bitmap(4, 4)
+                       Dim args As Object() = {"<form id=""verify-form"" action=""/115/s/app.ipa?x=1&amp;sign=ab12&amp;time=9"">", HtmlHelper.UploadSoftStatus.None}
+                       CoreType().GetMethod("ParseDownloadUrls", BindingFlags.NonPublic Or BindingFlags.Instance).Invoke(f, args)
+                       CoreType().GetField("_uploadStatus", BindingFlags.NonPublic Or BindingFlags.Instance).SetValue(f, args(1))
+                       CoreType().GetField("_isLoginRequired", BindingFlags.NonPublic Or BindingFlags.Instance).SetValue(f, True)
+                   End Sub)
+            Assert.True(Ui.WaitUntil(Function() find("btnGoToUrl").Enabled AndAlso find("picCheckCode").Visible))
+            Ui.Run(Sub()
+                       find("txtInput").Text = "1234"
+                       Ui.Click(find("btnGoToUrl"))
+                   End Sub)
+            Assert.True(Ui.WaitUntil(Function() find("pnlMain").Visible AndAlso Not find("pnlCode").Visible, 5000))
+            Ui.Run(Sub() f.CancelAnalyse())
+            Assert.True(Closed(f))
+        Finally
+            IniClass.SetIniSectionKey("115", "Account", "", Folder.ConfigIniFile)
+        End Try
+    End Sub
+
+    <Fact>
     Public Sub XunleiPageGivesTheFileAddress()
         Dim f As Object = Analyse(NetDiskSource.netDisk_Xunlei, Server & "/115/easou/app.ipa")
         Assert.True(Closed(f))
