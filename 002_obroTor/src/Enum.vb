@@ -156,11 +156,6 @@ Public Enum FileLoadType
     Pic
 End Enum
 
-Public Enum ListItemEditType
-    NewFolder
-    Rename
-End Enum
-
 Public Enum MainFormType
     Simple
 End Enum

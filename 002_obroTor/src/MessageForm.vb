@@ -44,10 +44,6 @@ Public Class MessageForm
         Me.Controls.Add(pnlButtons)
     End Sub
 
-    Public Sub New()
-        Me.New(Nothing, MessageInfoType.OK, "", False)
-    End Sub
-
     ''' <summary>False greys out redownload in the TaskExist prompt.</summary>
     Public Property RedownloadEnable As Boolean
         Get

@@ -42,10 +42,6 @@ Public Class NewTaskForm
         AddHandler btnCancel.Click, Sub() Me.Close()
     End Sub
 
-    Public Sub New()
-        Me.New(Nothing, Nothing, True, False, False, "", "", "")
-    End Sub
-
     Private Sub btnOK_Click(sender As Object, e As EventArgs)
         Dim url As String = txtUrl.Text.Trim()
         If url.Length = 0 Then

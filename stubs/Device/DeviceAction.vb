@@ -1,3 +1,4 @@
+' Stand-in for the device library's device connection actions.
 Namespace Welmero.Device
     Public Enum DeviceAction
         Connected

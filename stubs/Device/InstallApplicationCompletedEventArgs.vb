@@ -1,3 +1,4 @@
+' Stand-in for the device library's event arguments of an app installed on the device.
 Namespace Welmero.Device
     Partial Public Class InstallApplicationCompletedEventArgs
         Inherits System.EventArgs

@@ -1,3 +1,4 @@
+' Stand-in for the device library's connected iPhone: its identity and the calls the program makes on it.
 Namespace Welmero.Device
     Partial Public Class iPhoneDevice
         Public Property Identifier As String

@@ -1,3 +1,4 @@
+' Stand-in for the device library's file information of a device path.
 Namespace Welmero.Device
     Partial Public Class iPhoneFileInfo
         Public Property isDirectory As Boolean

@@ -14,17 +14,12 @@ Partial Public Module Program
         listener.Prefixes.Add(prefix)
         listener.Start()
         Console.WriteLine("listening on " & prefix & " serving " & folder)
-        RegisterHandlers()
         RegisterShare115()
         RegisterVendor()
         Do
             Dim ctx As HttpListenerContext = listener.GetContext()
             Threading.ThreadPool.QueueUserWorkItem(Sub() Serve(ctx, folder))
         Loop
-    End Sub
-
-    ''' <summary>Each area adds its handler here, in its own file, through a partial method.</summary>
-    Partial Private Sub RegisterHandlers()
     End Sub
 
     Private Sub Serve(ctx As HttpListenerContext, folder As String)
