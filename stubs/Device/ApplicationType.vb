@@ -1,4 +1,4 @@
-' Stand-in for the device library's kinds of installed application (any, or file-sharing).
+' Stand-in for the device library's app kinds.
 Namespace Welmero.Device
     Public Enum ApplicationType
         Any

@@ -1,4 +1,4 @@
-' Stand-in for the device library's event arguments of a device connected or disconnected.
+' Stand-in for the device library's connection event data.
 Namespace Welmero.Device
     Partial Public Class ConnectionChangedEventArgs
         Inherits System.EventArgs

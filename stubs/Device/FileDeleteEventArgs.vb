@@ -1,4 +1,4 @@
-' Stand-in for the device library's event arguments of a file about to be deleted on the device.
+' Stand-in for the device library's file delete event data.
 Namespace Welmero.Device
     Partial Public Class FileDeleteEventArgs
         Inherits System.EventArgs

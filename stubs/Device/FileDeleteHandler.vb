@@ -1,4 +1,4 @@
-' Stand-in for the device library's handler of a file about to be deleted on the device.
+' Stand-in for the device library's file delete handler.
 Namespace Welmero.Device
     Public Delegate Sub FileDeleteHandler(e As FileDeleteEventArgs)
 End Namespace

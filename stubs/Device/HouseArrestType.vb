@@ -1,4 +1,4 @@
-' Stand-in for the device library's kinds of app container access (house arrest).
+' Stand-in for the device library's app container kinds.
 Namespace Welmero.Device
     Public Enum HouseArrestType
         VendContainer

@@ -1,4 +1,4 @@
-' Stand-in for the device library's event arguments of an app installed on the device.
+' Stand-in for the device library's install event data.
 Namespace Welmero.Device
     Partial Public Class InstallApplicationCompletedEventArgs
         Inherits System.EventArgs

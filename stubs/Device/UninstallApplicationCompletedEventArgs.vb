@@ -1,4 +1,4 @@
-' Stand-in for the device library's event arguments of an app uninstalled from the device.
+' Stand-in for the device library's uninstall event data.
 Namespace Welmero.Device
     Partial Public Class UninstallApplicationCompletedEventArgs
         Inherits System.EventArgs

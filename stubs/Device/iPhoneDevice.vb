@@ -1,4 +1,4 @@
-' Stand-in for the device library's connected iPhone: its identity and the calls the program makes on it.
+' Stand-in for the device library's connected iPhone.
 Namespace Welmero.Device
     Partial Public Class iPhoneDevice
         Public Property Identifier As String

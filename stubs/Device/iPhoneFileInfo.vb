@@ -1,4 +1,4 @@
-' Stand-in for the device library's file information of a device path.
+' Stand-in for the device library's device file info.
 Namespace Welmero.Device
     Partial Public Class iPhoneFileInfo
         Public Property isDirectory As Boolean
