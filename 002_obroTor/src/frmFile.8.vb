@@ -174,6 +174,8 @@ Partial Public Class frmFile
                 tsmiAddToMyFavorite.Enabled = CBool(IIf(mTreeNodeType = TreeNodeType.Media OrElse mTreeNodeType = TreeNodeType.Root OrElse mTreeNodeType = TreeNodeType.Other OrElse mTreeNodeType = TreeNodeType.UDisk, True, False))
                 tsmiCopyFromPC.Enabled = CheckCopyFromPC()
         End Select
+        ' The menu's Opening applies the paste state decided here.
+        CopyPaste = tsmiCopyFromPC.Enabled
     End Sub
 
     Public Overrides Sub AddItemToListView(ByVal lvw As ListView, ByVal itemList As List(Of ListViewItem), Optional ByVal blnCheckExist As Boolean = False)

@@ -123,6 +123,7 @@ Partial Public Class frmFile
         Me.Controls.Add(Me.pnlFile)
         Me.Controls.Add(Me.tlpMain)
         Me.uploadContextMenu = Me.munUpload
+        Me.CopyToPasteStripMenuItem = Me.tsmiCopyFromPC
         Me.FormBorderStyle = FormBorderStyle.None
         Me.ClientSize = New Size(900, 560)
         Me.Text = "文件共享"

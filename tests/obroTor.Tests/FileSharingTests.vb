@@ -306,6 +306,21 @@ Public Class FileSharingTests
     End Sub
 
     <Fact>
+    Public Sub Menu_OpensOnTheListWithPasteForFilesOnTheClipboard()
+        Using w = Open("menu")
+            Ui.Run(Sub()
+                       Dim files As New Specialized.StringCollection()
+                       files.Add(Path.Combine(w.Docs, "a.txt"))
+                       Clipboard.SetFileDropList(files)
+                       w.SelectItems("a.txt")
+                       w.List.ContextMenuStrip.Show(w.List, Point.Empty)
+                   End Sub)
+            Assert.True(Ui.Run(Function() w.Frm.munOperate.Visible AndAlso w.Frm.tsmiCopyFromPC.Enabled))
+            Ui.Run(Sub() w.Frm.munOperate.Close())
+        End Using
+    End Sub
+
+    <Fact>
     Public Sub Job9_InstallAndUninstallAddAndRemoveTheAppsNode()
         Using w = Open("apps")
             Dim ipa = Path.Combine(PcFolder(), "alpha.ipa")
