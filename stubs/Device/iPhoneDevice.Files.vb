@@ -131,16 +131,25 @@ Namespace Welmero.Device
             If local IsNot Nothing Then Directory.CreateDirectory(local)
         End Sub
 
-        Public Sub Rename(afcHandle As IntPtr, oldPath As String, newPath As String)
+        ''' <summary>Moves a file or folder; a file replaces a file of the new name, as on the device. False when it can't.</summary>
+        Public Function Rename(afcHandle As IntPtr, oldPath As String, newPath As String) As Boolean
             Dim src As String = LocalPath(afcHandle, oldPath)
             Dim dst As String = LocalPath(afcHandle, newPath)
-            If src Is Nothing OrElse dst Is Nothing OrElse src = dst Then Return
-            If Directory.Exists(src) Then
-                Directory.Move(src, dst)
-            ElseIf File.Exists(src) Then
-                File.Move(src, dst)
-            End If
-        End Sub
+            If src Is Nothing OrElse dst Is Nothing Then Return False
+            If src = dst Then Return True
+            Try
+                If Directory.Exists(src) Then
+                    Directory.Move(src, dst)
+                ElseIf File.Exists(dst) Then
+                    File.Replace(src, dst, Nothing)
+                Else
+                    File.Move(src, dst)
+                End If
+            Catch ex As Exception When TypeOf ex Is IOException OrElse TypeOf ex Is UnauthorizedAccessException
+                Return False
+            End Try
+            Return True
+        End Function
 
         Public Sub DeleteFile(afcHandle As IntPtr, path As String)
             Dim local As String = LocalPath(afcHandle, path)

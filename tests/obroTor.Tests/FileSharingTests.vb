@@ -321,6 +321,17 @@ Public Class FileSharingTests
     End Sub
 
     <Fact>
+    Public Sub Rename_OntoAFileReplacesIt()
+        Using w = Open("renamefile")
+            w.SelectItems("pic.png")
+            Shortcut(w, Keys.F2)
+            Edit(w, "a.txt")
+            Assert.False(File.Exists(Path.Combine(w.Docs, "pic.png")))
+            Assert.NotEqual("hello Notes", File.ReadAllText(Path.Combine(w.Docs, "a.txt")))
+        End Using
+    End Sub
+
+    <Fact>
     Public Sub Job9_InstallAndUninstallAddAndRemoveTheAppsNode()
         Using w = Open("apps")
             Dim ipa = Path.Combine(PcFolder(), "alpha.ipa")
