@@ -136,7 +136,7 @@ Partial Public Class frmFile
                 e.CancelEdit = True
                 Return
             End If
-            strLabel = lvw.FocusedItem.Text
+            strLabel = lvwi.Text
             e.CancelEdit = True
         End If
 

@@ -332,6 +332,16 @@ Public Class FileSharingTests
     End Sub
 
     <Fact>
+    Public Sub NewFolder_LeftAtItsDefaultNameIsMade()
+        Using w = Open("newdefault")
+            Ui.Run(Sub() w.Item("a.txt").Focused = True)
+            Ui.Run(Sub() Click(w.Frm.btnNewFolder))
+            Edit(w, "file")
+            Assert.True(Directory.Exists(Path.Combine(w.Docs, "file")))
+        End Using
+    End Sub
+
+    <Fact>
     Public Sub Job9_InstallAndUninstallAddAndRemoveTheAppsNode()
         Using w = Open("apps")
             Dim ipa = Path.Combine(PcFolder(), "alpha.ipa")
