@@ -170,6 +170,7 @@ Partial Public Class frmFile
                 Me.mDevice.CreateDirectory(readWriteDevice, strNewName)
             End If
             Me.AddChildNode(tvwLeft.SelectedNode, Me.CreateFolderNode(strNewName, Path.GetFileName(strNewName), mTreeNodeType))
+            Me.RefreshTitle(lvw.Items.Count)
             btnNewFolder.Enabled = True
         Else
             Me.mDevice.Rename(readWriteDevice, itsNewName, strNewName)

@@ -148,6 +148,7 @@ Partial Public Class frmFile
         Next
         lvw.EndUpdate()
         lvw.BringToFront()
+        UpdateListViewItemCount(lvw.Items.Count)
         If CBool(addNodes) Then
             node.Nodes.Clear()
             AddTreeNodeList(node, folders)

@@ -342,6 +342,18 @@ Public Class FileSharingTests
     End Sub
 
     <Fact>
+    Public Sub Title_CountFollowsRefreshAndNewFolder()
+        Using w = Open("count")
+            File.WriteAllText(Path.Combine(w.Docs, "new.txt"), "n")
+            Ui.Run(Sub() Click(w.Frm.btnRefresh))
+            Assert.Equal("count (4)", Ui.Run(Function() w.Frm.lblTitle.Text))
+            Ui.Run(Sub() Click(w.Frm.btnNewFolder))
+            Edit(w, "Docs")
+            Assert.Equal("count (5)", Ui.Run(Function() w.Frm.lblTitle.Text))
+        End Using
+    End Sub
+
+    <Fact>
     Public Sub Job9_InstallAndUninstallAddAndRemoveTheAppsNode()
         Using w = Open("apps")
             Dim ipa = Path.Combine(PcFolder(), "alpha.ipa")
