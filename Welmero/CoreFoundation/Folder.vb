@@ -28,6 +28,13 @@ Namespace Welmero.CoreFoundation
             End Get
         End Property
 
+        ''' <summary>The folder the file-sharing window's drag-out copies device files to; it holds nothing else.</summary>
+        Public Shared ReadOnly Property DragOutFolder As String
+            Get
+                Return IO.Path.Combine(TempFolder, "DragOut")
+            End Get
+        End Property
+
         Public Shared ReadOnly Property CacheFolder As String
             Get
                 Return IO.Path.Combine(ObroTorFolder, "Cache")

@@ -354,6 +354,23 @@ Public Class FileSharingTests
     End Sub
 
     <Fact>
+    Public Sub DragOut_KeepsTheRestOfTheTempFolder()
+        Using w = Open("dragout")
+            Dim part = Path.Combine(Folder.TempFolder, "download.part")
+            File.WriteAllText(part, "x")
+            w.SelectItems("pic.png")
+            Ui.Run(Sub()
+                       ' The item drag's data, dropped outside the main window.
+                       w.Main.Location = New Point(-5000, -5000)
+                       w.Frm.mDataObject = New DataObject("", New List(Of String)({"/Documents/pic.png"}))
+                       GetType(obroTor.frmFile).GetMethod("OnQueryContinueDrag", NI, Nothing, {GetType(Object), GetType(QueryContinueDragEventArgs)}, Nothing).Invoke(w.Frm, {w.List, New QueryContinueDragEventArgs(0, False, DragAction.Drop)})
+                   End Sub)
+            Assert.True(File.Exists(part))
+            Assert.True(File.Exists(Ui.Run(Function() w.Frm.mDownloadFiles(0))))
+        End Using
+    End Sub
+
+    <Fact>
     Public Sub Job9_InstallAndUninstallAddAndRemoveTheAppsNode()
         Using w = Open("apps")
             Dim ipa = Path.Combine(PcFolder(), "alpha.ipa")
