@@ -136,7 +136,7 @@ Partial Public Class frmFile
                 e.CancelEdit = True
                 Return
             End If
-            strLabel = lvw.FocusedItem.Text
+            strLabel = lvwi.Text
             e.CancelEdit = True
         End If
 
@@ -170,6 +170,7 @@ Partial Public Class frmFile
                 Me.mDevice.CreateDirectory(readWriteDevice, strNewName)
             End If
             Me.AddChildNode(tvwLeft.SelectedNode, Me.CreateFolderNode(strNewName, Path.GetFileName(strNewName), mTreeNodeType))
+            Me.RefreshTitle(lvw.Items.Count)
             btnNewFolder.Enabled = True
         Else
             Me.mDevice.Rename(readWriteDevice, itsNewName, strNewName)

@@ -306,6 +306,71 @@ Public Class FileSharingTests
     End Sub
 
     <Fact>
+    Public Sub Menu_OpensOnTheListWithPasteForFilesOnTheClipboard()
+        Using w = Open("menu")
+            Ui.Run(Sub()
+                       Dim files As New Specialized.StringCollection()
+                       files.Add(Path.Combine(w.Docs, "a.txt"))
+                       Clipboard.SetFileDropList(files)
+                       w.SelectItems("a.txt")
+                       w.List.ContextMenuStrip.Show(w.List, Point.Empty)
+                   End Sub)
+            Assert.True(Ui.Run(Function() w.Frm.munOperate.Visible AndAlso w.Frm.tsmiCopyFromPC.Enabled))
+            Ui.Run(Sub() w.Frm.munOperate.Close())
+        End Using
+    End Sub
+
+    <Fact>
+    Public Sub Rename_OntoAFileReplacesIt()
+        Using w = Open("renamefile")
+            w.SelectItems("pic.png")
+            Shortcut(w, Keys.F2)
+            Edit(w, "a.txt")
+            Assert.False(File.Exists(Path.Combine(w.Docs, "pic.png")))
+            Assert.NotEqual("hello Notes", File.ReadAllText(Path.Combine(w.Docs, "a.txt")))
+        End Using
+    End Sub
+
+    <Fact>
+    Public Sub NewFolder_LeftAtItsDefaultNameIsMade()
+        Using w = Open("newdefault")
+            Ui.Run(Sub() w.Item("a.txt").Focused = True)
+            Ui.Run(Sub() Click(w.Frm.btnNewFolder))
+            Edit(w, "file")
+            Assert.True(Directory.Exists(Path.Combine(w.Docs, "file")))
+        End Using
+    End Sub
+
+    <Fact>
+    Public Sub Title_CountFollowsRefreshAndNewFolder()
+        Using w = Open("count")
+            File.WriteAllText(Path.Combine(w.Docs, "new.txt"), "n")
+            Ui.Run(Sub() Click(w.Frm.btnRefresh))
+            Assert.Equal("count (4)", Ui.Run(Function() w.Frm.lblTitle.Text))
+            Ui.Run(Sub() Click(w.Frm.btnNewFolder))
+            Edit(w, "Docs")
+            Assert.Equal("count (5)", Ui.Run(Function() w.Frm.lblTitle.Text))
+        End Using
+    End Sub
+
+    <Fact>
+    Public Sub DragOut_KeepsTheRestOfTheTempFolder()
+        Using w = Open("dragout")
+            Dim part = Path.Combine(Folder.TempFolder, "download.part")
+            File.WriteAllText(part, "x")
+            w.SelectItems("pic.png")
+            Ui.Run(Sub()
+                       ' The item drag's data, dropped outside the main window.
+                       w.Main.Location = New Point(-5000, -5000)
+                       w.Frm.mDataObject = New DataObject("", New List(Of String)({"/Documents/pic.png"}))
+                       GetType(obroTor.frmFile).GetMethod("OnQueryContinueDrag", NI, Nothing, {GetType(Object), GetType(QueryContinueDragEventArgs)}, Nothing).Invoke(w.Frm, {w.List, New QueryContinueDragEventArgs(0, False, DragAction.Drop)})
+                   End Sub)
+            Assert.True(File.Exists(part))
+            Assert.True(File.Exists(Ui.Run(Function() w.Frm.mDownloadFiles(0))))
+        End Using
+    End Sub
+
+    <Fact>
     Public Sub Job9_InstallAndUninstallAddAndRemoveTheAppsNode()
         Using w = Open("apps")
             Dim ipa = Path.Combine(PcFolder(), "alpha.ipa")
