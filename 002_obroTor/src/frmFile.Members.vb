@@ -124,6 +124,7 @@ Partial Public Class frmFile
         Me.Controls.Add(Me.tlpMain)
         Me.uploadContextMenu = Me.munUpload
         Me.CopyToPasteStripMenuItem = Me.tsmiCopyFromPC
+        AddHandler Me.QueryContinueDrag, AddressOf OnQueryContinueDrag
         Me.FormBorderStyle = FormBorderStyle.None
         Me.ClientSize = New Size(900, 560)
         Me.Text = "文件共享"

@@ -363,7 +363,7 @@ Public Class FileSharingTests
                        ' The item drag's data, dropped outside the main window.
                        w.Main.Location = New Point(-5000, -5000)
                        w.Frm.mDataObject = New DataObject("", New List(Of String)({"/Documents/pic.png"}))
-                       GetType(obroTor.frmFile).GetMethod("OnQueryContinueDrag", NI, Nothing, {GetType(Object), GetType(QueryContinueDragEventArgs)}, Nothing).Invoke(w.Frm, {w.List, New QueryContinueDragEventArgs(0, False, DragAction.Drop)})
+                       Ui.Raise(w.Frm, "OnQueryContinueDrag", New QueryContinueDragEventArgs(0, False, DragAction.Drop))
                    End Sub)
             Assert.True(File.Exists(part))
             Assert.True(File.Exists(Ui.Run(Function() w.Frm.mDownloadFiles(0))))
