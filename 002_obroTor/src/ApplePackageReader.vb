@@ -378,9 +378,10 @@ Public Class ApplePackageReader
                 Try
                     If Directory.Exists(folderPath) Then
                         Me.WatchFolder(folderPath)
-                        ' Only top-level files matching the two patterns are found. A folder that
-                        ' fails is logged and skipped.
-                        lstNewManStoreFolder.AddRange(computer.FileSystem.GetFiles(folderPath, FileIO.SearchOption.SearchTopLevelOnly, JhiYglI4I7yhfue2Gvm.nSfOSjIwVjNc9r1ByQF.bXX3GKFu8(594), JhiYglI4I7yhfue2Gvm.nSfOSjIwVjNc9r1ByQF.bXX3GKFu8(608)))
+                        ' Only top-level files matching the two patterns are found; a pattern that is
+                        ' Nothing is left out, and with none every file is read. A folder that fails
+                        ' is logged and skipped.
+                        lstNewManStoreFolder.AddRange(computer.FileSystem.GetFiles(folderPath, FileIO.SearchOption.SearchTopLevelOnly, {JhiYglI4I7yhfue2Gvm.nSfOSjIwVjNc9r1ByQF.bXX3GKFu8(594), JhiYglI4I7yhfue2Gvm.nSfOSjIwVjNc9r1ByQF.bXX3GKFu8(608)}.Where(Function(p) p IsNot Nothing).ToArray()))
                     End If
                 Catch ex As Exception
                     Common.Log("加载包裹中获取到的文件夹" + ex.Message)
@@ -489,7 +490,7 @@ Public Class ApplePackageReader
 
                     Try
                         If Directory.Exists(folderPath) Then
-                            lstFile.AddRange(computer.FileSystem.GetFiles(folderPath, FileIO.SearchOption.SearchTopLevelOnly, JhiYglI4I7yhfue2Gvm.nSfOSjIwVjNc9r1ByQF.bXX3GKFu8(656), JhiYglI4I7yhfue2Gvm.nSfOSjIwVjNc9r1ByQF.bXX3GKFu8(670)))
+                            lstFile.AddRange(computer.FileSystem.GetFiles(folderPath, FileIO.SearchOption.SearchTopLevelOnly, {JhiYglI4I7yhfue2Gvm.nSfOSjIwVjNc9r1ByQF.bXX3GKFu8(656), JhiYglI4I7yhfue2Gvm.nSfOSjIwVjNc9r1ByQF.bXX3GKFu8(670)}.Where(Function(p) p IsNot Nothing).ToArray()))
                         End If
                     Catch ex As Exception
                         Common.Log("AddNewFolders函数发生错误:" + ex.Message)

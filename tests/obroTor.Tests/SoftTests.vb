@@ -322,6 +322,19 @@ Public Class SoftTests
         Assert.False(obroTor.iPhoneDeviceHelper.CheckSoftInstalledByPNGData(dev, "com.test.seven"))
     End Sub
 
+    <Fact>
+    Public Sub Job8_PackagesInTheFolderBeforeTheStartAreListed()
+        CleanFolders()
+        MakeIpa(Path.Combine(DownloadFolder(), "Alpha.ipa"), "com.test.alpha", "Alpha", "1.0")
+        IO.File.WriteAllText(Path.Combine(DownloadFolder(), "Notes.txt"), "not a package")
+        Dim frm = StartForm()
+        Try
+            Assert.True(Ui.WaitUntil(Function() Names(Grid(frm)) = "Alpha"))
+        Finally
+            CloseForm(frm)
+        End Try
+    End Sub
+
     ' ---- rules ----
     <Fact>
     Public Sub PackageReader_ReadsPlistFieldsAndSkipsCorruptFiles()
