@@ -141,7 +141,7 @@ Partial Public Class MainForm
     End Sub
 
     Private Sub ShowNoDevice()
-        btnSelectDeviceDownload.tbButtonText = ""
+        btnSelectDeviceDownload.Text = ""
         btnSelectDeviceDownload.tbIconImage = Nothing
         btnSelectDevice.Text = ""
         btnSelectDevice.tbIconImage = Nothing

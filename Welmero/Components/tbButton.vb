@@ -21,6 +21,11 @@ Namespace Welmero.Components
                 System.Windows.Forms.TextRenderer.DrawText(e.Graphics, txt, Me.Font, New System.Drawing.Rectangle(x, 0, Me.Width - x, Me.Height), If(Me.Enabled, Me.ForeColor, System.Drawing.SystemColors.GrayText), System.Windows.Forms.TextFormatFlags.HorizontalCenter Or System.Windows.Forms.TextFormatFlags.VerticalCenter)
             End If
         End Sub
+        ''' <summary>The text is drawn by OnPaint: a new text is drawn at once.</summary>
+        Protected Overrides Sub OnTextChanged(e As System.EventArgs)
+            MyBase.OnTextChanged(e)
+            Me.Invalidate()
+        End Sub
         Public Property BindingForm As Object
         Public Property Selectable As Boolean
         Public Property tbAdriftIconWhenHover As Boolean
@@ -62,6 +67,14 @@ Namespace Welmero.Components
         Public Property tbShowDropDownButton As Boolean
         Public Property tbShowDropDownMenu As Boolean
         Public Property tbShowToolTip As Boolean
+        ''' <summary>The button's Text under the name the program sets.</summary>
         Public Property tbButtonText As String
+            Get
+                Return Me.Text
+            End Get
+            Set(value As String)
+                Me.Text = value
+            End Set
+        End Property
     End Class
 End Namespace

@@ -199,7 +199,7 @@ Public Class SoftTests
             Dim menu = frm.menuSyncToDevice
             Dim one As String = MakeDevice("udid-4a", "Phone One")
             Assert.True(Ui.WaitUntil(Function() Field(Of Object)(frm, "m_downloadDeviceChange") IsNot Nothing))
-            Assert.StartsWith("P", Ui.Run(Function() btn.tbButtonText))
+            Assert.StartsWith("P", Ui.Run(Function() btn.Text))
             Dim two As String = MakeDevice("udid-4b", "Phone Two")
             Assert.True(Ui.WaitUntil(Function() frm._dicInstallHelper.Count = 2))
             ' The status bar's device button: choose the device for downloads and installs.
@@ -214,7 +214,7 @@ Public Class SoftTests
             Ui.Run(Sub() menu.Close())
             Directory.Delete(two, True)
             Assert.True(Ui.WaitUntil(Function() Field(Of Object)(frm, "m_downloadDeviceChange") Is Nothing AndAlso frm._deviceManager.ConnectedDevices.Count = 1))
-            Assert.Equal("", Ui.Run(Function() btn.tbButtonText))
+            Assert.Equal("", Ui.Run(Function() btn.Text))
             Directory.Delete(one, True)
             Assert.True(Ui.WaitUntil(Function() frm._deviceManager.ConnectedDevices.Count = 0 AndAlso frm._dicInstallHelper.Count = 0))
             Ui.Run(Sub() Click(btn))
