@@ -162,6 +162,7 @@ Public Enum ListItemEditType
 End Enum
 
 Public Enum MainFormType
+    Normal
     Simple
 End Enum
 

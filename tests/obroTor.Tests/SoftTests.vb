@@ -241,6 +241,8 @@ Public Class SoftTests
             Directory.Move(Path.Combine(dir, "tmp", "Payload", "Alpha.app"), Path.Combine(dir, "Applications", "com.test.alpha"))
             Assert.True(Ui.WaitUntil(Function() frm._deviceManager.ConnectedDevices.Count = 1), "device connected")
             Dim menu = CType(Field(Of Object)(frm, "menuSyncToDevice"), ContextMenuStrip)
+            Dim install = CType(Field(Of Object)(frm, "btnInstall"), Control)
+            Dim before As String = Ui.Run(Function() install.Location.ToString() & install.Text)
             Ui.Run(Sub() Click(Field(Of Object)(frm, "btnSelectDevice")))
             Ui.Run(Sub() menu.Items.Cast(Of ToolStripItem).First(Function(i) i.Text = "Phone Five").PerformClick())
             Dim pnl = CType(Field(Of Object)(frm, "pnlSoft"), Control)
@@ -249,6 +251,7 @@ Public Class SoftTests
             Assert.Equal(obroTor.ButtonState.InstallSucceed, ButtonOf(devGrid, "Alpha").tbButtonState)
             Assert.Equal(obroTor.ButtonState.Install, ButtonOf(devGrid, "Beta").tbButtonState)
             Assert.Contains("1", Ui.Run(Function() CType(Field(Of Object)(frm, "lblSoftNum"), Label).Text))
+            Assert.Equal(before, Ui.Run(Function() install.Location.ToString() & install.Text))   ' the Install button stays as designed
             Ui.Run(Sub() Click(Field(Of Object)(frm, "btnSelectDevice")))
             Ui.Run(Sub() menu.Items(0).PerformClick())   ' this PC
             Assert.True(Ui.Run(Function() Grid(frm).Visible AndAlso Not devGrid.Visible))
