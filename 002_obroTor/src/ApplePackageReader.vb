@@ -209,8 +209,8 @@ Public Class ApplePackageReader
             Return
         End If
 
-        ' Neither watcher is stored in a field. Only deletions are handled, each filter on its own
-        ' watcher, top level only.
+        ' Neither watcher is stored in a field. Deletions are handled on both, each filter on its own
+        ' watcher, top level only; the first also handles additions and renames (below).
         Dim watcher As New FileSystemWatcher(path)
         watcher.Filter = JhiYglI4I7yhfue2Gvm.nSfOSjIwVjNc9r1ByQF.bXX3GKFu8(566)
         watcher.IncludeSubdirectories = False
@@ -224,10 +224,16 @@ Public Class ApplePackageReader
         watcher2.EnableRaisingEvents = True
         RemoveHandler watcher2.Deleted, AddressOf OnPackageFileDeleted
         AddHandler watcher2.Deleted, AddressOf OnPackageFileDeleted
-        ' A package copied or moved into the folder is added.
+        ' A package copied or moved into the folder is added; a renamed one leaves its old path as
+        ' a deleted one does.
         AddHandler watcher.Created, AddressOf OnPackageFileAdded
         AddHandler watcher.Changed, AddressOf OnPackageFileAdded
-        AddHandler watcher.Renamed, AddressOf OnPackageFileAdded
+        AddHandler watcher.Renamed, AddressOf OnPackageFileRenamed
+    End Sub
+
+    Private Sub OnPackageFileRenamed(ByVal sender As Object, ByVal e As RenamedEventArgs)
+        Me.OnPackageFileDeleted(sender, New FileSystemEventArgs(WatcherChangeTypes.Deleted, Path.GetDirectoryName(e.OldFullPath), Path.GetFileName(e.OldFullPath)))
+        Me.OnPackageFileAdded(sender, e)
     End Sub
 
     Private Sub OnPackageFileAdded(ByVal sender As Object, ByVal e As FileSystemEventArgs)
@@ -240,7 +246,7 @@ Public Class ApplePackageReader
 
     Private Sub OnPackageFileDeleted(ByVal sender As Object, ByVal e As FileSystemEventArgs)
         Dim info As FileSharingPackageInfo = Nothing
-        ' A null result removes nothing.
+        ' A file that can no longer be read is looked up among the listed packages by its path.
         info = PackageInfoReader.GetPackageInfo(e.FullPath)
         If info Is Nothing Then info = Me.Packages.Find(Function(p) p.PackagePath = e.FullPath)
 

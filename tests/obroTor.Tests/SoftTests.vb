@@ -338,6 +338,22 @@ Public Class SoftTests
         End Try
     End Sub
 
+    <Fact>
+    Public Sub Job9_RenamingAPackageReplacesItsRow()
+        CleanFolders()
+        MakeIpa(Path.Combine(Staging(), "Alpha.ipa"), "com.test.alpha", "Alpha", "1.0")
+        Dim frm = StartForm()
+        Try
+            Arrive(frm)
+            Assert.True(Ui.WaitUntil(Function() Names(Grid(frm)) = "Alpha"))
+            Dim renamed As String = Path.Combine(DownloadFolder(), "Renamed.ipa")
+            IO.File.Move(Path.Combine(DownloadFolder(), "Alpha.ipa"), renamed)
+            Assert.True(Ui.WaitUntil(Function() Grid(frm).FindRow(renamed) IsNot Nothing AndAlso Names(Grid(frm)) = "Alpha"))
+        Finally
+            CloseForm(frm)
+        End Try
+    End Sub
+
     ' ---- rules ----
     <Fact>
     Public Sub PackageReader_ReadsPlistFieldsAndSkipsCorruptFiles()
