@@ -157,6 +157,7 @@ Public Enum FileLoadType
 End Enum
 
 Public Enum MainFormType
+    Normal
     Simple
 End Enum
 

@@ -199,7 +199,7 @@ Public Class SoftTests
             Dim menu = frm.menuSyncToDevice
             Dim one As String = MakeDevice("udid-4a", "Phone One")
             Assert.True(Ui.WaitUntil(Function() Field(Of Object)(frm, "m_downloadDeviceChange") IsNot Nothing))
-            Assert.StartsWith("P", Ui.Run(Function() btn.tbButtonText))
+            Assert.StartsWith("P", Ui.Run(Function() btn.Text))
             Dim two As String = MakeDevice("udid-4b", "Phone Two")
             Assert.True(Ui.WaitUntil(Function() frm._dicInstallHelper.Count = 2))
             ' The status bar's device button: choose the device for downloads and installs.
@@ -214,7 +214,7 @@ Public Class SoftTests
             Ui.Run(Sub() menu.Close())
             Directory.Delete(two, True)
             Assert.True(Ui.WaitUntil(Function() Field(Of Object)(frm, "m_downloadDeviceChange") Is Nothing AndAlso frm._deviceManager.ConnectedDevices.Count = 1))
-            Assert.Equal("", Ui.Run(Function() btn.tbButtonText))
+            Assert.Equal("", Ui.Run(Function() btn.Text))
             Directory.Delete(one, True)
             Assert.True(Ui.WaitUntil(Function() frm._deviceManager.ConnectedDevices.Count = 0 AndAlso frm._dicInstallHelper.Count = 0))
             Ui.Run(Sub() Click(btn))
@@ -241,6 +241,8 @@ Public Class SoftTests
             Directory.Move(Path.Combine(dir, "tmp", "Payload", "Alpha.app"), Path.Combine(dir, "Applications", "com.test.alpha"))
             Assert.True(Ui.WaitUntil(Function() frm._deviceManager.ConnectedDevices.Count = 1), "device connected")
             Dim menu = CType(Field(Of Object)(frm, "menuSyncToDevice"), ContextMenuStrip)
+            Dim install = CType(Field(Of Object)(frm, "btnInstall"), Control)
+            Dim before As String = Ui.Run(Function() install.Location.ToString() & install.Text)
             Ui.Run(Sub() Click(Field(Of Object)(frm, "btnSelectDevice")))
             Ui.Run(Sub() menu.Items.Cast(Of ToolStripItem).First(Function(i) i.Text = "Phone Five").PerformClick())
             Dim pnl = CType(Field(Of Object)(frm, "pnlSoft"), Control)
@@ -249,6 +251,7 @@ Public Class SoftTests
             Assert.Equal(obroTor.ButtonState.InstallSucceed, ButtonOf(devGrid, "Alpha").tbButtonState)
             Assert.Equal(obroTor.ButtonState.Install, ButtonOf(devGrid, "Beta").tbButtonState)
             Assert.Contains("1", Ui.Run(Function() CType(Field(Of Object)(frm, "lblSoftNum"), Label).Text))
+            Assert.Equal(before, Ui.Run(Function() install.Location.ToString() & install.Text))   ' the Install button stays as designed
             Ui.Run(Sub() Click(Field(Of Object)(frm, "btnSelectDevice")))
             Ui.Run(Sub() menu.Items(0).PerformClick())   ' this PC
             Assert.True(Ui.Run(Function() Grid(frm).Visible AndAlso Not devGrid.Visible))
@@ -320,6 +323,35 @@ Public Class SoftTests
         Assert.True(obroTor.iPhoneDeviceHelper.CheckSoftInstalledByPNGData(dev, "com.test.seven"))
         dev.UninstallApplication("com.test.seven")
         Assert.False(obroTor.iPhoneDeviceHelper.CheckSoftInstalledByPNGData(dev, "com.test.seven"))
+    End Sub
+
+    <Fact>
+    Public Sub Job8_PackagesInTheFolderBeforeTheStartAreListed()
+        CleanFolders()
+        MakeIpa(Path.Combine(DownloadFolder(), "Alpha.ipa"), "com.test.alpha", "Alpha", "1.0")
+        IO.File.WriteAllText(Path.Combine(DownloadFolder(), "Notes.txt"), "not a package")
+        Dim frm = StartForm()
+        Try
+            Assert.True(Ui.WaitUntil(Function() Names(Grid(frm)) = "Alpha"))
+        Finally
+            CloseForm(frm)
+        End Try
+    End Sub
+
+    <Fact>
+    Public Sub Job9_RenamingAPackageReplacesItsRow()
+        CleanFolders()
+        MakeIpa(Path.Combine(Staging(), "Alpha.ipa"), "com.test.alpha", "Alpha", "1.0")
+        Dim frm = StartForm()
+        Try
+            Arrive(frm)
+            Assert.True(Ui.WaitUntil(Function() Names(Grid(frm)) = "Alpha"))
+            Dim renamed As String = Path.Combine(DownloadFolder(), "Renamed.ipa")
+            IO.File.Move(Path.Combine(DownloadFolder(), "Alpha.ipa"), renamed)
+            Assert.True(Ui.WaitUntil(Function() Grid(frm).FindRow(renamed) IsNot Nothing AndAlso Names(Grid(frm)) = "Alpha"))
+        Finally
+            CloseForm(frm)
+        End Try
     End Sub
 
     ' ---- rules ----
