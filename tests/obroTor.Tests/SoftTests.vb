@@ -347,7 +347,8 @@ Public Class SoftTests
             Arrive(frm)
             Assert.True(Ui.WaitUntil(Function() Names(Grid(frm)) = "Alpha"))
             Dim renamed As String = Path.Combine(DownloadFolder(), "Renamed.ipa")
-            IO.File.Move(Path.Combine(DownloadFolder(), "Alpha.ipa"), renamed)
+            ' Renamed as a user does (rename(2)); Mono's File.Move links the new name before it unlinks the old.
+            Process.Start("mv", Path.Combine(DownloadFolder(), "Alpha.ipa") & " " & renamed).WaitForExit()
             Assert.True(Ui.WaitUntil(Function() Grid(frm).FindRow(renamed) IsNot Nothing AndAlso Names(Grid(frm)) = "Alpha"))
         Finally
             CloseForm(frm)
