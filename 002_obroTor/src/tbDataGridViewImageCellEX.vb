@@ -23,6 +23,12 @@ Public Class tbDataGridViewImageCellEX
         Return MyBase.GetFormattedValue(value, rowIndex, cellStyle, valueTypeConverter, formattedValueTypeConverter, context)
     End Function
 
+    ''' <summary>Holding text, its content is the text drawn after the icon (Mono's image cell takes the value for an image).</summary>
+    Protected Overrides Function GetContentBounds(graphics As Graphics, cellStyle As DataGridViewCellStyle, rowIndex As Integer) As Rectangle
+        If TypeOf Value Is String Then Return New Rectangle(22, 0, Size.Width - 24, Size.Height)
+        Return MyBase.GetContentBounds(graphics, cellStyle, rowIndex)
+    End Function
+
     Protected Overrides Sub Paint(graphics As Graphics, clipBounds As Rectangle, cellBounds As Rectangle, rowIndex As Integer, elementState As DataGridViewElementStates, value As Object, formattedValue As Object, errorText As String, cellStyle As DataGridViewCellStyle, advancedBorderStyle As DataGridViewAdvancedBorderStyle, paintParts As DataGridViewPaintParts)
         If Not TypeOf value Is String Then
             MyBase.Paint(graphics, clipBounds, cellBounds, rowIndex, elementState, value, formattedValue, errorText, cellStyle, advancedBorderStyle, paintParts)
