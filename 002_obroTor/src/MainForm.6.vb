@@ -243,7 +243,7 @@ gnotify:
     Private Sub InitializeDir()
 
         m_iframeupfolder = Path.Combine(Directory.GetCurrentDirectory, "")
-        m_iupfolder = Path.Combine(CStr(Folder.TempFolder), "")
+        m_iupfolder = Path.Combine(CStr(Folder.UpgradeFolder), "")
     End Sub
 
     Private Function GetUpgradeUrl(ByVal version As String, ByRef newVersion As String) As String

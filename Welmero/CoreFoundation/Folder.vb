@@ -28,6 +28,13 @@ Namespace Welmero.CoreFoundation
             End Get
         End Property
 
+        ''' <summary>The folder the program's upgrade package is unpacked into; it holds nothing else.</summary>
+        Public Shared ReadOnly Property UpgradeFolder As String
+            Get
+                Return IO.Path.Combine(TempFolder, "Upgrade")
+            End Get
+        End Property
+
         Public Shared ReadOnly Property CacheFolder As String
             Get
                 Return IO.Path.Combine(ObroTorFolder, "Cache")
