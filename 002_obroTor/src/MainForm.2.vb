@@ -354,12 +354,14 @@ Partial Public Class MainForm
         Me.menuItemRedownload.Name = ""
         Me.menuItemRedownload.Size = New System.Drawing.Size(148, 22)
         Me.menuItemRedownload.Text = ""
+        Me.menuItemRedownload.Visible = False
         '
         'menuItemCopyAddress
         '
         Me.menuItemCopyAddress.Name = ""
         Me.menuItemCopyAddress.Size = New System.Drawing.Size(148, 22)
         Me.menuItemCopyAddress.Text = ""
+        Me.menuItemCopyAddress.Visible = False
         '
         'menuItemSelectAll
         '
