@@ -4,7 +4,7 @@ Namespace Welmero.CoreFoundation
             Return Nothing
         End Function
         Public Shared Function GetNetDiskSource(a0 As String) As NetDiskSource
-            Return Nothing
+            Return Utility.CheckUrlIsNetDisk(a0)
         End Function
     End Class
 End Namespace
