@@ -85,6 +85,11 @@ Namespace Welmero.Components
             InnerTextBox.Focus()
         End Sub
 
+        ''' <summary>A multi-line inner box fills the control: Mono gives it one line's height when its handle is made.</summary>
+        Private Sub InnerTextBox_SizeChanged(sender As Object, e As EventArgs) Handles InnerTextBox.SizeChanged
+            If InnerTextBox.Multiline AndAlso InnerTextBox.Size <> ClientSize Then PerformLayout()
+        End Sub
+
         Private Sub InnerTextBox_TextChanged(sender As Object, e As EventArgs) Handles InnerTextBox.TextChanged
             Me.OnTextChanged(e)
         End Sub
