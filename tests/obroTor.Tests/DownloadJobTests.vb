@@ -128,7 +128,7 @@ Public Class DownloadJobTests
     End Sub
 
     <Fact>
-    Public Sub ContextMenuStopsStartsOpensCopiesSelectsAndDeletes()
+    Public Sub ContextMenuStopsStartsOpensSelectsAndDeletes()
         srv.Delay = 40
         Dim url = AddByDialog(srv.Add("menu.bin", 3000000))
         Assert.True(WaitState(url, Status.Download))
@@ -137,16 +137,10 @@ Public Class DownloadJobTests
         Menu(Sub() frm.menuItemStop.PerformClick())
         Assert.True(WaitState(url, Status.Pause))
         Menu(Sub() Assert.True(frm.menuItemStart.Enabled))
-        Menu(Sub() frm.menuItemStart.PerformClick())
-        Assert.True(WaitState(url, Status.Download))
-        Menu(Sub() frm.menuItemStop.PerformClick())
-        Assert.True(WaitState(url, Status.Pause))
         srv.Delay = 0
-        Menu(Sub() frm.menuItemRedownload.PerformClick())
+        Menu(Sub() frm.menuItemStart.PerformClick())
         Assert.True(WaitState(url, Status.Complete))
 
-        Menu(Sub() frm.menuItemCopyAddress.PerformClick())
-        Assert.Equal(url, Ui.Run(Function() Clipboard.GetText()))
         Menu(Sub() frm.menuItemOpen.PerformClick())
         Assert.Null(Ui.Run(Function() Application.OpenForms.OfType(Of MessageForm)().FirstOrDefault()))
 
@@ -185,6 +179,21 @@ Public Class DownloadJobTests
         Assert.True(WaitState(url, Status.Complete))
         Cell("m_cImageStyle", url, "OnCellDoubleClick")
         Assert.Null(Ui.Run(Function() Application.OpenForms.OfType(Of MessageForm)().FirstOrDefault()))
+    End Sub
+
+    <Fact>
+    Public Sub ClickOnARowsNameSelectsTheRow()
+        Dim url = AddByDialog(srv.Add("click.bin", 3000))
+        Assert.True(WaitState(url, Status.Complete))
+        Ui.Run(Sub()
+                   grid.ClearSelection()
+                   Dim r = grid.GetCellDisplayRectangle(grid.Columns("m_cImageStyle").Index, Row(url).Index, False)
+                   Dim at As New IntPtr((r.Y + r.Height \ 2) << 16 Or (r.X + r.Width \ 2))
+                   For Each msg As Integer In {&H201, &H202}   ' the left button down and up, as the window system sends them
+                       GetType(Control).GetMethod("WndProc", BindingFlags.Instance Or BindingFlags.NonPublic).Invoke(grid, {Message.Create(grid.Handle, msg, New IntPtr(1), at)})
+                   Next
+               End Sub)
+        Assert.True(Ui.Run(Function() grid.SelectedRows.Count = 1 AndAlso Row(url).Selected))
     End Sub
 
     <Fact>

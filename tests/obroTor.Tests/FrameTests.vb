@@ -128,6 +128,30 @@ Public Class FrameTests
         CloseMain(f)
     End Sub
 
+    <Fact>
+    Public Sub UpgradeCheckLeavesARunningDownloadToFinish()
+        Environment.SetEnvironmentVariable("OBROTOR_URL_CHECKUPGRADE", V.Base & "vendor/version?v=")
+        ' No finished-download window: one left open holds the test host at its end.
+        IniClass.SetIniSectionKey("Setting", "Form", "0", Folder.ConfigIniFile)
+        Dim f = NewMain()
+        Using srv As New DownloadServer() With {.Delay = 40}
+            Dim url = srv.Add("upgrade.bin", 3000000)
+            Ui.Run(Sub() f.ProcessAutoInstallArgs("obrotor://download?path=" & Uri.EscapeDataString(url), False, False, True))
+            Dim temp As String = Path.Combine(Folder.TempFolder, "Download")
+            Assert.True(Ui.WaitUntil(Function() Directory.Exists(temp) AndAlso Directory.GetFiles(temp).Length > 0))
+            Dim part As String = Directory.GetFiles(temp)(0)
+            Ui.Run(Sub() f.menuItemUpgrade2.PerformClick())
+            Assert.True(Ui.WaitUntil(Function() Not f.bgwCheckUpdate.IsBusy))
+            ' The download goes on in its partial file and finishes.
+            Assert.True(File.Exists(part))
+            srv.Delay = 0
+            Dim target As String = Path.Combine(IniSettingCommon.GetDownloadSoftFolder(), "upgrade.bin")
+            Assert.True(Ui.WaitUntil(Function() File.Exists(target)))
+            Assert.Equal(srv.Files("upgrade.bin"), File.ReadAllBytes(target))
+        End Using
+        CloseMain(f)
+    End Sub
+
     ' ---- job 7: core module update after the start ----
 
     <Fact>
@@ -198,6 +222,22 @@ Public Class FrameTests
         Dim log As String = Path.Combine(V.Folder, "vendor", "reports", "softinstall.log")
         Assert.True(Ui.WaitUntil(Function() File.Exists(log) AndAlso File.ReadAllText(log).Contains(id)))
         Assert.True(Ui.WaitUntil(Function() Not db.GetAllSoftInfo().Any(Function(r) CType(r, DataRow)("Identifier").ToString() = id)))
+        CloseMain(f)
+    End Sub
+
+    <Fact>
+    Public Sub PackageFromAPageIsReportedUnderItsDownloadAddress()
+        Environment.SetEnvironmentVariable("OBROTOR_URL_REPORTSOFTDOWNLOADURL", V.Base & "vendor/report/softdownload")
+        Directory.CreateDirectory(Path.Combine(V.Folder, "115"))
+        SoftTests.MakeIpa(Path.Combine(V.Folder, "115", "page.ipa"), "com.example.page", "Page", "1.0")
+        Dim url As String = V.Base & "115/m/Telecom/page.ipa"
+        IniClass.SetIniSectionKey("Setting", "Form", "0", Folder.ConfigIniFile)
+        Dim f = NewMain()
+        ' Its source is a web page, no net disk: the address it was downloaded from is reported.
+        Ui.Run(Sub() CheckDownloadClass.NewTask(True, f._DownManage, CheckDownloadClass.ObroTorGetNewDownloadInfo(url, "", "http://pages.example/page")))
+        Dim log As String = Path.Combine(V.Folder, "vendor", "reports", "softdownload.log")
+        Assert.True(Ui.WaitUntil(Function() File.Exists(log) AndAlso File.ReadAllText(log).Contains("com.example.page")))
+        Assert.Contains(url, File.ReadAllText(log))
         CloseMain(f)
     End Sub
 

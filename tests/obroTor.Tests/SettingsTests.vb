@@ -183,6 +183,18 @@ Public Class SettingsTests
     End Sub
 
     <Fact>
+    Public Sub WebsiteBoxShowsEveryLineTyped()
+        WithMainForm(Sub(main)
+                         Dim frm As SetForm = OpenBySettingsButton(main)
+                         Ui.Run(Sub()
+                                    frm.rbtnWebsite.Checked = True
+                                    Assert.Equal(frm.txtWebsiteContent.ClientSize, frm.txtWebsiteContent.InnerTextBox.Size)
+                                End Sub)
+                         CloseBy(frm.btnCancle)
+                     End Sub)
+    End Sub
+
+    <Fact>
     Public Sub NewTasksAndThePackageReaderUseTheFolderSetHere()
         WithMainForm(Sub(main)
                          Dim folderPath As String = IO.Path.Combine(Ui.Root, "newtasks-" & Guid.NewGuid().ToString("N"))
