@@ -1,4 +1,4 @@
-' Stand-in for the device library's app kinds.
+' Stand-in for the device library.
 Namespace Welmero.Device
     Public Enum ApplicationType
         Any

@@ -1,4 +1,4 @@
-' Stand-in for the device library's connection event data.
+' Stand-in for the device library.
 Namespace Welmero.Device
     Partial Public Class ConnectionChangedEventArgs
         Inherits System.EventArgs

@@ -1,4 +1,4 @@
-' Stand-in for the device library's connection actions.
+' Stand-in for the device library.
 Namespace Welmero.Device
     Public Enum DeviceAction
         Connected

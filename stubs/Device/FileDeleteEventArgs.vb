@@ -1,4 +1,4 @@
-' Stand-in for the device library's file delete event data.
+' Stand-in for the device library.
 Namespace Welmero.Device
     Partial Public Class FileDeleteEventArgs
         Inherits System.EventArgs

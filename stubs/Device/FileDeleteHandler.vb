@@ -1,4 +1,4 @@
-' Stand-in for the device library's file delete handler.
+' Stand-in for the device library.
 Namespace Welmero.Device
     Public Delegate Sub FileDeleteHandler(e As FileDeleteEventArgs)
 End Namespace

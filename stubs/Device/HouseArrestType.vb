@@ -1,4 +1,4 @@
-' Stand-in for the device library's app container kinds.
+' Stand-in for the device library.
 Namespace Welmero.Device
     Public Enum HouseArrestType
         VendContainer

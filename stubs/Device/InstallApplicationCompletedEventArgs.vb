@@ -1,4 +1,4 @@
-' Stand-in for the device library's install event data.
+' Stand-in for the device library.
 Namespace Welmero.Device
     Partial Public Class InstallApplicationCompletedEventArgs
         Inherits System.EventArgs

@@ -1,4 +1,4 @@
-' Stand-in for the device library's uninstall event data.
+' Stand-in for the device library.
 Namespace Welmero.Device
     Partial Public Class UninstallApplicationCompletedEventArgs
         Inherits System.EventArgs

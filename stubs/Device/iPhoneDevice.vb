@@ -1,4 +1,4 @@
-' Stand-in for the device library's connected iPhone.
+' Stand-in for the device library.
 Namespace Welmero.Device
     Partial Public Class iPhoneDevice
         Public Property Identifier As String

@@ -1,4 +1,4 @@
-' Stand-in for the device library's device file info.
+' Stand-in for the device library.
 Namespace Welmero.Device
     Partial Public Class iPhoneFileInfo
         Public Property isDirectory As Boolean
