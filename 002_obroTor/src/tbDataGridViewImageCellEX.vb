@@ -25,8 +25,13 @@ Public Class tbDataGridViewImageCellEX
 
     ''' <summary>Holding text, its content is the text drawn after the icon (Mono's image cell takes the value for an image).</summary>
     Protected Overrides Function GetContentBounds(graphics As Graphics, cellStyle As DataGridViewCellStyle, rowIndex As Integer) As Rectangle
-        If TypeOf Value Is String Then Return New Rectangle(22, 0, Size.Width - 24, Size.Height)
+        If TypeOf Value Is String Then Return TextBounds(New Rectangle(Point.Empty, Size))
         Return MyBase.GetContentBounds(graphics, cellStyle, rowIndex)
+    End Function
+
+    ''' <summary>Where a text value is drawn in the given bounds: after the 16-pixel icon.</summary>
+    Private Shared Function TextBounds(ByVal bounds As Rectangle) As Rectangle
+        Return New Rectangle(bounds.X + 22, bounds.Y, bounds.Width - 24, bounds.Height)
     End Function
 
     Protected Overrides Sub Paint(graphics As Graphics, clipBounds As Rectangle, cellBounds As Rectangle, rowIndex As Integer, elementState As DataGridViewElementStates, value As Object, formattedValue As Object, errorText As String, cellStyle As DataGridViewCellStyle, advancedBorderStyle As DataGridViewAdvancedBorderStyle, paintParts As DataGridViewPaintParts)
@@ -45,7 +50,7 @@ Public Class tbDataGridViewImageCellEX
         End Select
         If icon IsNot Nothing Then graphics.DrawImage(icon, cellBounds.X + 3, cellBounds.Y + (cellBounds.Height - 16) \ 2, 16, 16)
         Dim selected As Boolean = (elementState And DataGridViewElementStates.Selected) <> 0
-        TextRenderer.DrawText(graphics, CStr(value), cellStyle.Font, New Rectangle(cellBounds.X + 22, cellBounds.Y, cellBounds.Width - 24, cellBounds.Height),
+        TextRenderer.DrawText(graphics, CStr(value), cellStyle.Font, TextBounds(cellBounds),
                               If(selected, cellStyle.SelectionForeColor, cellStyle.ForeColor), TextFormatFlags.VerticalCenter Or TextFormatFlags.WordBreak Or TextFormatFlags.EndEllipsis)
     End Sub
 End Class
