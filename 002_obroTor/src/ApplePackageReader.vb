@@ -23,6 +23,7 @@ Public Class ApplePackageReader
     Private _hasAddNew As Boolean
     Private Shared objLock As Object = New Object()
     Private lstDirEx As List(Of String)
+    Private lstWatchers As New List(Of FileSystemWatcher)
 
     ''' <summary>
     ''' Raised once per readable file during a load. The index counts files read so far against the
@@ -138,11 +139,13 @@ Public Class ApplePackageReader
             Return
         End If
 
-        ' While QueryPackages is copying DictSofts, the package is dropped rather than queued.
-        ' This keeps the dictionary from changing during that enumeration.
-        If Me._hasAddNew Then
-            Return
-        End If
+        ' The flag is read under the lock that QueryPackages holds while it copies DictSofts, so
+        ' the package waits for that enumeration instead of changing the dictionary during it.
+        SyncLock objLock
+            If Me._hasAddNew Then
+                Return
+            End If
+        End SyncLock
 
         ' PinyinSort is set on the caller's object even if AddToDict then rejects it as a
         ' duplicate.
@@ -192,10 +195,12 @@ Public Class ApplePackageReader
                 End If
             End If
 
-            If key.Length > 0 AndAlso Me.DictSofts.ContainsKey(key) Then
-                Me.DictSofts.Remove(key)
-                flag = True
-            End If
+            SyncLock objLock
+                If key.Length > 0 AndAlso Me.DictSofts.ContainsKey(key) Then
+                    Me.DictSofts.Remove(key)
+                    flag = True
+                End If
+            End SyncLock
         Next
 
         ' Raised with the whole input list, even when no entry matched.
@@ -205,12 +210,13 @@ Public Class ApplePackageReader
     End Function
 
     Private Sub WatchFolder(ByVal path As String)
-        If Not Directory.Exists(path) Then
+        ' A folder already watched gets no second pair of watchers.
+        If Not Directory.Exists(path) OrElse Me.lstWatchers.Exists(Function(w) w.Path = path) Then
             Return
         End If
 
-        ' Neither watcher is stored in a field. Deletions are handled on both, each filter on its own
-        ' watcher, top level only; the first also handles additions and renames (below).
+        ' Both watchers are kept in lstWatchers. Deletions are handled on both, each filter on its
+        ' own watcher, top level only; the first also handles additions and renames (below).
         Dim watcher As New FileSystemWatcher(path)
         watcher.Filter = JhiYglI4I7yhfue2Gvm.nSfOSjIwVjNc9r1ByQF.bXX3GKFu8(566)
         watcher.IncludeSubdirectories = False
@@ -229,6 +235,7 @@ Public Class ApplePackageReader
         AddHandler watcher.Created, AddressOf OnPackageFileAdded
         AddHandler watcher.Changed, AddressOf OnPackageFileAdded
         AddHandler watcher.Renamed, AddressOf OnPackageFileRenamed
+        Me.lstWatchers.AddRange({watcher, watcher2})
     End Sub
 
     Private Sub OnPackageFileRenamed(ByVal sender As Object, ByVal e As RenamedEventArgs)
@@ -296,11 +303,10 @@ Public Class ApplePackageReader
     Private Function QueryPackages(ByVal queryType As PackageQueryType) As Object
         Dim updateTaskObj As Object = New Object()
 
-        ' Blocks AddPackage for the whole enumeration below. The flag is cleared after the Select,
-        ' so an exception in a case would leave it set.
+        ' Holds the lock for the whole enumeration below, so AddPackage, removals and reloads wait
+        ' for it. The flag is cleared after the Select, so an exception in a case would leave it set.
         SyncLock objLock
             _hasAddNew = True
-        End SyncLock
 
         Select Case queryType
             Case PackageQueryType.All
@@ -350,7 +356,6 @@ Public Class ApplePackageReader
                 updateTaskObj = dict
         End Select
 
-        SyncLock objLock
             _hasAddNew = False
         End SyncLock
 
@@ -369,13 +374,15 @@ Public Class ApplePackageReader
                 Me._isLoadComleted = False
             End If
 
-            If Me.DictSofts IsNot Nothing Then
-                Me.ClearPackages()
-            End If
+            SyncLock objLock
+                If Me.DictSofts IsNot Nothing Then
+                    Me.ClearPackages()
+                End If
 
-            ' A fresh dictionary replaces the old one. Anything added by AddPackage before this
-            ' point is lost on reload.
-            Me.DictSofts = New Dictionary(Of String, FileSharingPackageInfo)
+                ' A fresh dictionary replaces the old one. Anything added by AddPackage before this
+                ' point is lost on reload.
+                Me.DictSofts = New Dictionary(Of String, FileSharingPackageInfo)
+            End SyncLock
             Dim lstDir As List(Of String) = Me.GetDownloadFolders()
             Dim lstNewManStoreFolder As New List(Of String)
             Dim computer As Devices.Computer = My.Computer
@@ -425,6 +432,7 @@ Public Class ApplePackageReader
             If Not Me._isLoadComleted Then
                 Me._isLoadComleted = True
             End If
+            Me._isLoaded = True
             lstNewManStoreFolder.Clear()
             lstNewManStoreFolder = Nothing
             lstDir.Clear()
@@ -436,6 +444,7 @@ Public Class ApplePackageReader
             If Not Me._isLoaded Then
                 Me._isLoaded = True
             End If
+            Me._isLoadComleted = True
         End Try
     End Sub
 
@@ -459,10 +468,12 @@ Public Class ApplePackageReader
             key = e.Name + JhiYglI4I7yhfue2Gvm.nSfOSjIwVjNc9r1ByQF.bXX3GKFu8(644) + e.Version + JhiYglI4I7yhfue2Gvm.nSfOSjIwVjNc9r1ByQF.bXX3GKFu8(650) + e.PackagePath
         End If
 
-        If key.Length > 0 AndAlso Not Me.DictSofts.ContainsKey(key) Then
-            Me.DictSofts.Add(key, e)
-            flag = True
-        End If
+        SyncLock objLock
+            If key.Length > 0 AndAlso Not Me.DictSofts.ContainsKey(key) Then
+                Me.DictSofts.Add(key, e)
+                flag = True
+            End If
+        End SyncLock
 
         Return flag
     End Function

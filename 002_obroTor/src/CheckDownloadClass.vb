@@ -258,7 +258,7 @@ Public Class CheckDownloadClass
             ' "%20" turns into a space.
             newDownloadInfo.Name = System.Web.HttpUtility.UrlDecode(strNewName)
         Catch ex As Exception
-
+            Common.LogException(ex.ToString())
         End Try
 
         Return newDownloadInfo

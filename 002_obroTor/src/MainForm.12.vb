@@ -44,18 +44,20 @@ Partial Public Class MainForm
                 ' files.
                 If deleteFile AndAlso imageCell.tbImageStyle = Status.Complete Then
                     ' File.Delete sits in the same Try as the manager delete, so if it throws,
-                    ' that row stays in the manager and the loop goes on to the next row.
+                    ' that row stays in the manager, the error is logged and the loop goes on to
+                    ' the next row.
                     Try
                         If File.Exists(item.ItemInfo.FilePath) Then File.Delete(item.ItemInfo.FilePath)
                         _DownManage.Delete(item)
                     Catch ex As Exception
-
+                        Common.LogException(ex.ToString())
                     End Try
                 Else
                     _DownManage.Delete(item)
                 End If
             Next
         End If
+        msgForm.Dispose()
     End Sub
 
     ''' <summary>

@@ -82,6 +82,7 @@ Partial Public Class MainForm
 
                     pHelper.StartToInstallApp(installApps)
                 Catch ex As Exception
+                    Common.LogException(ex.ToString())
                     Exit Sub
                 End Try
         End Select
@@ -268,7 +269,7 @@ Partial Public Class MainForm
     End Sub
 
     Private Sub AutoCheckNewDLL()
-        If Me._autoCheckNewThread Is Nothing OrElse Me._autoCheckNewThread.ThreadState = ThreadState.Stopped Then
+        If Me._autoCheckNewThread Is Nothing OrElse (Me._autoCheckNewThread.ThreadState And ThreadState.Stopped) = ThreadState.Stopped Then
             Me._autoCheckNewThread = New Thread(New ThreadStart(AddressOf autoCheckNewSoftInstall))
             Me._autoCheckNewThread.IsBackground = True
         Else

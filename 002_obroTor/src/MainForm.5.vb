@@ -228,12 +228,12 @@ Partial Public Class MainForm
                 ' Disconnecting the device used as the download target clears that selection. The
                 ' next device to connect then fills it.
                 If m_downloadDeviceChange IsNot Nothing AndAlso m_downloadDeviceChange.Identifier = e.Device.Identifier Then
+                    btnSelectDeviceDownload.tbIconMore = True
                     If _deviceManager.ConnectedDevices.Count = 1 Then
                         btnSelectDeviceDownload.tbIconMore = False
                     End If
                     btnSelectDeviceDownload.tbButtonText = ""
                     btnSelectDeviceDownload.tbIconImage = Nothing
-                    btnSelectDeviceDownload.tbIconMore = True
                     m_downloadDeviceChange = Nothing
                 ElseIf _deviceManager.ConnectedDevices.Count = 1 Then
                     btnSelectDeviceDownload.tbIconMore = False

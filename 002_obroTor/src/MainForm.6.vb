@@ -80,7 +80,7 @@ Partial Public Class MainForm
             Dim newversion As String = GetUpgradeUrl(My.Application.Info.Version.ToString(), m_downversion)
             If Not String.IsNullOrEmpty(newversion) Then
 
-                tmrUpgrade.Start()
+                Me.Invoke(New MethodInvoker(AddressOf tmrUpgrade.Start))
 
                 Dim http As New Http
 
@@ -190,24 +190,27 @@ gnotify:
 
         Try
 
-            Dim rootKey As RegistryKey = Registry.ClassesRoot.OpenSubKey(".deb", True)
+            Dim rootKey As RegistryKey = Registry.ClassesRoot.OpenSubKey(".deb", False)
             If rootKey Is Nothing Then
                 Return result
             End If
 
             ' 判断值是否合法
             If rootKey.GetValue("") <> "" Then
+                rootKey.Close()
                 Return result
             End If
 
-            rootKey = Registry.ClassesRoot.OpenSubKey("", True)
+            rootKey.Close()
+            rootKey = Registry.ClassesRoot.OpenSubKey("", False)
             If rootKey Is Nothing Then
                 Return result
             End If
 
             Dim description As String = CStr(rootKey.GetValue("") & "")
 
-            rootKey = Registry.ClassesRoot.OpenSubKey("", True)
+            rootKey.Close()
+            rootKey = Registry.ClassesRoot.OpenSubKey("", False)
             If rootKey Is Nothing Then
                 Return result
             End If

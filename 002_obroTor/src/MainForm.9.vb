@@ -80,14 +80,17 @@ Partial Public Class MainForm
                     Application.DoEvents()
 
                     ' Item throws if no install helper is registered for this identifier; the
-                    ' empty Catch then swallows it, so no list is added and currentDevice keeps
-                    ' its previous value.
+                    ' Catch then logs it and enables the buttons again, so no list is added and
+                    ' currentDevice keeps its previous value.
                     Dim sflist As New tbDataGridViewEX(Language, iDevice.Identifier, iDevice, _dicInstallHelper.Item(iDevice.Identifier))
 
                     pnlSoft.Controls.Add(sflist)
                     Me.currentDevice = sflist
                     LoadDeviceSoftware(iDevice.Identifier)
                 Catch ex As Exception
+                    Common.LogException(ex.ToString())
+                    btnSelectDevice.Enabled = True
+                    btnInstall.Enabled = True
                 End Try
             End SyncLock
         End If
@@ -185,7 +188,7 @@ Partial Public Class MainForm
         ' Progress text only shows while ReconnectFlag is set. DoEvents repaints it between
         ' uploads.
         If ReconnectFlag Then
-            lblSoftNum.Text = String.Format("共{0}个软件正在准备安装,正在上传第{1}个软件", index, count)
+            lblSoftNum.Text = String.Format("共{0}个软件正在准备安装,正在上传第{1}个软件", count, index)
             Application.DoEvents()
         End If
     End Sub
@@ -215,7 +218,8 @@ Partial Public Class MainForm
                 ' The type is matched by its exact name, so subclasses of tbDataGridViewEX are
                 ' skipped, as is the list whose Name equals e.
                 If String.Compare(dgvEX.GetType().Name, "tbDataGridViewEX") = 0 AndAlso dgvEX.Name <> e Then
-                    For Each dgvRow As DataGridViewRow In DirectCast(dgvEX, tbDataGridViewEX).Rows
+                    ' A copy of the rows is walked, as matching rows are removed from the grid.
+                    For Each dgvRow As DataGridViewRow In DirectCast(dgvEX, tbDataGridViewEX).Rows.Cast(Of DataGridViewRow)().ToList()
                         For Each dr As DataGridViewRow In lstRows
                             ' Rows in the other device lists count as the same package when their
                             ' column 5 values are equal.
@@ -344,13 +348,15 @@ Partial Public Class MainForm
     Private Sub lblClearDownloaded_MouseHover(ByVal sender As Object, ByVal e As System.EventArgs) Handles lblClearDownloaded.MouseHover
         ' Keeps the family and size and only adds an underline. MouseLeave restores the regular
         ' style.
-        Dim font As Font = New Font(lblClearDownloaded.Font.FontFamily, lblClearDownloaded.Font.Size, FontStyle.Underline)
-        lblClearDownloaded.Font = font
+        Dim font As Font = lblClearDownloaded.Font
+        lblClearDownloaded.Font = New Font(font.FontFamily, font.Size, FontStyle.Underline)
+        font.Dispose()
     End Sub
 
     Private Sub lblClearDownloaded_MouseLeave(ByVal sender As Object, ByVal e As System.EventArgs) Handles lblClearDownloaded.MouseLeave
-        Dim font As Font = New Font(lblClearDownloaded.Font.FontFamily, lblClearDownloaded.Font.Size, FontStyle.Regular)
-        lblClearDownloaded.Font = font
+        Dim font As Font = lblClearDownloaded.Font
+        lblClearDownloaded.Font = New Font(font.FontFamily, font.Size, FontStyle.Regular)
+        font.Dispose()
     End Sub
 
 

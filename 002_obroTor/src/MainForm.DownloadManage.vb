@@ -97,6 +97,7 @@ Partial Public Class MainForm
                 m_speed = IIf(Item.ResourceSize <= 0, "", Utility.FormatFileSize(Item.ResourceSize))
 
             Case TaskState.Downloading
+                m_status = Status.Download
 
                 m_speed = IIf(Item.ReceiveSize <= 0, "", Utility.FormatFileSize(Item.ReceiveSize)) &
                    ", " &

@@ -104,17 +104,20 @@ Partial Public Class MainForm
                                             ' KeyValuePair equality compares both key and value,
                                             ' so the same item and package pair is never queued
                                             ' twice.
-                                            If Not _CanInstallQueue.Contains(o) Then
-                                                _CanInstallQueue.Enqueue(o)
-                                            End If
-                                            ' Only one queue worker runs at a time. A new one
-                                            ' starts only when none exists or the last has
-                                            ' stopped.
-                                            If _InstallAppThread Is Nothing OrElse _InstallAppThread.ThreadState = System.Threading.ThreadState.Stopped Then
-                                                _InstallAppThread = New Thread(AddressOf DoInstallQueue)
-                                                _InstallAppThread.IsBackground = True
-                                                _InstallAppThread.Start()
-                                            End If
+                                            SyncLock _CanInstallQueue
+                                                If Not _CanInstallQueue.Contains(o) Then
+                                                    _CanInstallQueue.Enqueue(o)
+                                                End If
+                                                ' Only one queue worker runs at a time. A new one
+                                                ' starts only when none exists or the last has
+                                                ' stopped; the worker clears the field under this
+                                                ' lock when it finds the queue empty.
+                                                If _InstallAppThread Is Nothing OrElse _InstallAppThread.ThreadState = System.Threading.ThreadState.Stopped Then
+                                                    _InstallAppThread = New Thread(AddressOf DoInstallQueue)
+                                                    _InstallAppThread.IsBackground = True
+                                                    _InstallAppThread.Start()
+                                                End If
+                                            End SyncLock
                                         End If
                                     Else
                                         strErr = "不是有效的文件扩展名!"
@@ -132,7 +135,7 @@ Partial Public Class MainForm
                                 If bolSoundValue Then
                                     ' While a sound thread is still running, further completions
                                     ' play no extra sound.
-                                    If Me._DownloadCompleteSoundThread Is Nothing OrElse Me._DownloadCompleteSoundThread.ThreadState = System.Threading.ThreadState.Stopped Then
+                                    If Me._DownloadCompleteSoundThread Is Nothing OrElse (Me._DownloadCompleteSoundThread.ThreadState And System.Threading.ThreadState.Stopped) = System.Threading.ThreadState.Stopped Then
                                         Me._DownloadCompleteSoundThread = New Thread(AddressOf PlaySoundThread)
                                         Me._DownloadCompleteSoundThread.IsBackground = True
                                         Me._DownloadCompleteSoundThread.Start()
@@ -148,12 +151,11 @@ Partial Public Class MainForm
                                         ' Places the popup in the bottom right corner of the
                                         ' primary screen's working area, 3 pixels above its bottom
                                         ' edge.
-                                        Me._DownloadNotifyForm.Location = New Point(Screen.PrimaryScreen.WorkingArea.Width - Me._DownloadNotifyForm.Width, Screen.PrimaryScreen.WorkingArea.Height - Me._DownloadNotifyForm.Height - 3)
+                                        Me._DownloadNotifyForm.Location = New Point(Screen.PrimaryScreen.WorkingArea.Right - Me._DownloadNotifyForm.Width, Screen.PrimaryScreen.WorkingArea.Bottom - Me._DownloadNotifyForm.Height - 3)
                                         Me._DownloadNotifyForm.TopMost = True
-                                        ' ShowDialog is modal, so this handler, and the download
-                                        ' thread waiting on Invoke, stays here until the popup
-                                        ' closes.
-                                        Me._DownloadNotifyForm.ShowDialog()
+                                        ' Show is not modal, so this handler, and the download
+                                        ' thread waiting on Invoke, go on while the popup is open.
+                                        Me._DownloadNotifyForm.Show()
                                     Else
                                         Me._DownloadNotifyForm.refreshContent(If(pkg IsNot Nothing AndAlso pkg.Name.Length > 0, pkg.Name, item.ItemInfo.Name), Utility.FormatFileSize(item.ItemInfo.ResourceSize), If(pkg IsNot Nothing, pkg.AppIcon, Nothing))
                                     End If
@@ -166,14 +168,14 @@ Partial Public Class MainForm
                                             bolNeedInstall = True
                                         Else
                                             ' Without auto install, a package installs only when
-                                            ' install tasks are recorded for its path. Those tasks
-                                            ' are deleted for every listed phone, but the install
-                                            ' goes only to the connected device.
+                                            ' an install task is recorded for its path and the
+                                            ' connected device; only that device's task is deleted,
+                                            ' as the install goes only there.
                                             Dim alIPhoneIdentifier As List(Of String) = Database.Get_InstallTask_PhoneIdentifier_ByFilePath(pkg.PackagePath)
-                                            If alIPhoneIdentifier.Count > 0 Then 'bolFromInstallTask
+                                            If alIPhoneIdentifier.Contains(Me.m_downloadDeviceChange.DeviceIdentifier) Then 'bolFromInstallTask
                                                 bolNeedInstall = True
                                                 For Each iphoneidentifier As String In alIPhoneIdentifier
-                                                    Database.Delete_InstallTask(pkg.Identifier, iphoneidentifier)
+                                                    If iphoneidentifier = Me.m_downloadDeviceChange.DeviceIdentifier Then Database.Delete_InstallTask(pkg.Identifier, iphoneidentifier)
                                                 Next
                                             End If
                                         End If
@@ -220,8 +222,11 @@ Partial Public Class MainForm
             If Not Directory.Exists(Folder.TempFolder) Then Directory.CreateDirectory(Folder.TempFolder)
             If Not File.Exists(path) Then
                 ' The buffer is sized to the whole resource stream and filled with a single Read.
-                Dim bByteResource As Byte() = New Byte(CInt(My.Resources.download_complete.Length - 1)) {}
-                My.Resources.download_complete.Read(bByteResource, 0, bByteResource.Length)
+                Dim bByteResource As Byte()
+                Using res As Stream = My.Resources.download_complete
+                    bByteResource = New Byte(CInt(res.Length - 1)) {}
+                    res.Read(bByteResource, 0, bByteResource.Length)
+                End Using
                 Using fsDestination As FileStream = New FileStream(path, FileMode.Create, FileAccess.Write)
                     fsDestination.Write(bByteResource, 0, bByteResource.Length)
                 End Using
@@ -236,9 +241,16 @@ Partial Public Class MainForm
     ''' next one.
     ''' </summary>
     Private Sub DoInstallQueue()
-        Do While _CanInstallQueue.Count > 0
+        Do
+            Dim i As KeyValuePair(Of MultiThreadDownloadItem, FileSharingPackageInfo)
+            SyncLock _CanInstallQueue
+                If _CanInstallQueue.Count = 0 Then
+                    _InstallAppThread = Nothing
+                    Exit Do
+                End If
+                i = _CanInstallQueue.Dequeue
+            End SyncLock
             Try
-                Dim i As KeyValuePair(Of MultiThreadDownloadItem, FileSharingPackageInfo) = _CanInstallQueue.Dequeue
                 Dim item As MultiThreadDownloadItem = i.Key
                 Dim url As String = item.ItemInfo.Url
                 Dim realurl As String = item.ItemInfo.SourceUrl

@@ -118,7 +118,7 @@ Partial Public Class MainForm
     ''' The explicit PlaySoundA entry point is the ANSI variant, so the sound path is marshalled in
     ''' the system ANSI code page. Characters outside that code page cannot reach the call intact.
     ''' </summary>
-    <DllImport("WINMM.dll", EntryPoint:="PlaySoundA", CallingConvention:=CallingConvention.Cdecl)>
+    <DllImport("WINMM.dll", EntryPoint:="PlaySoundA", CallingConvention:=CallingConvention.StdCall)>
     Private Shared Function PlaySound(ByVal pszSound As String, ByVal hmod As IntPtr, ByVal fdwSound As UInteger) As IntPtr
     End Function
 

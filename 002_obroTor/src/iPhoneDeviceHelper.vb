@@ -58,7 +58,7 @@ Public Class iPhoneDeviceHelper
         device.StartSpringboardservices()
         Try
             dicInstalledApps = device.InstalledApplications(ApplicationType.FileSharing, isRefresh)
-            If dicInstalledApps Is Nothing Then Return fShareApp
+            If dicInstalledApps Is Nothing Then Exit Try
             Dim isJailbreak As Boolean = device.Jailbreaked
             For Each pInfo As FileSharingPackageInfo In dicInstalledApps.Values
                 '选中jalibreak状态下，禁止显示非文件共享。或取消不支持文件共享（iTunes认为的）的
@@ -156,7 +156,7 @@ Public Class iPhoneDeviceHelper
         Dim endPos As Integer = -1
 
         If strProperty.ToLower <> "depends:" Then
-            strProperty = "depends:" & strProperty.ToLower
+            strProperty = strProperty.ToLower
         Else
             strProperty = strProperty.ToLower
         End If
@@ -181,6 +181,7 @@ Public Class iPhoneDeviceHelper
         Dim pngImage As Image = iPhone.GetIconPNGData(identifier)
 
         If pngImage Is Nothing Then Exit Function
+        pngImage.Dispose()
 
         CheckSoftInstalledByPNGData = True
     End Function

@@ -323,6 +323,12 @@ Public Class SoftTests
         Assert.True(obroTor.iPhoneDeviceHelper.CheckSoftInstalledByPNGData(dev, "com.test.seven"))
         dev.UninstallApplication("com.test.seven")
         Assert.False(obroTor.iPhoneDeviceHelper.CheckSoftInstalledByPNGData(dev, "com.test.seven"))
+        ' AppSync counts on a jailbroken device whose package block has its status and what it depends on.
+        dev.Jailbreaked = True
+        Dim deb As String = Path.Combine(dir, "Media", "var", "root", "com.sampledev.appsync_2.1_iphoneos-arm.deb")
+        Directory.CreateDirectory(Path.GetDirectoryName(deb))
+        IO.File.WriteAllText(deb, "Depends: mobilesubstrate" & vbLf & "Status: class" & vbLf)
+        Assert.True(obroTor.iPhoneDeviceHelper.CheckAppSyncInstall(dev))
     End Sub
 
     <Fact>
@@ -333,6 +339,8 @@ Public Class SoftTests
         Dim frm = StartForm()
         Try
             Assert.True(Ui.WaitUntil(Function() Names(Grid(frm)) = "Alpha"))
+            ' The finished load counts as loaded, so a plain Load doesn't read the folder again.
+            Assert.True(Ui.WaitUntil(Function() frm._PackageReader.IsLoaded))
         Finally
             CloseForm(frm)
         End Try
