@@ -95,7 +95,7 @@ Partial Public Class frmFile
             End If
         End If
 
-        If e.Label IsNot Nothing AndAlso IsDefaultApplictionFolder(e.Label) Then
+        If e.Label IsNot Nothing AndAlso IsDefaultApplictionFolder(lvwi.Name) Then
             Dim objMessageForm As New MessageForm(Me.Language, MessageInfoType.OK, "", False)
             objMessageForm.ShowDialog(Me)
             e.CancelEdit = True

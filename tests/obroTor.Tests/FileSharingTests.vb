@@ -306,6 +306,21 @@ Public Class FileSharingTests
     End Sub
 
     <Fact>
+    Public Sub Rename_OfAProtectedFolderIsRefused()
+        Using w = Open("protected")
+            Directory.CreateDirectory(Path.Combine(w.Docs, "Library", "WebClips"))
+            Ui.Run(Sub() Click(w.Frm.btnRefresh))
+            w.SelectItems("Library")
+            Ui.Run(Sub() Raise(w.List, "OnDoubleClick", EventArgs.Empty))
+            w.SelectItems("WebClips")
+            Shortcut(w, Keys.F2)
+            Ui.Run(Sub() w.Frm.BeginInvoke(New Action(Sub() Edit(w, "Clips"))))
+            AnswerOk()
+            Assert.True(Directory.Exists(Path.Combine(w.Docs, "Library", "WebClips")))
+        End Using
+    End Sub
+
+    <Fact>
     Public Sub Menu_OpensOnTheListWithPasteForFilesOnTheClipboard()
         Using w = Open("menu")
             Ui.Run(Sub()
