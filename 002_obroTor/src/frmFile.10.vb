@@ -286,7 +286,8 @@ Partial Public Class frmFile
                     For Each subFile As String In strSubPath
                         Dim fsdoc As String = docFolder.TrimEnd("/"c) & "/" & subFile
                         Dim iinfoDoc As iPhoneFileInfo = Nothing
-                        If Not mDevice.IsDirectory(afcHandle, fsdoc, iinfoDoc) Then
+                        ' The loop above has listed this folder already; only files it left out are added.
+                        If Not mDevice.IsDirectory(afcHandle, fsdoc, iinfoDoc) AndAlso Not fileListDoc.Exists(Function(i) i.Name = fsdoc) Then
                             Dim lstViewItem As ListViewItem = Me.CreateListviewItem(fsdoc, iinfoDoc, currListView.View = View.LargeIcon, False, False, "")
                             fileListDoc.Add(lstViewItem)
                         End If
