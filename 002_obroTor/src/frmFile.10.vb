@@ -330,6 +330,7 @@ Partial Public Class frmFile
                 End If
                 ControlStatusChangedCall()
             Catch ex As Exception
+                Common.Log("LoadPathInfoAndListViewItems" & ex.ToString)
                 Try
                     FullControlRefresh()
                 Catch ex2 As Exception
