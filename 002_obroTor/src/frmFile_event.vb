@@ -259,7 +259,7 @@ Partial Public Class frmFile
             Exit Sub
         End If
         itemPath = lvw.SelectedItems(0).Name
-        Dim folderPath As String = CStr(Path.GetDirectoryName(itemPath)).Replace("/var/mobile/Media/", "iTunes_Control/")
+        Dim folderPath As String = (mDevice.GetDirectoryName(itemPath).TrimEnd("/"c) & "/").Replace("/var/mobile/Media/", "iTunes_Control/")
         CloseFileInfo(folderPath)
 
         ' The item is selected only if its key exists in the list. DoEvents lets the list repaint
