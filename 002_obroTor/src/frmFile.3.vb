@@ -151,6 +151,8 @@ Partial Public Class frmFile
                 Me.pnlLoading.Visible = False
                 Me.pnlLoading.SendToBack()
             Catch ex As Exception
+                Common.LogException(ex.ToString())
+                Me.pnlLoading.Visible = False
             End Try
         End If
     End Sub
