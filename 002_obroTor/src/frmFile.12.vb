@@ -241,7 +241,7 @@ Partial Public Class frmFile
                         End If
 
                         Dim img As Image = Nothing
-                        If LocalPath.ToUpper().EndsWith(".pxl") Then
+                        If LocalPath.ToLower().EndsWith(".pxl") Then
                             img = iPhonePNG.ImageFromFile(LocalPath)
                         Else
                             img = Common.ImageFromFile(LocalPath)
