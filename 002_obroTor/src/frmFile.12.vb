@@ -254,8 +254,8 @@ Partial Public Class frmFile
                             '缩略图赋值
                             mListView.LargeImageList.Images.Add(item.Name, newImage)
                             item.ImageKey = item.Name
-                            newImage.Dispose()
-                            newImage = Nothing
+                            img.Dispose()
+                            img = Nothing
                         End If
                     End If
                     Application.DoEvents()
