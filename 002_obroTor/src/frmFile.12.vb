@@ -173,7 +173,11 @@ Partial Public Class frmFile
                                 Dim newImage As Image = Utility.GetThumbnail(img, sizeImage, False, False)
                                 ' If the user switched to Details while the image was loading, the
                                 ' rest of the work is dropped.
-                                If mListView.View = View.Details Then Exit Sub
+                                If mListView.View = View.Details Then
+                                    img.Dispose()
+                                    newImage.Dispose()
+                                    Exit Sub
+                                End If
                                 mListView.LargeImageList.Images.Add(item.Name, newImage)
                                 item.ImageKey = item.Name
                                 img.Dispose()
@@ -250,7 +254,11 @@ Partial Public Class frmFile
                             '预览大图
                             Dim sizeImage As Drawing.Size = mListView.LargeImageList.ImageSize
                             Dim newImage As Image = Utility.GetThumbnail(img, sizeImage, False, False)
-                            If mListView.View = View.Details Then Exit Sub
+                            If mListView.View = View.Details Then
+                                img.Dispose()
+                                newImage.Dispose()
+                                Exit Sub
+                            End If
                             '缩略图赋值
                             mListView.LargeImageList.Images.Add(item.Name, newImage)
                             item.ImageKey = item.Name
