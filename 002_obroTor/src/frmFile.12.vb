@@ -91,13 +91,13 @@ Partial Public Class frmFile
                     If mListView.View = View.LargeIcon Then
                         ' Large-icon keys carry an "_l" suffix; the check keeps the suffix from
                         ' being appended twice.
-                        If item.ImageKey.Contains("_l") Then
+                        If item.ImageKey.EndsWith("_l") Then
                             Continue For
                         End If
                         item.ImageKey += "_l"
                     Else
-                        If item.ImageKey.Contains("_sm") Then
-                            item.ImageKey = item.ImageKey.Replace("_sm", "")
+                        If item.ImageKey.EndsWith("_l") Then
+                            item.ImageKey = item.ImageKey.Substring(0, item.ImageKey.Length - 2)
                         End If
                     End If
                 Next
