@@ -21,6 +21,7 @@ Partial Public Class frmFile
         If Me.tvwLeft.SelectedNode Is Nothing Then
             Return result
         End If
+        path = Me.tvwLeft.SelectedNode.Name
         If path <> Me.SOCyYYg483 Then
             Me.fm.AllowDrop = True
             Return result
