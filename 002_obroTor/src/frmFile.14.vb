@@ -287,6 +287,7 @@ Partial Public Class frmFile
             Me.tvwLeft.SelectedNode = nodeFound
             result = True
         Catch ex As Exception
+            Common.Log("GotoPath" & ex.ToString)
         End Try
         Return result
     End Function
