@@ -298,7 +298,7 @@ Partial Public Class frmFile
     ''' <summary>
     ''' Returns a fixed root, not the direct parent. The match ignores case, so
     ''' "/private/var/mobile/Media/DCIM/100APPLE" gives "/private/var/mobile/Media/", and
-    ''' "/private/var/mobile/Library" gives "/private/var/mobile/".
+    ''' "/private/var/mobile/Library" gives "/private/var/mobile/"; any other folder gives "/".
     ''' </summary>
     Private Function GetUpperPath() As String
         Dim strDirectory As String = mDevice.UpperDirectory
@@ -308,7 +308,7 @@ Partial Public Class frmFile
         ElseIf strDirectory.ToLower.StartsWith("/private/var/mobile/") Then
             strPath = strPath & ""
         Else
-            strPath = String.Format(strPath, "/")
+            strPath = "/"
         End If
         Return strPath
     End Function
