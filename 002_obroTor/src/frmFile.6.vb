@@ -243,6 +243,8 @@ Partial Public Class frmFile
 				Me.btnExport.Enabled = btnStatus
 			End If
 		Catch ex As Exception
+			Me.UpdateTranslateStatus(True)
+			Me.SetUploadStatus(True)
 			ShowInfo(ex.ToString())
 		End Try
 	End Sub
