@@ -17,9 +17,10 @@ Partial Public Class frmFile
         Dim afcReadDevice As IntPtr
         Dim strThumb As String
         img = Nothing
-        ' Cached thumbnails are keyed by file name only, so files with the same name in different
-        ' device folders share one cached image.
-        strThumb = mThumbFolder & Path.GetFileName(sFilePath)
+        ' Cached thumbnails keep the file's device folders, so files with the same name in
+        ' different folders each get their own cached image.
+        strThumb = mThumbFolder & sFilePath.TrimStart("/"c)
+        Folder.CheckFolder(Path.GetDirectoryName(strThumb))
         afcReadDevice = GetAfcHandle()
         ' The image is downloaded only when it is not cached. If the download fails, the method
         ' returns Nothing.
