@@ -231,7 +231,6 @@ Partial Public Class frmFile
                 If pkg.AppIcon Is Nothing Then
                     key = "FileSharing"
                 Else
-                    Me.tvwLeft.ImageList.Images.Add(pkg.Identifier, pkg.AppIcon)
                     Me.tvwLeft.ImageAdd(pkg.Identifier, pkg.AppIcon)
                     key = pkg.Identifier
                 End If
