@@ -91,13 +91,13 @@ Partial Public Class frmFile
                     If mListView.View = View.LargeIcon Then
                         ' Large-icon keys carry an "_l" suffix; the check keeps the suffix from
                         ' being appended twice.
-                        If item.ImageKey.Contains("_l") Then
+                        If item.ImageKey.EndsWith("_l") Then
                             Continue For
                         End If
                         item.ImageKey += "_l"
                     Else
-                        If item.ImageKey.Contains("_sm") Then
-                            item.ImageKey = item.ImageKey.Replace("_sm", "")
+                        If item.ImageKey.EndsWith("_l") Then
+                            item.ImageKey = item.ImageKey.Substring(0, item.ImageKey.Length - 2)
                         End If
                     End If
                 Next
@@ -173,7 +173,11 @@ Partial Public Class frmFile
                                 Dim newImage As Image = Utility.GetThumbnail(img, sizeImage, False, False)
                                 ' If the user switched to Details while the image was loading, the
                                 ' rest of the work is dropped.
-                                If mListView.View = View.Details Then Exit Sub
+                                If mListView.View = View.Details Then
+                                    img.Dispose()
+                                    newImage.Dispose()
+                                    Exit Sub
+                                End If
                                 mListView.LargeImageList.Images.Add(item.Name, newImage)
                                 item.ImageKey = item.Name
                                 img.Dispose()
@@ -241,7 +245,7 @@ Partial Public Class frmFile
                         End If
 
                         Dim img As Image = Nothing
-                        If LocalPath.ToUpper().EndsWith(".pxl") Then
+                        If LocalPath.ToLower().EndsWith(".pxl") Then
                             img = iPhonePNG.ImageFromFile(LocalPath)
                         Else
                             img = Common.ImageFromFile(LocalPath)
@@ -250,12 +254,16 @@ Partial Public Class frmFile
                             '预览大图
                             Dim sizeImage As Drawing.Size = mListView.LargeImageList.ImageSize
                             Dim newImage As Image = Utility.GetThumbnail(img, sizeImage, False, False)
-                            If mListView.View = View.Details Then Exit Sub
+                            If mListView.View = View.Details Then
+                                img.Dispose()
+                                newImage.Dispose()
+                                Exit Sub
+                            End If
                             '缩略图赋值
                             mListView.LargeImageList.Images.Add(item.Name, newImage)
                             item.ImageKey = item.Name
-                            newImage.Dispose()
-                            newImage = Nothing
+                            img.Dispose()
+                            img = Nothing
                         End If
                     End If
                     Application.DoEvents()
