@@ -119,8 +119,9 @@ Partial Public Class Analyse115DownloadUrlForm
         If strIPS.Contains("电信") Then
             GetIPSTypeFromString = Download115Type.Telecom.ToString
         ElseIf strIPS.Contains("铁通") Then
-            GetIPSTypeFromString = Download115Type.Unicom.ToString
+            GetIPSTypeFromString = Download115Type.CNC.ToString
         ElseIf strIPS.Contains("联通") Then
+            GetIPSTypeFromString = Download115Type.Unicom.ToString
         ElseIf strIPS.Contains("长城") Then
             GetIPSTypeFromString = Download115Type.CNC.ToString
         ElseIf strIPS.Contains("备用") Then

@@ -85,6 +85,20 @@ Public Class NetDisk115Tests
     End Sub
 
     <Fact>
+    Public Sub SeveralMirrorsTakeTheUnicomMirrorForAUnicomIsp()
+        Ui.Run(Sub() Return)   ' the run's HOME first: the ini file lies under it
+        Dim isp As String = IniSettingCommon.GetISP
+        IniSettingCommon.SetISP("中国联通")
+        Try
+            Dim f As Object = Analyse(NetDiskSource.netDisk_115, Share("app.ipa"))
+            Assert.True(Closed(f))
+            Assert.Equal(Mirror("Unicom"), CStr(f.DownloadUrl))
+        Finally
+            IniSettingCommon.SetISP(isp)
+        End Try
+    End Sub
+
+    <Fact>
     Public Sub WaitingCallerTakesTheMirrorOfTheLastDownload()
         Dim main As MainForm = StartTests.StartMainForm()
         ' As DownloadCheckNetdisk does: the form is made and the caller joined in one pass of the UI thread.
@@ -221,8 +235,8 @@ Public Class NetDisk115Tests
 
     <Theory>
     <InlineData("中国电信", "Telecom")>
-    <InlineData("铁通", "Unicom")>
-    <InlineData("中国联通", "Others")>
+    <InlineData("铁通", "CNC")>
+    <InlineData("中国联通", "Unicom")>
     <InlineData("长城宽带", "CNC")>
     <InlineData("备用", "Backup")>
     <InlineData("港湾", "Homekong")>
