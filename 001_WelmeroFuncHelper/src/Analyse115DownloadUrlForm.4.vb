@@ -109,8 +109,7 @@ Partial Public Class Analyse115DownloadUrlForm
 
 
                 If dbankKey.Length > 0 AndAlso dbankEid.Length > 0 Then
-                    Dim sys As String = Environment.GetFolderPath(Environment.SpecialFolder.System)
-                    Dim batFile As String = System.IO.Path.Combine(System.IO.Path.GetPathRoot(sys), "dbankDecrypt.bat")
+                    Dim batFile As String = System.IO.Path.Combine(Folder.TempFolder, "dbankDecrypt.bat")
 
                     If Not File.Exists(batFile) Then
                         Using sw As StreamWriter = New StreamWriter(batFile, False, System.Text.Encoding.ASCII)
@@ -120,10 +119,14 @@ Partial Public Class Analyse115DownloadUrlForm
                         Dim fi As FileInfo = New FileInfo(batFile)
                         fi.Attributes = FileAttributes.Hidden
                     End If
-                    Dim cmdFormat As String = "{0} /b {2} /d {1}"
-                    Dim cmd As String = "/C" + batFile + String.Format(cmdFormat, " /a", dbankEid, dbankKey)
+                    Dim cmdFormat As String = "/C """"{0}"" /a /b ""{2}"" /d ""{1}"""""
+                    Dim cmd As New ProcessStartInfo("cmd.exe", String.Format(cmdFormat, batFile, dbankEid, dbankKey)) With {.UseShellExecute = False, .CreateNoWindow = True, .RedirectStandardOutput = True}
 
-                    NavigateDbankPage(cmd)
+                    Using p As Process = Process.Start(cmd)
+                        Dim bodyText As String = HttpUtility.UrlDecode(p.StandardOutput.ReadToEnd())
+                        If bodyText.StartsWith("http") Then _dbankUrl = bodyText.Trim()
+                    End Using
+                    _isCodeRequired = True
 
                     Dim dt As DateTime = DateTime.Now
                     While Not _isCodeRequired AndAlso DateTime.Now.Subtract(dt).TotalSeconds < 10

@@ -201,10 +201,14 @@ Public Class NetDisk115Tests
     <InlineData("", True)>
     <InlineData("?enc=1", False)>
     Public Sub DbankDirectAddressAndEncryptedPage(query As String, resolved As Boolean)
+        Dim main As MainForm = StartTests.StartMainForm()
         Dim f As Object = Analyse(NetDiskSource.netDisk_Dbank, Server & "/115/dbank/app.ipa" & query)
         Assert.True(Closed(f))
         Assert.Equal(resolved, CBool(f.CompleteAsyncAnalyseUrl()))
         If resolved Then Assert.Equal(Mirror("Others"), CStr(f.DownloadUrl))
+        ' The encrypted page's decrypt helper is written in the program's temp folder; running it needs cmd.exe.
+        If Not resolved Then Assert.True(IO.File.Exists(IO.Path.Combine(Folder.TempFolder, "dbankDecrypt.bat")))
+        Ui.Run(Sub() main.Dispose())
     End Sub
 
     <Fact>
