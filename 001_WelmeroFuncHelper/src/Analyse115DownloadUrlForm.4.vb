@@ -73,6 +73,7 @@ Partial Public Class Analyse115DownloadUrlForm
                     Common.Log("没有下载地址,停止转换下载地址")
                 End If
             Catch ex As Exception
+                Common.LogException(ex.ToString())
             End Try
         Else
             Common.LogException("获取页面内容失败")
@@ -151,6 +152,7 @@ Partial Public Class Analyse115DownloadUrlForm
                 End If
 
             Catch ex As Exception
+                Common.LogException(ex.ToString())
             End Try
         Else
             Common.LogException("获取页面内容失败")

@@ -177,6 +177,7 @@ Partial Public Class Analyse115DownloadUrlForm
                 GetCurrentIPS()
             End If
         Catch ex As Exception
+            Common.LogException(ex.ToString())
         End Try
 
         analyseResult = New Object(1) {}
