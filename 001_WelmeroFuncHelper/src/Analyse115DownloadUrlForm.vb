@@ -14,7 +14,7 @@ Partial Public Class Analyse115DownloadUrlForm
             .Tag = obj
             .BackColor = Color.Transparent
             .BindingForm = Nothing
-            .Name = New Guid().ToString("")
+            .Name = Guid.NewGuid().ToString("")
             .Padding = New System.Windows.Forms.Padding(5, 2, 5, 2)
             .Selectable = True
             .Size = New System.Drawing.Size(177, 23)
