@@ -146,12 +146,11 @@ Partial Public Class Analyse115DownloadUrlForm
 
     Private Function GzipRequestBytes(ByVal url As String, ByVal param() As Byte) As Byte()
         Dim result As Byte() = Nothing
+        Dim reader As IO.Compression.GZipStream = Nothing
+        Dim response As HttpWebResponse = Nothing
         Try
-            Dim reader As IO.Compression.GZipStream
             Dim byteCount As Integer
-            reader = Nothing
             Dim request As HttpWebRequest = Nothing
-            Dim response As HttpWebResponse = Nothing
             Dim stream As Stream = Nothing
             Dim byteResult As List(Of Byte)
             byteResult = New List(Of Byte)
@@ -202,6 +201,9 @@ Partial Public Class Analyse115DownloadUrlForm
             stream.Close()
             response.Close()
         Catch ex As Exception
+        Finally
+            If reader IsNot Nothing Then reader.Close()
+            If response IsNot Nothing Then response.Close()
         End Try
 
         Return result
