@@ -14,7 +14,7 @@ Partial Public Class Analyse115DownloadUrlForm
             .Tag = obj
             .BackColor = Color.Transparent
             .BindingForm = Nothing
-            .Name = New Guid().ToString("")
+            .Name = Guid.NewGuid().ToString("")
             .Padding = New System.Windows.Forms.Padding(5, 2, 5, 2)
             .Selectable = True
             .Size = New System.Drawing.Size(177, 23)
@@ -177,6 +177,7 @@ Partial Public Class Analyse115DownloadUrlForm
                 GetCurrentIPS()
             End If
         Catch ex As Exception
+            Common.LogException(ex.ToString())
         End Try
 
         analyseResult = New Object(1) {}

@@ -85,6 +85,20 @@ Public Class NetDisk115Tests
     End Sub
 
     <Fact>
+    Public Sub SeveralMirrorsTakeTheUnicomMirrorForAUnicomIsp()
+        Ui.Run(Sub() Return)   ' the run's HOME first: the ini file lies under it
+        Dim isp As String = IniSettingCommon.GetISP
+        IniSettingCommon.SetISP("中国联通")
+        Try
+            Dim f As Object = Analyse(NetDiskSource.netDisk_115, Share("app.ipa"))
+            Assert.True(Closed(f))
+            Assert.Equal(Mirror("Unicom"), CStr(f.DownloadUrl))
+        Finally
+            IniSettingCommon.SetISP(isp)
+        End Try
+    End Sub
+
+    <Fact>
     Public Sub WaitingCallerTakesTheMirrorOfTheLastDownload()
         Dim main As MainForm = StartTests.StartMainForm()
         ' As DownloadCheckNetdisk does: the form is made and the caller joined in one pass of the UI thread.
@@ -187,10 +201,14 @@ Public Class NetDisk115Tests
     <InlineData("", True)>
     <InlineData("?enc=1", False)>
     Public Sub DbankDirectAddressAndEncryptedPage(query As String, resolved As Boolean)
+        Dim main As MainForm = StartTests.StartMainForm()
         Dim f As Object = Analyse(NetDiskSource.netDisk_Dbank, Server & "/115/dbank/app.ipa" & query)
         Assert.True(Closed(f))
         Assert.Equal(resolved, CBool(f.CompleteAsyncAnalyseUrl()))
         If resolved Then Assert.Equal(Mirror("Others"), CStr(f.DownloadUrl))
+        ' The encrypted page's decrypt helper is written in the program's temp folder; running it needs cmd.exe.
+        If Not resolved Then Assert.True(IO.File.Exists(IO.Path.Combine(Folder.TempFolder, "dbankDecrypt.bat")))
+        Ui.Run(Sub() main.Dispose())
     End Sub
 
     <Fact>
@@ -221,8 +239,8 @@ Public Class NetDisk115Tests
 
     <Theory>
     <InlineData("中国电信", "Telecom")>
-    <InlineData("铁通", "Unicom")>
-    <InlineData("中国联通", "Others")>
+    <InlineData("铁通", "CNC")>
+    <InlineData("中国联通", "Unicom")>
     <InlineData("长城宽带", "CNC")>
     <InlineData("备用", "Backup")>
     <InlineData("港湾", "Homekong")>
