@@ -120,14 +120,10 @@ Partial Public Class Analyse115DownloadUrlForm
                         Dim fi As FileInfo = New FileInfo(batFile)
                         fi.Attributes = FileAttributes.Hidden
                     End If
-                    Dim cmdFormat As String = "/C """"{0}"" /a /b ""{2}"" /d ""{1}"""""
-                    Dim cmd As New ProcessStartInfo("cmd.exe", String.Format(cmdFormat, batFile, dbankEid, dbankKey)) With {.UseShellExecute = False, .CreateNoWindow = True, .RedirectStandardOutput = True}
+                    Dim cmdFormat As String = "{0} /b {2} /d {1}"
+                    Dim cmd As String = "/C" + batFile + String.Format(cmdFormat, " /a", dbankEid, dbankKey)
 
-                    Using p As Process = Process.Start(cmd)
-                        Dim bodyText As String = HttpUtility.UrlDecode(p.StandardOutput.ReadToEnd())
-                        If bodyText.StartsWith("http") Then _dbankUrl = bodyText.Trim()
-                    End Using
-                    _isCodeRequired = True
+                    NavigateDbankPage(cmd)
 
                     Dim dt As DateTime = DateTime.Now
                     While Not _isCodeRequired AndAlso DateTime.Now.Subtract(dt).TotalSeconds < 10
