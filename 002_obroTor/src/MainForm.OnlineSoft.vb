@@ -174,9 +174,7 @@ Partial Public Class MainForm
                                             Dim alIPhoneIdentifier As List(Of String) = Database.Get_InstallTask_PhoneIdentifier_ByFilePath(pkg.PackagePath)
                                             If alIPhoneIdentifier.Contains(Me.m_downloadDeviceChange.DeviceIdentifier) Then 'bolFromInstallTask
                                                 bolNeedInstall = True
-                                                For Each iphoneidentifier As String In alIPhoneIdentifier
-                                                    If iphoneidentifier = Me.m_downloadDeviceChange.DeviceIdentifier Then Database.Delete_InstallTask(pkg.Identifier, iphoneidentifier)
-                                                Next
+                                                Database.Delete_InstallTask(pkg.Identifier, Me.m_downloadDeviceChange.DeviceIdentifier)
                                             End If
                                         End If
                                         If bolNeedInstall Then

@@ -155,11 +155,7 @@ Public Class iPhoneDeviceHelper
         Dim beginPos As Integer = -1
         Dim endPos As Integer = -1
 
-        If strProperty.ToLower <> "depends:" Then
-            strProperty = strProperty.ToLower
-        Else
-            strProperty = strProperty.ToLower
-        End If
+        strProperty = strProperty.ToLower
 
         beginPos = strContent.ToLower.IndexOf(strProperty)
 

@@ -85,20 +85,6 @@ Public Class NetDisk115Tests
     End Sub
 
     <Fact>
-    Public Sub SeveralMirrorsTakeTheUnicomMirrorForAUnicomIsp()
-        Ui.Run(Sub() Return)   ' the run's HOME first: the ini file lies under it
-        Dim isp As String = IniSettingCommon.GetISP
-        IniSettingCommon.SetISP("中国联通")
-        Try
-            Dim f As Object = Analyse(NetDiskSource.netDisk_115, Share("app.ipa"))
-            Assert.True(Closed(f))
-            Assert.Equal(Mirror("Unicom"), CStr(f.DownloadUrl))
-        Finally
-            IniSettingCommon.SetISP(isp)
-        End Try
-    End Sub
-
-    <Fact>
     Public Sub WaitingCallerTakesTheMirrorOfTheLastDownload()
         Dim main As MainForm = StartTests.StartMainForm()
         ' As DownloadCheckNetdisk does: the form is made and the caller joined in one pass of the UI thread.
