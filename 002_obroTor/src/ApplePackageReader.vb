@@ -517,8 +517,8 @@ Public Class ApplePackageReader
                         For Each file As String In lstFile
                             packInfo = PackageInfoReader.GetPackageInfo(file)
                             If packInfo IsNot Nothing Then
-                                ' Goes through AddPackage, so a file is skipped while a query runs
-                                ' or if its key already exists.
+                                ' Goes through AddPackage, so a file waits for a query that runs
+                                ' and is skipped if its key already exists.
                                 Me.AddPackage(packInfo)
                                 packInfo = Nothing
                             End If

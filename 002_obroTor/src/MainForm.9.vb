@@ -67,6 +67,7 @@ Partial Public Class MainForm
             ' syncLockWindow is Shared, so this serializes connect handling across every MainForm
             ' instance, not just this one.
             SyncLock syncLockWindow
+                Dim softNumText As String = lblSoftNum.Text
                 Try
                     btnSelectDevice.Visible = True
                     btnSelectDevice.Text = GetDeviceShortName(iDevice.DeviceName, btnSelectDevice.Font)
@@ -80,8 +81,8 @@ Partial Public Class MainForm
                     Application.DoEvents()
 
                     ' Item throws if no install helper is registered for this identifier; the
-                    ' Catch then logs it and enables the buttons again, so no list is added and
-                    ' currentDevice keeps its previous value.
+                    ' Catch then logs it, enables the buttons and puts back the label's text, so no
+                    ' list is added and currentDevice keeps its previous value.
                     Dim sflist As New tbDataGridViewEX(Language, iDevice.Identifier, iDevice, _dicInstallHelper.Item(iDevice.Identifier))
 
                     pnlSoft.Controls.Add(sflist)
@@ -91,6 +92,7 @@ Partial Public Class MainForm
                     Common.LogException(ex.ToString())
                     btnSelectDevice.Enabled = True
                     btnInstall.Enabled = True
+                    lblSoftNum.Text = softNumText
                 End Try
             End SyncLock
         End If
