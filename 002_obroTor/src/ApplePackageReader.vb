@@ -187,11 +187,11 @@ Public Class ApplePackageReader
             Dim key As String = ""
             ' A package with neither identifier nor name gets an empty key and is never removed.
             If package.Identifier.Length > 0 Then
-                key = package.Identifier + JhiYglI4I7yhfue2Gvm.nSfOSjIwVjNc9r1ByQF.bXX3GKFu8(542) + package.Version + JhiYglI4I7yhfue2Gvm.nSfOSjIwVjNc9r1ByQF.bXX3GKFu8(548) + package.PackagePath
+                key = package.Identifier + HiddenStrings.Table.GetString(542) + package.Version + HiddenStrings.Table.GetString(548) + package.PackagePath
             Else
                 ' 对于非正常安装包裹的处理方式
                 If package.Name.Length > 0 Then
-                    key = package.Name + JhiYglI4I7yhfue2Gvm.nSfOSjIwVjNc9r1ByQF.bXX3GKFu8(554) + package.Version + JhiYglI4I7yhfue2Gvm.nSfOSjIwVjNc9r1ByQF.bXX3GKFu8(560) + package.PackagePath
+                    key = package.Name + HiddenStrings.Table.GetString(554) + package.Version + HiddenStrings.Table.GetString(560) + package.PackagePath
                 End If
             End If
 
@@ -218,14 +218,14 @@ Public Class ApplePackageReader
         ' Both watchers are kept in lstWatchers. Deletions are handled on both, each filter on its
         ' own watcher, top level only; the first also handles additions and renames (below).
         Dim watcher As New FileSystemWatcher(path)
-        watcher.Filter = JhiYglI4I7yhfue2Gvm.nSfOSjIwVjNc9r1ByQF.bXX3GKFu8(566)
+        watcher.Filter = HiddenStrings.Table.GetString(566)
         watcher.IncludeSubdirectories = False
         watcher.EnableRaisingEvents = True
         RemoveHandler watcher.Deleted, AddressOf OnPackageFileDeleted
         AddHandler watcher.Deleted, AddressOf OnPackageFileDeleted
 
         Dim watcher2 As New FileSystemWatcher(path)
-        watcher2.Filter = JhiYglI4I7yhfue2Gvm.nSfOSjIwVjNc9r1ByQF.bXX3GKFu8(580)
+        watcher2.Filter = HiddenStrings.Table.GetString(580)
         watcher2.IncludeSubdirectories = False
         watcher2.EnableRaisingEvents = True
         RemoveHandler watcher2.Deleted, AddressOf OnPackageFileDeleted
@@ -394,7 +394,7 @@ Public Class ApplePackageReader
                         ' Only top-level files matching the two patterns are found; a pattern that is
                         ' Nothing is left out, and with none every file is read. A folder that fails
                         ' is logged and skipped.
-                        lstNewManStoreFolder.AddRange(computer.FileSystem.GetFiles(folderPath, FileIO.SearchOption.SearchTopLevelOnly, {JhiYglI4I7yhfue2Gvm.nSfOSjIwVjNc9r1ByQF.bXX3GKFu8(594), JhiYglI4I7yhfue2Gvm.nSfOSjIwVjNc9r1ByQF.bXX3GKFu8(608)}.Where(Function(p) p IsNot Nothing).ToArray()))
+                        lstNewManStoreFolder.AddRange(computer.FileSystem.GetFiles(folderPath, FileIO.SearchOption.SearchTopLevelOnly, {HiddenStrings.Table.GetString(594), HiddenStrings.Table.GetString(608)}.Where(Function(p) p IsNot Nothing).ToArray()))
                     End If
                 Catch ex As Exception
                     Common.Log("加载包裹中获取到的文件夹" + ex.Message)
@@ -463,9 +463,9 @@ Public Class ApplePackageReader
         Dim identifier As String = e.Identifier
 
         If identifier.Length > 0 Then
-            key = identifier + JhiYglI4I7yhfue2Gvm.nSfOSjIwVjNc9r1ByQF.bXX3GKFu8(632) + e.Version + JhiYglI4I7yhfue2Gvm.nSfOSjIwVjNc9r1ByQF.bXX3GKFu8(638) + e.PackagePath
+            key = identifier + HiddenStrings.Table.GetString(632) + e.Version + HiddenStrings.Table.GetString(638) + e.PackagePath
         ElseIf e.Name.Length > 0 Then
-            key = e.Name + JhiYglI4I7yhfue2Gvm.nSfOSjIwVjNc9r1ByQF.bXX3GKFu8(644) + e.Version + JhiYglI4I7yhfue2Gvm.nSfOSjIwVjNc9r1ByQF.bXX3GKFu8(650) + e.PackagePath
+            key = e.Name + HiddenStrings.Table.GetString(644) + e.Version + HiddenStrings.Table.GetString(650) + e.PackagePath
         End If
 
         SyncLock objLock
@@ -507,7 +507,7 @@ Public Class ApplePackageReader
 
                     Try
                         If Directory.Exists(folderPath) Then
-                            lstFile.AddRange(computer.FileSystem.GetFiles(folderPath, FileIO.SearchOption.SearchTopLevelOnly, {JhiYglI4I7yhfue2Gvm.nSfOSjIwVjNc9r1ByQF.bXX3GKFu8(656), JhiYglI4I7yhfue2Gvm.nSfOSjIwVjNc9r1ByQF.bXX3GKFu8(670)}.Where(Function(p) p IsNot Nothing).ToArray()))
+                            lstFile.AddRange(computer.FileSystem.GetFiles(folderPath, FileIO.SearchOption.SearchTopLevelOnly, {HiddenStrings.Table.GetString(656), HiddenStrings.Table.GetString(670)}.Where(Function(p) p IsNot Nothing).ToArray()))
                         End If
                     Catch ex As Exception
                         Common.Log("AddNewFolders函数发生错误:" + ex.Message)

@@ -38,7 +38,7 @@ Partial Public Class frmFile
     ''' </summary>
     Private Function GetDisplayName(ByVal value As String) As String
         Dim result As String = value
-        Dim num As Integer = value.IndexOf(JhiYglI4I7yhfue2Gvm.nSfOSjIwVjNc9r1ByQF.bXX3GKFu8(18848))
+        Dim num As Integer = value.IndexOf(HiddenStrings.Table.GetString(18848))
         If num <= 0 Then
             Return result
         End If
@@ -46,7 +46,7 @@ Partial Public Class frmFile
         If Not Me.r8dytqHAD2.ContainsKey(text) Then
             Return result
         End If
-        result = result.Replace(text, JhiYglI4I7yhfue2Gvm.nSfOSjIwVjNc9r1ByQF.bXX3GKFu8(18854))
+        result = result.Replace(text, HiddenStrings.Table.GetString(18854))
         Return result
     End Function
 
@@ -172,17 +172,17 @@ Partial Public Class frmFile
     ''' </summary>
     Private Function IsSupportedApp(ByVal bundleId As String) As Boolean
         Dim result As Boolean = False
-        If Not bundleId.StartsWith(JhiYglI4I7yhfue2Gvm.nSfOSjIwVjNc9r1ByQF.bXX3GKFu8(18878)) Then
+        If Not bundleId.StartsWith(HiddenStrings.Table.GetString(18878)) Then
             Return False
         End If
         result = False
         bundleId = bundleId.ToLower()
-        If bundleId.EndsWith(JhiYglI4I7yhfue2Gvm.nSfOSjIwVjNc9r1ByQF.bXX3GKFu8(18884)) OrElse
-           bundleId.Contains(JhiYglI4I7yhfue2Gvm.nSfOSjIwVjNc9r1ByQF.bXX3GKFu8(18896)) OrElse
-           bundleId.EndsWith(JhiYglI4I7yhfue2Gvm.nSfOSjIwVjNc9r1ByQF.bXX3GKFu8(18908)) OrElse
-           bundleId.EndsWith(JhiYglI4I7yhfue2Gvm.nSfOSjIwVjNc9r1ByQF.bXX3GKFu8(18922)) OrElse
-           bundleId.Contains(JhiYglI4I7yhfue2Gvm.nSfOSjIwVjNc9r1ByQF.bXX3GKFu8(18934)) OrElse
-           bundleId.EndsWith(JhiYglI4I7yhfue2Gvm.nSfOSjIwVjNc9r1ByQF.bXX3GKFu8(18946)) Then
+        If bundleId.EndsWith(HiddenStrings.Table.GetString(18884)) OrElse
+           bundleId.Contains(HiddenStrings.Table.GetString(18896)) OrElse
+           bundleId.EndsWith(HiddenStrings.Table.GetString(18908)) OrElse
+           bundleId.EndsWith(HiddenStrings.Table.GetString(18922)) OrElse
+           bundleId.Contains(HiddenStrings.Table.GetString(18934)) OrElse
+           bundleId.EndsWith(HiddenStrings.Table.GetString(18946)) Then
             result = True
         End If
         Return result
@@ -194,26 +194,26 @@ Partial Public Class frmFile
     ''' </summary>
     Private Function IsFilteredApp(ByVal bundleId As String) As Boolean
         Dim result As Boolean = False
-        If Not bundleId.StartsWith(JhiYglI4I7yhfue2Gvm.nSfOSjIwVjNc9r1ByQF.bXX3GKFu8(18958)) Then
+        If Not bundleId.StartsWith(HiddenStrings.Table.GetString(18958)) Then
             Return False
         End If
         result = False
         bundleId = bundleId.ToLower()
-        If bundleId.EndsWith(JhiYglI4I7yhfue2Gvm.nSfOSjIwVjNc9r1ByQF.bXX3GKFu8(18964)) OrElse
-           bundleId.Contains(JhiYglI4I7yhfue2Gvm.nSfOSjIwVjNc9r1ByQF.bXX3GKFu8(18980)) OrElse
-           bundleId.Contains(JhiYglI4I7yhfue2Gvm.nSfOSjIwVjNc9r1ByQF.bXX3GKFu8(19000)) OrElse
-           bundleId.EndsWith(JhiYglI4I7yhfue2Gvm.nSfOSjIwVjNc9r1ByQF.bXX3GKFu8(19012)) OrElse
-           bundleId.EndsWith(JhiYglI4I7yhfue2Gvm.nSfOSjIwVjNc9r1ByQF.bXX3GKFu8(19024)) OrElse
-           bundleId.EndsWith(JhiYglI4I7yhfue2Gvm.nSfOSjIwVjNc9r1ByQF.bXX3GKFu8(19036)) OrElse
-           bundleId.Contains(JhiYglI4I7yhfue2Gvm.nSfOSjIwVjNc9r1ByQF.bXX3GKFu8(19048)) OrElse
-           bundleId.EndsWith(JhiYglI4I7yhfue2Gvm.nSfOSjIwVjNc9r1ByQF.bXX3GKFu8(19058)) OrElse
-           bundleId.EndsWith(JhiYglI4I7yhfue2Gvm.nSfOSjIwVjNc9r1ByQF.bXX3GKFu8(19068)) OrElse
-           bundleId.Contains(JhiYglI4I7yhfue2Gvm.nSfOSjIwVjNc9r1ByQF.bXX3GKFu8(19078)) OrElse
-           bundleId.EndsWith(JhiYglI4I7yhfue2Gvm.nSfOSjIwVjNc9r1ByQF.bXX3GKFu8(19086)) OrElse
-           bundleId.EndsWith(JhiYglI4I7yhfue2Gvm.nSfOSjIwVjNc9r1ByQF.bXX3GKFu8(19094)) OrElse
-           bundleId.EndsWith(JhiYglI4I7yhfue2Gvm.nSfOSjIwVjNc9r1ByQF.bXX3GKFu8(19102)) OrElse
-           bundleId.EndsWith(JhiYglI4I7yhfue2Gvm.nSfOSjIwVjNc9r1ByQF.bXX3GKFu8(19112)) OrElse
-           bundleId.Contains(JhiYglI4I7yhfue2Gvm.nSfOSjIwVjNc9r1ByQF.bXX3GKFu8(19124)) Then
+        If bundleId.EndsWith(HiddenStrings.Table.GetString(18964)) OrElse
+           bundleId.Contains(HiddenStrings.Table.GetString(18980)) OrElse
+           bundleId.Contains(HiddenStrings.Table.GetString(19000)) OrElse
+           bundleId.EndsWith(HiddenStrings.Table.GetString(19012)) OrElse
+           bundleId.EndsWith(HiddenStrings.Table.GetString(19024)) OrElse
+           bundleId.EndsWith(HiddenStrings.Table.GetString(19036)) OrElse
+           bundleId.Contains(HiddenStrings.Table.GetString(19048)) OrElse
+           bundleId.EndsWith(HiddenStrings.Table.GetString(19058)) OrElse
+           bundleId.EndsWith(HiddenStrings.Table.GetString(19068)) OrElse
+           bundleId.Contains(HiddenStrings.Table.GetString(19078)) OrElse
+           bundleId.EndsWith(HiddenStrings.Table.GetString(19086)) OrElse
+           bundleId.EndsWith(HiddenStrings.Table.GetString(19094)) OrElse
+           bundleId.EndsWith(HiddenStrings.Table.GetString(19102)) OrElse
+           bundleId.EndsWith(HiddenStrings.Table.GetString(19112)) OrElse
+           bundleId.Contains(HiddenStrings.Table.GetString(19124)) Then
             result = True
         End If
         Return result
@@ -246,18 +246,18 @@ Partial Public Class frmFile
             ' A path that is not a directory on the device shows a modal message built from
             ' the path and leaves the tree where it is.
             If Not Me.mDevice.IsDirectory(afcHandle, path) Then
-                Dim frmMessage As New MessageForm(Me.Language, MessageInfoType.OK, String.Format(JhiYglI4I7yhfue2Gvm.nSfOSjIwVjNc9r1ByQF.bXX3GKFu8(19138), path), False)
+                Dim frmMessage As New MessageForm(Me.Language, MessageInfoType.OK, String.Format(HiddenStrings.Table.GetString(19138), path), False)
                 frmMessage.ShowDialog(Me)
                 Return False
             End If
 
             If Me.mTreeNodeType <> TreeNodeType.FileSharing Then
-                If Me.mDevice.Exists(afcHandle, path) AndAlso Not path.StartsWith(JhiYglI4I7yhfue2Gvm.nSfOSjIwVjNc9r1ByQF.bXX3GKFu8(19168)) Then
+                If Me.mDevice.Exists(afcHandle, path) AndAlso Not path.StartsWith(HiddenStrings.Table.GetString(19168)) Then
                     Return result
                 End If
             End If
 
-            If Me.tvwLeft.SelectedNode.Name = JhiYglI4I7yhfue2Gvm.nSfOSjIwVjNc9r1ByQF.bXX3GKFu8(19174) Then
+            If Me.tvwLeft.SelectedNode.Name = HiddenStrings.Table.GetString(19174) Then
                 result = Me.OpenFolder(path)
                 Return result
             End If
