@@ -1,4 +1,0 @@
-Partial Class Analyse115DownloadUrlForm
-    Inherits Welmero.Components.tbBaseGuiForm
-
-End Class
