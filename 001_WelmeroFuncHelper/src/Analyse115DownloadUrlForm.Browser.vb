@@ -13,14 +13,14 @@ Partial Public Class Analyse115DownloadUrlForm
 #End Region
 
     ''' <summary>
-    ''' Relies on _isLoginRequired being False on entry, since only VerifyAndWait resets it. The
+    ''' Relies on _pageAnalysed being False on entry, since only VerifyAndWait resets it. The
     ''' returned dictionary is the _analyseResults instance itself, so a later Clear empties it too.
     ''' </summary>
     Private Function LogoutAndWait(ByRef bIsLogout As Boolean, ByRef uploadsOftStatus As UploadSoftStatus, ByVal strTitle As String) As Dictionary(Of String, String)
         Dim dicResult As New Dictionary(Of String, String)
         Me.SourceUrl = Me.Url
         _analyseResults.Clear()
-        ' -1 means no status yet; an early return for CodeSubmitted or bIsClosed leaves
+        ' -1 means no status yet; an early return for _stopRequested or bIsClosed leaves
         ' uploadsOftStatus untouched.
         _uploadStatus = -1
         If bIsLogout Then
@@ -29,8 +29,8 @@ Partial Public Class Analyse115DownloadUrlForm
             wbNavigate.Navigate(RegularClass.GetInstance().Logout115Url, "", System.Text.Encoding.ASCII.GetBytes(String.Format(RegularClass.GetInstance().Logout115PostData, Me.SourceUrl)), String.Format(strTitle, "用户115"))
         End If
         Dim dt As DateTime = DateTime.Now
-        Do While Not _isLoginRequired
-            If Me.CodeSubmitted Then Return dicResult
+        Do While Not _pageAnalysed
+            If Me._stopRequested Then Return dicResult
             If Me.bIsClosed Then Return dicResult
             Utility.WaitSeconds(0.2)
             ' After 10 seconds the current state is returned, even if nothing was found.
@@ -47,9 +47,9 @@ Partial Public Class Analyse115DownloadUrlForm
         Dim dicResult As New Dictionary(Of String, String)
         Me.SourceUrl = Me.Url
         _uploadStatus = -1
-        CheckCode = String.Empty
+        _verifySign = String.Empty
         picCheckCode.Image = Nothing
-        _isDragging = False
+        _redirectedToSource = False
         ' A supplied account sets bIsLogout True; otherwise one is asked for, and an empty key
         ' cancels the whole parse.
         If Not String.IsNullOrEmpty(keyUser.Key) Then
@@ -66,8 +66,8 @@ Partial Public Class Analyse115DownloadUrlForm
         ' body.
         wbNavigate.Navigate(RegularClass.GetInstance().Login115Url, "", System.Text.Encoding.UTF8.GetBytes(String.Format(RegularClass.GetInstance().Login115PostData, System.Web.HttpUtility.UrlEncode(keyUser.Key), System.Web.HttpUtility.UrlEncode(keyUser.Value), System.Web.HttpUtility.UrlEncode(Me.Url))), String.Format(strTitle, "用户115"))
         Dim dt As DateTime = DateTime.Now
-        Do While Not _isLoginRequired
-            If Me.CodeSubmitted Then Return dicResult
+        Do While Not _pageAnalysed
+            If Me._stopRequested Then Return dicResult
             If Me.bIsClosed Then Return dicResult
             Utility.WaitSeconds(0.2)
             If DateTime.Now.Subtract(dt).TotalSeconds >= 15 Then
@@ -84,14 +84,14 @@ Partial Public Class Analyse115DownloadUrlForm
         Me.SourceUrl = Me.Url
         _analyseResults.Clear()
         _uploadStatus = -1
-        _isLoginRequired = False
+        _pageAnalysed = False
         Me.ApplyView(Analyse115DownloadUrlForm.View.Analyse)
         ' Posts the user's trimmed captcha text together with the sign value taken from the
         ' captcha page.
-        wbNavigate.Navigate(Me.Url, "", System.Text.Encoding.UTF8.GetBytes(String.Format(RegularClass.GetInstance().VerifyPostString, txtInput.Text.Trim, Me.CheckCode)), String.Format(strTitle, Me.SourceUrl))
+        wbNavigate.Navigate(Me.Url, "", System.Text.Encoding.UTF8.GetBytes(String.Format(RegularClass.GetInstance().VerifyPostString, txtInput.Text.Trim, Me._verifySign)), String.Format(strTitle, Me.SourceUrl))
         Dim dt As DateTime = DateTime.Now
-        Do While Not _isLoginRequired
-            If Me.CodeSubmitted Then Return dicResult
+        Do While Not _pageAnalysed
+            If Me._stopRequested Then Return dicResult
             If Me.bIsClosed Then Return dicResult
             Utility.WaitSeconds(0.2)
             If DateTime.Now.Subtract(dt).TotalSeconds >= 10 Then
@@ -135,7 +135,7 @@ Partial Public Class Analyse115DownloadUrlForm
             End If
 
             ' The sign is parsed only while empty; LoginAndWait clears it.
-            If Me.CheckCode.Length = 0 Then
+            If Me._verifySign.Length = 0 Then
                 strRegular = RegularClass.GetInstance().VerifyRandomCode
                 strResult = ""
                 dt = Me.GetMatchStrings(str115Html, New String() {strRegular}, New String() {"验证码判断"})
@@ -155,18 +155,18 @@ Partial Public Class Analyse115DownloadUrlForm
                     If nIndex > 0 Then
                         Dim nIndexSign As Integer = strResult.IndexOf("&time=", nIndex + 1)
                         If nIndexSign > nIndex Then
-                            Me.CheckCode = strResult.Substring(nIndex + 6, nIndexSign - nIndex - 6)
+                            Me._verifySign = strResult.Substring(nIndex + 6, nIndexSign - nIndex - 6)
                         End If
                     End If
                 End If
-                If Me.CheckCode.Length = 0 Then
+                If Me._verifySign.Length = 0 Then
                     Common.Log("解析验证码失败：" & str115Html)
                 End If
             End If
 
             ' The captcha status is set only when both image and sign exist; otherwise the status
             ' stays as it was.
-            If Not Me.picCheckCode.Image Is Nothing AndAlso Me.CheckCode.Length > 0 Then
+            If Not Me.picCheckCode.Image Is Nothing AndAlso Me._verifySign.Length > 0 Then
                 uploadsOftStatus = UploadSoftStatus.InputCheckCode
             End If
             Return dicResult
@@ -238,13 +238,13 @@ Partial Public Class Analyse115DownloadUrlForm
         If Me.IsDisposed Then
             Exit Sub
         End If
-        If Me._isDragging Then
+        If Me._redirectedToSource Then
             Exit Sub
         End If
         ' Case-insensitive exact match; the login input page sends the browser back to SourceUrl
         ' once.
         If String.Compare(strUrl, RegularClass.GetInstance().LoginInputUrl, True) = 0 Then
-            Me._isDragging = True
+            Me._redirectedToSource = True
             wbNavigate.Navigate(Me.SourceUrl)
         End If
     End Sub
@@ -254,9 +254,9 @@ Partial Public Class Analyse115DownloadUrlForm
         Common.Log("DocumentCompleted url：" & strUrl)
         ' Until the redirect has happened, login result and bridge pages, and any URL containing
         ' "/login/", are sent back to SourceUrl instead of being analysed.
-        If Not Me._isDragging Then
+        If Not Me._redirectedToSource Then
             If strUrl.Contains(RegularClass.GetInstance().LoginResultUrl) OrElse strUrl.Contains(RegularClass.GetInstance().LoginBridgeNewUrl) OrElse strUrl.Contains("/login/") Then
-                Me._isDragging = True
+                Me._redirectedToSource = True
                 wbNavigate.Navigate(Me.SourceUrl)
                 Exit Sub
             End If
@@ -290,7 +290,7 @@ Partial Public Class Analyse115DownloadUrlForm
                     If Not String.IsNullOrEmpty(strHtml) Then
                         If strHtml.IndexOf(RegularClass.GetInstance().OutDateString) > 0 OrElse strHtml.IndexOf(RegularClass.GetInstance().NotExistString) > 0 OrElse Not IsAnalysable(strHtml) Then
                             _analyseResults = ParseDownloadUrls(strHtml, _uploadStatus)
-                            _isLoginRequired = True
+                            _pageAnalysed = True
                             Exit Sub
                         End If
                     End If
@@ -298,7 +298,7 @@ Partial Public Class Analyse115DownloadUrlForm
                 End Try
                 Dim dtStart As DateTime = DateTime.Now
                 Do While _analyseResults.Count <= 0 AndAlso _uploadStatus <> UploadSoftStatus.InputCheckCode AndAlso DateTime.Now.Subtract(dtStart).Seconds <= 25
-                    If Me.CodeSubmitted Then Exit Do
+                    If Me._stopRequested Then Exit Do
                     If Me.bIsClosed Then Exit Do
                     ' The poll reads the full body HTML.
                     strHtml = GetPageHtml(True)
@@ -316,7 +316,7 @@ Partial Public Class Analyse115DownloadUrlForm
         End Try
         ' Setting this releases the caller's wait loop.
         If _analyseResults.Count > 0 OrElse _uploadStatus = UploadSoftStatus.InputCheckCode Then
-            _isLoginRequired = True
+            _pageAnalysed = True
         End If
     End Sub
 

@@ -42,7 +42,7 @@ Partial Public Class Analyse115DownloadUrlForm
 
     Private _isAnalysing As Boolean
 
-    Private CodeSubmitted As Boolean
+    Private _stopRequested As Boolean
 
     Private _isCancelled As Boolean
 
@@ -54,7 +54,7 @@ Partial Public Class Analyse115DownloadUrlForm
 
     Private _completeHandler As CompleteAsyncAnalyseUrlHandler
 
-    Private _fileName As String
+    Private _sourceUrl As String
 
     Private _checkCode As String
 
@@ -62,13 +62,13 @@ Partial Public Class Analyse115DownloadUrlForm
 
     Private _isRemindEnabled As Boolean
 
-    Private _errorMessage As String
+    Private _urlLastDownload As String
 
-    Private _isLoginRequired As Boolean
+    Private _pageAnalysed As Boolean
 
-    Private _isCodeRequired As Boolean
+    Private _dbankPageLoaded As Boolean
 
-    Private _hasNotifyBind As Boolean
+    Private _completeNotified As Boolean
 
     Private _netDiskSource As Welmero.CoreFoundation.NetDiskSource
 
@@ -76,11 +76,11 @@ Partial Public Class Analyse115DownloadUrlForm
 
     Private _uploadStatus As Welmero.CoreFoundation.HtmlHelper.UploadSoftStatus
 
-    Private CheckCode As String
+    Private _verifySign As String
 
-    Private CodeRequired As Boolean
+    Private _codeEntered As Boolean
 
-    Private _isDragging As Boolean
+    Private _redirectedToSource As Boolean
 
     Private _dragStartPoint As Point
 

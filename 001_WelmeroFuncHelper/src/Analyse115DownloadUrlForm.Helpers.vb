@@ -212,7 +212,7 @@ Partial Public Class Analyse115DownloadUrlForm
     Private Function WaitForCheckCode() As Boolean
         WaitForCheckCode = False
         ApplyView(View.VerifyGetCode)
-        If CheckCode.Length = 0 Then
+        If _verifySign.Length = 0 Then
             Common.Log("判断是否有验证码的时候出错啦.....")
             Return WaitForCheckCode
         End If
@@ -221,11 +221,11 @@ Partial Public Class Analyse115DownloadUrlForm
             Return WaitForCheckCode
         End If
         ApplyView(View.VerifyHaveCode)
-        ' Polls every 0.2 s with no time limit. The wait ends only when CodeRequired,
-        ' CodeSubmitted or CodeRefreshed is set elsewhere, and this method resets none of them.
-        ' Only CodeRequired gives True.
-        While Not CodeRequired
-            If CodeSubmitted Then
+        ' Polls every 0.2 s with no time limit. The wait ends only when _codeEntered,
+        ' _stopRequested or CodeRefreshed is set elsewhere, and this method resets none of them.
+        ' Only _codeEntered gives True.
+        While Not _codeEntered
+            If _stopRequested Then
                 Exit While
             End If
             If CodeRefreshed Then
@@ -233,7 +233,7 @@ Partial Public Class Analyse115DownloadUrlForm
             End If
             Utility.WaitSeconds(0.2)
         End While
-        If CodeRequired Then
+        If _codeEntered Then
             WaitForCheckCode = True
         End If
         Return WaitForCheckCode

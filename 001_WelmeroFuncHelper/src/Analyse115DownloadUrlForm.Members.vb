@@ -24,10 +24,10 @@ Partial Public Class Analyse115DownloadUrlForm
         Me.Owner = owner
         _netDiskSource = source
         _pageHtml = pageHtml
-        _errorMessage = urlLastDownload
+        _urlLastDownload = urlLastDownload
         _analyseResults = New Dictionary(Of String, String)
         _uploadStatus = -1
-        CheckCode = String.Empty
+        _verifySign = String.Empty
         AddHandler wbNavigate.Navigated, AddressOf OnBrowserNavigated
         AddHandler wbNavigate.DocumentCompleted, AddressOf OnDocumentCompleted
         AddHandler wbDbank.DocumentCompleted, AddressOf OnDbankDocumentCompleted
@@ -104,9 +104,9 @@ Partial Public Class Analyse115DownloadUrlForm
 
     Private Sub OnFormClosed(sender As Object, e As FormClosedEventArgs) Handles Me.FormClosed
         bIsClosed = True
-        CodeSubmitted = True
-        If _hasCompleteHandler AndAlso Not _hasNotifyBind Then
-            _hasNotifyBind = True
+        _stopRequested = True
+        If _hasCompleteHandler AndAlso Not _completeNotified Then
+            _completeNotified = True
             RaiseEvent LoadCompleteAsyncAnalyseUrl(Me, Me.AnalyseUrl)
         End If
     End Sub
@@ -117,12 +117,12 @@ Partial Public Class Analyse115DownloadUrlForm
 
     ''' <summary>In the VerifyHaveCode view the button is Verify: it ends WaitForCheckCode, so that VerifyAndWait posts the typed code.</summary>
     Private Sub OnGoToUrlClick(sender As Object, e As EventArgs) Handles btnGoToUrl.Click
-        If _currentView = View.VerifyHaveCode Then CodeRequired = True
+        If _currentView = View.VerifyHaveCode Then _codeEntered = True
     End Sub
 
     ''' <summary>Analysis switched off or aborted: every wait loop leaves, nothing is chosen.</summary>
     Private Sub StopAnalyse()
-        CodeSubmitted = True
+        _stopRequested = True
         _isAnalysing = False
     End Sub
 
@@ -148,10 +148,10 @@ Partial Public Class Analyse115DownloadUrlForm
     Private Sub ResetAnalyse()
         _analyseUrl = String.Empty
         _isAnalysing = False
-        CodeSubmitted = False
-        CodeRequired = False
+        _stopRequested = False
+        _codeEntered = False
         CodeRefreshed = False
-        _isLoginRequired = False
+        _pageAnalysed = False
         _uploadStatus = -1
         _analyseResults.Clear()
         Me.pnlWebSite.Controls.Clear()

@@ -69,7 +69,7 @@ Partial Public Class Analyse115DownloadUrlForm
                     Next
                 End If
 
-                If downloadUrl.Length <= 0 OrElse CodeSubmitted Then
+                If downloadUrl.Length <= 0 OrElse _stopRequested Then
                     Common.Log("没有下载地址,停止转换下载地址")
                 End If
             Catch ex As Exception
@@ -126,7 +126,7 @@ Partial Public Class Analyse115DownloadUrlForm
                     NavigateDbankPage(cmd)
 
                     Dim dt As DateTime = DateTime.Now
-                    While Not _isCodeRequired AndAlso DateTime.Now.Subtract(dt).TotalSeconds < 10
+                    While Not _dbankPageLoaded AndAlso DateTime.Now.Subtract(dt).TotalSeconds < 10
                         Utility.WaitSeconds(0.2)
                     End While
                     strDbankDownloadUrl = _dbankUrl
@@ -143,7 +143,7 @@ Partial Public Class Analyse115DownloadUrlForm
 
                 End If
 
-                If strDbankDownloadUrl.Length <= 0 OrElse CodeSubmitted Then
+                If strDbankDownloadUrl.Length <= 0 OrElse _stopRequested Then
                     Common.Log("没有下载地址,停止转换下载地址")
                 End If
 
@@ -177,7 +177,7 @@ Partial Public Class Analyse115DownloadUrlForm
         If Not String.IsNullOrEmpty(bodyText) AndAlso bodyText.StartsWith("http") Then
             _dbankUrl = bodyText.Trim()
         End If
-        _isCodeRequired = True
+        _dbankPageLoaded = True
     End Sub
 
 #End Region

@@ -127,8 +127,8 @@ Partial Public Class Analyse115DownloadUrlForm
 
     ''' <summary>
     ''' Returns a two-element array: index 0 is the mirror dictionary (key to URL, possibly
-    ''' Nothing), index 1 is the status. Returns Nothing when analysis is switched off or a code
-    ''' was submitted meanwhile.
+    ''' Nothing), index 1 is the status. Returns Nothing when analysis is switched off or a stop
+    ''' was requested meanwhile.
     ''' </summary>
     Private Function AnalyseDownloadUrl() As Object()
         Dim result As Dictionary(Of String, String)
@@ -154,9 +154,9 @@ Partial Public Class Analyse115DownloadUrlForm
                 result = Analyse115DownloadUrlByPage(_analyseUrl)
             End If
 
-            ' CodeSubmitted is checked after each slow step so this pass gives way to the code
-            ' flow. After the page step it closes the dialog; after navigation it only stops.
-            If CodeSubmitted Then
+            ' _stopRequested is checked after each slow step so a stopped or closed form ends this
+            ' pass. After the page step it closes the dialog; after navigation it only stops.
+            If _stopRequested Then
                 CloseWithoutResult()
                 Return Nothing
             End If
@@ -168,7 +168,7 @@ Partial Public Class Analyse115DownloadUrlForm
                 result = Analyse115DownloadUrlByNavigate(_analyseUrl, isAccountFromUser, status)
             End If
 
-            If CodeSubmitted Then
+            If _stopRequested Then
                 StopAnalyse()
                 Return Nothing
             End If
@@ -188,7 +188,7 @@ Partial Public Class Analyse115DownloadUrlForm
 
     ''' <summary>
     ''' Choice order: a single mirror, then the mirror matching the user's provider, then for a
-    ''' waiting caller the mirror whose main URL matches _errorMessage, else one button per
+    ''' waiting caller the mirror whose main URL matches _urlLastDownload, else one button per
     ''' known mirror.
     ''' </summary>
     Private Sub ShowAnalyseResults(ByVal results As Object())
@@ -212,14 +212,14 @@ Partial Public Class Analyse115DownloadUrlForm
                     _analyseUrl = siteUrls(ipsType.ToString())
                     _isAnalysing = True
                     FinishAnalyse()
-                ElseIf _hasCompleteHandler AndAlso Not String.IsNullOrEmpty(_errorMessage) Then
+                ElseIf _hasCompleteHandler AndAlso Not String.IsNullOrEmpty(_urlLastDownload) Then
                     Dim mainUrl As String = ""
                     ' Tries the URL-decoded message first and falls back to the raw text if
                     ' parsing the decoded one throws.
                     Try
-                        mainUrl = New UrlArgs(HttpUtility.UrlDecode(_errorMessage)).MainUrl
+                        mainUrl = New UrlArgs(HttpUtility.UrlDecode(_urlLastDownload)).MainUrl
                     Catch ex As Exception
-                        mainUrl = New UrlArgs(_errorMessage).MainUrl
+                        mainUrl = New UrlArgs(_urlLastDownload).MainUrl
                     End Try
 
                     For Each url As String In siteUrls.Values
@@ -272,10 +272,10 @@ Partial Public Class Analyse115DownloadUrlForm
     ''' </summary>
     Private Property SourceUrl As String
         Get
-            Return _fileName
+            Return _sourceUrl
         End Get
         Set(ByVal value As String)
-            _fileName = value
+            _sourceUrl = value
             Dim index As Integer = value.IndexOf("")
             If index > 0 Then
                 _checkCode = value.Substring(0, index)

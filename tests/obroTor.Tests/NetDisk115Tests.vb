@@ -153,7 +153,7 @@ Public Class NetDisk115Tests
         Try
             Dim f As Object = Analyse(NetDiskSource.netDisk_115, Share("app.ipa", ""))
             Dim find = Function(name As String) CType(f, Form).Controls.Find(name, True)(0)
-            Assert.True(Ui.WaitUntil(Function() Ui.Field(Of String)(f, "_fileName") IsNot Nothing))
+            Assert.True(Ui.WaitUntil(Function() Ui.Field(Of String)(f, "_sourceUrl") IsNot Nothing))
             Threading.Thread.Sleep(500)
             ' No browser engine: the test hands LoginAndWait what RunAnalysis reads off a page asking for a code.
             Ui.Run(Sub()
@@ -161,7 +161,7 @@ Public Class NetDisk115Tests
                        Dim args As Object() = {"<form id=""verify-form"" action=""/115/s/app.ipa?x=1&amp;sign=ab12&amp;time=9"">", HtmlHelper.UploadSoftStatus.None}
                        CoreType().GetMethod("ParseDownloadUrls", BindingFlags.NonPublic Or BindingFlags.Instance).Invoke(f, args)
                        CoreType().GetField("_uploadStatus", BindingFlags.NonPublic Or BindingFlags.Instance).SetValue(f, args(1))
-                       CoreType().GetField("_isLoginRequired", BindingFlags.NonPublic Or BindingFlags.Instance).SetValue(f, True)
+                       CoreType().GetField("_pageAnalysed", BindingFlags.NonPublic Or BindingFlags.Instance).SetValue(f, True)
                    End Sub)
             Assert.True(Ui.WaitUntil(Function() find("btnGoToUrl").Enabled AndAlso find("picCheckCode").Visible))
             Ui.Run(Sub()
