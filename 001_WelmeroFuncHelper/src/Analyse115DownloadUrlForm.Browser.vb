@@ -16,17 +16,17 @@ Partial Public Class Analyse115DownloadUrlForm
     ''' Relies on _pageAnalysed being False on entry, since only VerifyAndWait resets it. The
     ''' returned dictionary is the _analyseResults instance itself, so a later Clear empties it too.
     ''' </summary>
-    Private Function LogoutAndWait(ByRef bIsLogout As Boolean, ByRef uploadsOftStatus As UploadSoftStatus, ByVal strTitle As String) As Dictionary(Of String, String)
+    Private Function LogoutAndWait(ByRef bIsLogout As Boolean, ByRef status As UploadSoftStatus, ByVal headersFormat As String) As Dictionary(Of String, String)
         Dim dicResult As New Dictionary(Of String, String)
         Me.SourceUrl = Me.Url
         _analyseResults.Clear()
         ' -1 means no status yet; an early return for _stopRequested or bIsClosed leaves
-        ' uploadsOftStatus untouched.
+        ' status untouched.
         _uploadStatus = -1
         If bIsLogout Then
             wbNavigate.Navigate(Me.SourceUrl)
         Else
-            wbNavigate.Navigate(RegularClass.GetInstance().Logout115Url, "", System.Text.Encoding.ASCII.GetBytes(String.Format(RegularClass.GetInstance().Logout115PostData, Me.SourceUrl)), String.Format(strTitle, "用户115"))
+            wbNavigate.Navigate(RegularClass.GetInstance().Logout115Url, "", System.Text.Encoding.ASCII.GetBytes(String.Format(RegularClass.GetInstance().Logout115PostData, Me.SourceUrl)), String.Format(headersFormat, "用户115"))
         End If
         Dim dt As DateTime = DateTime.Now
         Do While Not _pageAnalysed
@@ -39,23 +39,23 @@ Partial Public Class Analyse115DownloadUrlForm
             End If
         Loop
         dicResult = _analyseResults
-        uploadsOftStatus = _uploadStatus
+        status = _uploadStatus
         Return dicResult
     End Function
 
-    Private Function LoginAndWait(ByVal keyUser As KeyValuePair(Of String, String), ByRef bIsLogout As Boolean, ByRef uploadsOftStatus As UploadSoftStatus, ByVal strTitle As String) As Dictionary(Of String, String)
+    Private Function LoginAndWait(ByVal keyUser As KeyValuePair(Of String, String), ByRef isAccountFromUser As Boolean, ByRef status As UploadSoftStatus, ByVal headersFormat As String) As Dictionary(Of String, String)
         Dim dicResult As New Dictionary(Of String, String)
         Me.SourceUrl = Me.Url
         _uploadStatus = -1
         _verifySign = String.Empty
         picCheckCode.Image = Nothing
         _redirectedToSource = False
-        ' A supplied account sets bIsLogout True; otherwise one is asked for, and an empty key
+        ' A supplied account sets isAccountFromUser True; otherwise one is asked for, and an empty key
         ' cancels the whole parse.
         If Not String.IsNullOrEmpty(keyUser.Key) Then
-            bIsLogout = True
+            isAccountFromUser = True
         Else
-            bIsLogout = False
+            isAccountFromUser = False
             keyUser = Me.Get115Account()
         End If
         If String.IsNullOrEmpty(keyUser.Key) Then
@@ -64,7 +64,7 @@ Partial Public Class Analyse115DownloadUrlForm
         End If
         ' Account, password and return URL are URL-encoded before being placed in the UTF-8 form
         ' body.
-        wbNavigate.Navigate(RegularClass.GetInstance().Login115Url, "", System.Text.Encoding.UTF8.GetBytes(String.Format(RegularClass.GetInstance().Login115PostData, System.Web.HttpUtility.UrlEncode(keyUser.Key), System.Web.HttpUtility.UrlEncode(keyUser.Value), System.Web.HttpUtility.UrlEncode(Me.Url))), String.Format(strTitle, "用户115"))
+        wbNavigate.Navigate(RegularClass.GetInstance().Login115Url, "", System.Text.Encoding.UTF8.GetBytes(String.Format(RegularClass.GetInstance().Login115PostData, System.Web.HttpUtility.UrlEncode(keyUser.Key), System.Web.HttpUtility.UrlEncode(keyUser.Value), System.Web.HttpUtility.UrlEncode(Me.Url))), String.Format(headersFormat, "用户115"))
         Dim dt As DateTime = DateTime.Now
         Do While Not _pageAnalysed
             If Me._stopRequested Then Return dicResult
@@ -75,11 +75,11 @@ Partial Public Class Analyse115DownloadUrlForm
             End If
         Loop
         dicResult = _analyseResults
-        uploadsOftStatus = _uploadStatus
+        status = _uploadStatus
         Return dicResult
     End Function
 
-    Private Function VerifyAndWait(ByVal keyUser As KeyValuePair(Of String, String), ByRef bIsLogout As Boolean, ByRef uploadsOftStatus As UploadSoftStatus, ByVal strTitle As String) As Dictionary(Of String, String)
+    Private Function VerifyAndWait(ByVal keyUser As KeyValuePair(Of String, String), ByRef isAccountFromUser As Boolean, ByRef status As UploadSoftStatus, ByVal headersFormat As String) As Dictionary(Of String, String)
         Dim dicResult As New Dictionary(Of String, String)
         Me.SourceUrl = Me.Url
         _analyseResults.Clear()
@@ -88,7 +88,7 @@ Partial Public Class Analyse115DownloadUrlForm
         Me.ApplyView(Analyse115DownloadUrlForm.View.Analyse)
         ' Posts the user's trimmed captcha text together with the sign value taken from the
         ' captcha page.
-        wbNavigate.Navigate(Me.Url, "", System.Text.Encoding.UTF8.GetBytes(String.Format(RegularClass.GetInstance().VerifyPostString, txtInput.Text.Trim, Me._verifySign)), String.Format(strTitle, Me.SourceUrl))
+        wbNavigate.Navigate(Me.Url, "", System.Text.Encoding.UTF8.GetBytes(String.Format(RegularClass.GetInstance().VerifyPostString, txtInput.Text.Trim, Me._verifySign)), String.Format(headersFormat, Me.SourceUrl))
         Dim dt As DateTime = DateTime.Now
         Do While Not _pageAnalysed
             If Me._stopRequested Then Return dicResult
@@ -99,25 +99,25 @@ Partial Public Class Analyse115DownloadUrlForm
             End If
         Loop
         dicResult = _analyseResults
-        uploadsOftStatus = _uploadStatus
+        status = _uploadStatus
         Return dicResult
     End Function
 
-    Private Function ParseDownloadUrls(ByVal str115Html As String, ByRef uploadsOftStatus As UploadSoftStatus) As Dictionary(Of String, String)
+    Private Function ParseDownloadUrls(ByVal str115Html As String, ByRef status As UploadSoftStatus) As Dictionary(Of String, String)
         Dim dicResult As New Dictionary(Of String, String)
         If str115Html.Length = 0 Then Return dicResult
         ' Checks run in a fixed order (expired, missing, unreadable, captcha, link) and the first
         ' hit wins. A marker only counts at index > 0, not at the very start.
         If dicResult.Count = 0 AndAlso str115Html.IndexOf(RegularClass.GetInstance().OutDateString) > 0 Then
-            uploadsOftStatus = UploadSoftStatus.DeleteFromServer
+            status = UploadSoftStatus.DeleteFromServer
             Return dicResult
         End If
         If dicResult.Count = 0 AndAlso str115Html.IndexOf(RegularClass.GetInstance().NotExistString) > 0 Then
-            uploadsOftStatus = UploadSoftStatus.NotExist
+            status = UploadSoftStatus.NotExist
             Return dicResult
         End If
         If dicResult.Count = 0 AndAlso Not IsAnalysable(str115Html) Then
-            uploadsOftStatus = UploadSoftStatus.CannotAnalyse
+            status = UploadSoftStatus.CannotAnalyse
             Return dicResult
         End If
         Dim strRegular, strResult As String
@@ -167,7 +167,7 @@ Partial Public Class Analyse115DownloadUrlForm
             ' The captcha status is set only when both image and sign exist; otherwise the status
             ' stays as it was.
             If Not Me.picCheckCode.Image Is Nothing AndAlso Me._verifySign.Length > 0 Then
-                uploadsOftStatus = UploadSoftStatus.InputCheckCode
+                status = UploadSoftStatus.InputCheckCode
             End If
             Return dicResult
         End If
@@ -178,7 +178,7 @@ Partial Public Class Analyse115DownloadUrlForm
                 strResult = System.Web.HttpUtility.HtmlDecode(System.Web.HttpUtility.UrlDecode(dr("是否登录115判断").ToString))
                 If strResult.Trim.Length > 0 AndAlso Not dicResult.ContainsKey(Download115Type.Telecom.ToString) Then '电信1M是要免费的，所以每个IP只需要解析一个IP地址就行，即通过“1M免费解析”解析出来的地址，其它的地址不需要再解析，减轻115压力
                     dicResult.Add(Download115Type.Others.ToString, strResult)
-                    uploadsOftStatus = UploadSoftStatus.Analysed
+                    status = UploadSoftStatus.Analysed
                     ' Only the first non-blank match is kept.
                     Exit For
                 End If
@@ -206,17 +206,14 @@ Partial Public Class Analyse115DownloadUrlForm
     ''' <summary>
     ''' Cancel is set only after the form is disposed; otherwise the request is just logged.
     ''' </summary>
-    Private Sub HandleBrowserRequest(ByVal sender As Welmero.Components.tbWebBrowserEx, ByRef ppDisp As Object, ByRef Cancel As Boolean, ByVal flags As UInteger, ByVal targetFrameName As String, ByVal postData As String) Handles wbNavigate.NewWindow3
+    Private Sub OnBrowserNewWindow3(ByVal sender As Welmero.Components.tbWebBrowserEx, ByRef ppDisp As Object, ByRef Cancel As Boolean, ByVal flags As UInteger, ByVal targetFrameName As String, ByVal postData As String) Handles wbNavigate.NewWindow3
         Common.Log("不允许弹窗，被屏蔽的弹出窗口：" & postData)
         If Me.IsDisposed = True Then
             Cancel = True
         End If
     End Sub
 
-    ''' <summary>
-    ''' Handles the browser's NewWindow event, not form closing.
-    ''' </summary>
-    Private Sub OnFormClosing(o As Object, e As System.ComponentModel.CancelEventArgs) Handles wbNavigate.NewWindow
+    Private Sub OnBrowserNewWindow(o As Object, e As System.ComponentModel.CancelEventArgs) Handles wbNavigate.NewWindow
         Common.Log("不允许关闭web浏览器")
         If Me.IsDisposed = True Then
             e.Cancel = True
@@ -267,7 +264,7 @@ Partial Public Class Analyse115DownloadUrlForm
         End If
     End Sub
 
-    Private Sub OnAnalyseWorkDoWork(sender As Object, e As System.ComponentModel.DoWorkEventArgs) Handles bgwAnalyseContent.DoWork
+    Private Sub OnAnalyseContentDoWork(sender As Object, e As System.ComponentModel.DoWorkEventArgs) Handles bgwAnalyseContent.DoWork
         ' Exceptions are swallowed here; RunAnalysis logs its own.
         Try
             Dim strCurUrl As String = CStr(e.Argument)
@@ -320,13 +317,13 @@ Partial Public Class Analyse115DownloadUrlForm
         End If
     End Sub
 
-    Private Function GetPageHtml(ByVal bIsExpectedResult As Boolean) As String
+    Private Function GetPageHtml(ByVal wholeBody As Boolean) As String
         Dim strResult As String = String.Empty
         ' RunAnalysis runs on the worker thread, so the browser's document is read through Invoke
         ' on its own thread.
         If wbNavigate.InvokeRequired Then
-            strResult = CStr(wbNavigate.Invoke(New GetPageHtmlHandler(AddressOf GetPageHtml), bIsExpectedResult))
-        ElseIf bIsExpectedResult Then
+            strResult = CStr(wbNavigate.Invoke(New GetPageHtmlHandler(AddressOf GetPageHtml), wholeBody))
+        ElseIf wholeBody Then
             If wbNavigate.Document.Body IsNot Nothing Then
                 strResult = wbNavigate.Document.Body.InnerHtml
             End If

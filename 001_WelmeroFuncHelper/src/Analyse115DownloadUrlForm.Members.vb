@@ -181,7 +181,7 @@ Partial Public Class Analyse115DownloadUrlForm
         Return result
     End Function
 
-    Private Sub OnWebClientButtonClick(ByVal sender As Object, ByVal e As EventArgs)
+    Private Sub OnSiteButtonClick(ByVal sender As Object, ByVal e As EventArgs)
         _analyseUrl = CStr(CType(sender, Control).Tag)
         _isAnalysing = True
         FinishAnalyse()

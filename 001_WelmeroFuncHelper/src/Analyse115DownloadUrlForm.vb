@@ -8,10 +8,10 @@ Partial Public Class Analyse115DownloadUrlForm
     Private _currentView As View
     Private _finishOnEmptyResult As Boolean
 
-    Private Sub AddSiteButton(ByVal text As String, ByVal obj As Object)
-        Dim webClientButton As New tbButton()
-        With webClientButton
-            .Tag = obj
+    Private Sub AddSiteButton(ByVal text As String, ByVal mirrorUrl As Object)
+        Dim siteButton As New tbButton()
+        With siteButton
+            .Tag = mirrorUrl
             .BackColor = Color.Transparent
             .BindingForm = Nothing
             .Name = Guid.NewGuid().ToString("")
@@ -47,9 +47,9 @@ Partial Public Class Analyse115DownloadUrlForm
         End With
 
         ' Removing first keeps the click handler attached only once.
-        RemoveHandler webClientButton.Click, AddressOf OnWebClientButtonClick
-        AddHandler webClientButton.Click, AddressOf OnWebClientButtonClick
-        Me.pnlWebSite.Controls.Add(webClientButton)
+        RemoveHandler siteButton.Click, AddressOf OnSiteButtonClick
+        AddHandler siteButton.Click, AddressOf OnSiteButtonClick
+        Me.pnlWebSite.Controls.Add(siteButton)
     End Sub
 
     Private Sub ApplyView(ByVal targetView As View)
@@ -290,9 +290,9 @@ Partial Public Class Analyse115DownloadUrlForm
     ''' swallowed and the dictionary built so far is returned.
     ''' </summary>
     Public Function Analyse115DownloadUrlByNavigate(ByVal url As String, ByRef isAccountFromUser As Boolean, ByRef status As HtmlHelper.UploadSoftStatus) As Dictionary(Of String, String)
-        Dim loginPageUrl As String
+        Dim headersFormat As String
         Dim result As New Dictionary(Of String, String)
-        loginPageUrl = ""
+        headersFormat = ""
 
         Try
             Dim account As KeyValuePair(Of String, String) = IniSettingCommon.GetUser115Account()
@@ -301,13 +301,13 @@ Partial Public Class Analyse115DownloadUrlForm
             End If
 
             If result.Count = 0 Then
-                result = LoginAndWait(account, isAccountFromUser, status, loginPageUrl)
+                result = LoginAndWait(account, isAccountFromUser, status, headersFormat)
             End If
 
             ' Tests the field _uploadStatus, not the status out-parameter. Verification runs
             ' only if login gave nothing and WaitForCheckCode returns True.
             If result.Count = 0 AndAlso _uploadStatus = HtmlHelper.UploadSoftStatus.NeedVerifyCode AndAlso WaitForCheckCode() Then
-                result = VerifyAndWait(account, isAccountFromUser, status, loginPageUrl)
+                result = VerifyAndWait(account, isAccountFromUser, status, headersFormat)
             End If
 
             If result.Count = 0 Then
