@@ -240,8 +240,8 @@ Partial Public Class Analyse115DownloadUrlForm
     End Function
 
     Public Function GetRegCodePic(ByRef webBrowser As System.Windows.Forms.WebBrowser, ByVal imgID As String, ByVal imgSrc As String, ByVal imgAlt As String) As Image
-        Dim myVal As Object
-        Dim tmpImg As Object
+        Dim domDocument As Object
+        Dim controlRange As Object
         Dim i As Integer = -1
 
         ' The check is made on wbNavigate, not on the webBrowser argument. The call is re-run on
@@ -251,25 +251,25 @@ Partial Public Class Analyse115DownloadUrlForm
                                            imgID, imgSrc, imgAlt), Image)
         End If
         Try
-            myVal = webBrowser.Document.DomDocument
+            domDocument = webBrowser.Document.DomDocument
             ' The element is copied through the browser's clipboard command and read back, so
             ' whatever the user had on the clipboard is replaced and then cleared.
-            tmpImg = myVal.body.createControlRange()
-            Dim myObj As Object
+            controlRange = domDocument.body.createControlRange()
+            Dim imgElement As Object
             ' A non-zero length selects lookup by id.
             If imgID.Length Then
-                myObj = webBrowser.Document.All(imgID).DomElement
+                imgElement = webBrowser.Document.All(imgID).DomElement
             Else
                 i = GetPicIndex(webBrowser, imgSrc, imgAlt)
                 '因为imgID为空，有的页面会刷新两次，第一此图片没有加载完成，因此肯定是Index是-1   
                 If i <> -1 Then
-                    myObj = webBrowser.Document.Images(i).DomElement
+                    imgElement = webBrowser.Document.Images(i).DomElement
                 Else
                     Return Nothing
                 End If
             End If
-            tmpImg.add(myObj)
-            tmpImg.execCommand("Copy", False, Nothing)
+            controlRange.add(imgElement)
+            controlRange.execCommand("Copy", False, Nothing)
             GetRegCodePic = Clipboard.GetImage
             Clipboard.Clear()
         Catch ex As Exception

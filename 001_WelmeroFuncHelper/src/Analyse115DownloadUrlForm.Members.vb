@@ -40,7 +40,7 @@ Partial Public Class Analyse115DownloadUrlForm
     Public Property Url As String
 
     ''' <summary>The caller's task, handed back with the completion callback.</summary>
-    Public ReadOnly Property AnalyseUrl As MultiThreadDownloadItem
+    Public ReadOnly Property DownloadItem As MultiThreadDownloadItem
         Get
             Return _downloadItem
         End Get
@@ -107,7 +107,7 @@ Partial Public Class Analyse115DownloadUrlForm
         _stopRequested = True
         If _hasCompleteHandler AndAlso Not _completeNotified Then
             _completeNotified = True
-            RaiseEvent LoadCompleteAsyncAnalyseUrl(Me, Me.AnalyseUrl)
+            RaiseEvent LoadCompleteAsyncAnalyseUrl(Me, Me.DownloadItem)
         End If
     End Sub
 

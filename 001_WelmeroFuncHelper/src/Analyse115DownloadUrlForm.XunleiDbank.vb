@@ -19,7 +19,7 @@ Partial Public Class Analyse115DownloadUrlForm
         End If
         Try
             Dim i As Integer = 0
-            Dim j As Integer = CInt(webBrowser.Document.Images.Count) - 1
+            Dim j As Integer = webBrowser.Document.Images.Count - 1
             Dim img As Object
             While i <= j
                 img = webBrowser.Document.Images(i).DomElement

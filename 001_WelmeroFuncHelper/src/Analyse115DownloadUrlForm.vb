@@ -140,16 +140,14 @@ Partial Public Class Analyse115DownloadUrlForm
         result = Nothing
 
         Try
-            Dim allowAnalyse As Boolean = RegularClass.GetInstance().AllowAnalyse115
-            If Not allowAnalyse Then
+            If Not RegularClass.GetInstance().AllowAnalyse115 Then
                 StopAnalyse()
                 Return Nothing
             End If
 
-            Dim allowPage As Boolean = RegularClass.GetInstance().AllowAnalyse115Page
             ' The page method runs first; navigation with a login is only a fallback for a
             ' missing or empty page result.
-            If allowPage Then
+            If RegularClass.GetInstance().AllowAnalyse115Page Then
                 Common.Log("")
                 result = Analyse115DownloadUrlByPage(_analyseUrl)
             End If
@@ -209,7 +207,7 @@ Partial Public Class Analyse115DownloadUrlForm
                     _isAnalysing = True
                     CloseWithResult()
                 ElseIf ipsType <> Download115Type.Others.ToString() AndAlso siteUrls.ContainsKey(ipsType) Then
-                    _analyseUrl = siteUrls(ipsType.ToString())
+                    _analyseUrl = siteUrls(ipsType)
                     _isAnalysing = True
                     FinishAnalyse()
                 ElseIf _hasCompleteHandler AndAlso Not String.IsNullOrEmpty(_urlLastDownload) Then
