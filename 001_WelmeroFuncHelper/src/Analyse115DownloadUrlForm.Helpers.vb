@@ -74,9 +74,9 @@ Partial Public Class Analyse115DownloadUrlForm
     End Function
 
     Public Function GetCurrentIPS() As String
-        Dim myIPS As String = IniSettingCommon.GetISP
+        Dim isp As String = IniSettingCommon.GetISP
         ' A stored ISP is used as is; only an empty one triggers the online lookup.
-        If myIPS.Length <= 0 Then
+        If isp.Length <= 0 Then
             Dim strContent As String = Common.GetContentStringFromUrl(RegularClass.GetInstance().GetCurrentIPS, System.Text.Encoding.UTF8, 20000)
             If strContent.Length > 0 Then
                 ' A reply that does not parse leaves the result empty, so the lookup is retried on
@@ -89,19 +89,19 @@ Partial Public Class Analyse115DownloadUrlForm
                             objNode = jValue("dw")
                             If objNode IsNot Nothing Then
                                 If objNode.GetType Is GetType(JsonString) Then
-                                    myIPS = CType(objNode, JsonString).Value
+                                    isp = CType(objNode, JsonString).Value
                                 End If
                             End If
                             ' This is saved whenever "dw" exists, even when its value is not a
                             ' string, in which case the empty value is stored.
-                            IniSettingCommon.SetISP(myIPS)
+                            IniSettingCommon.SetISP(isp)
                         End If
                     End If
                 Catch ex As Exception
                 End Try
             End If
         End If
-        Return myIPS
+        Return isp
     End Function
 
     Private Function Get115Account() As KeyValuePair(Of String, String)
@@ -133,11 +133,11 @@ Partial Public Class Analyse115DownloadUrlForm
 
     Private Function PostAndDecode(ByVal url As String, ByVal param() As Byte) As String
         Dim result As String
-        Dim myByte() As Byte
-        myByte = GzipRequestBytes(url, param)
+        Dim replyBytes() As Byte
+        replyBytes = GzipRequestBytes(url, param)
         ' A failed request and an empty reply both come back as an empty string.
-        If myByte IsNot Nothing Then
-            result = System.Text.Encoding.UTF8.GetString(myByte)
+        If replyBytes IsNot Nothing Then
+            result = System.Text.Encoding.UTF8.GetString(replyBytes)
         Else
             result = String.Empty
         End If
