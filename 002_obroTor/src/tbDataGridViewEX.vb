@@ -58,9 +58,9 @@ Public Class tbDataGridViewEX
 
     Public Property _Device As Welmero.Device.iPhoneDevice
 
-    Public Sub SetInstallHelper(a0 As Welmero.Components.iPhoneInstallHelper)
+    Public Sub SetInstallHelper(installHelper As Welmero.Components.iPhoneInstallHelper)
         If _installHelper IsNot Nothing Then RemoveHandler _installHelper.InstallStateChanged, AddressOf OnInstallStateChanged
-        _installHelper = a0
+        _installHelper = installHelper
         If _installHelper IsNot Nothing Then AddHandler _installHelper.InstallStateChanged, AddressOf OnInstallStateChanged
     End Sub
 
@@ -97,14 +97,14 @@ Public Class tbDataGridViewEX
         Next
     End Sub
 
-    Public Sub RemoveItemByPackageInfo(a0 As List(Of Welmero.CoreFoundation.FileSharingPackageInfo))
+    Public Sub RemoveItemByPackageInfo(packages As List(Of Welmero.CoreFoundation.FileSharingPackageInfo))
         If IsDisposed Then Return
         If InvokeRequired Then
-            Invoke(New Action(Of List(Of FileSharingPackageInfo))(AddressOf RemoveItemByPackageInfo), a0)
+            Invoke(New Action(Of List(Of FileSharingPackageInfo))(AddressOf RemoveItemByPackageInfo), packages)
             Return
         End If
         Dim removed As Boolean = False
-        For Each pkg As FileSharingPackageInfo In a0
+        For Each pkg As FileSharingPackageInfo In packages
             Dim row As DataGridViewRow = FindRow(pkg.PackagePath)
             If row Is Nothing Then Continue For
             Rows.Remove(row)
