@@ -19,7 +19,7 @@ Public Class CoreDownloadHelper
     Private ThreadCoreDownloadUpdate As Thread
 
     Private mClassCoreDownload As Object = Nothing
-    Private CoreModuleFolder As String = String.Empty
+    Private CoreModuleFile As String = String.Empty
     Private TarDownloadFile As String = String.Empty  '主程序Package路径
     Private MainDownloadFile As String = String.Empty  '主程序Package路径
     Private HasNewVersion As Boolean = False
@@ -29,16 +29,16 @@ Public Class CoreDownloadHelper
 #Region "构造函数"
     Private Sub New()
         MainDownloadFile = Path.Combine(Folder.ObroTorFolder, "Core.zip")
-        CoreModuleFolder = Path.Combine(Folder.AppFolder, "CoreModule.r3")
+        CoreModuleFile = Path.Combine(Folder.AppFolder, "CoreModule.r3")
         Try
             If File.Exists(MainDownloadFile) Then
-                File.Copy(MainDownloadFile, CoreModuleFolder, True)
+                File.Copy(MainDownloadFile, CoreModuleFile, True)
             End If
             System.IO.File.Delete(MainDownloadFile)
         Catch
         End Try
 
-        If File.Exists(CoreModuleFolder) = False Then
+        If File.Exists(CoreModuleFile) = False Then
             Return
         End If
 
@@ -79,7 +79,7 @@ Public Class CoreDownloadHelper
                 Return blnResult
             End If
 
-            Dim dnfviClient As FileVersionInfo = FileVersionInfo.GetVersionInfo(CoreModuleFolder)
+            Dim dnfviClient As FileVersionInfo = FileVersionInfo.GetVersionInfo(CoreModuleFile)
             Dim newVersionStr As String = Me.GetNewVersionStr(dnfviClient.FileVersion)
 
             If newVersionStr.Length = 0 Then
@@ -141,11 +141,11 @@ Public Class CoreDownloadHelper
     End Function
 #Region "处理115视频地址"
     Public Function Analyse115DownloadUrlForm(ByVal source As NetDiskSource, ByVal item As MultiThreadDownloadItem, ByVal Language As LanguageInterface, ByVal frmOwner As System.Windows.Forms.Form) As Object
-        mClassCoreDownload = Utility.LoadClass(LoadAssmebly(Me.CoreModuleFolder), "Welmero.FuncHelper.Analyse115DownloadUrlForm", New Object() {source, item, Language, frmOwner})
+        mClassCoreDownload = Utility.LoadClass(LoadAssmebly(Me.CoreModuleFile), "Welmero.FuncHelper.Analyse115DownloadUrlForm", New Object() {source, item, Language, frmOwner})
         Return mClassCoreDownload
     End Function
     Public Function Analyse115DownloadUrlForm(ByVal source As NetDiskSource, ByVal strDownloadUrl As String, ByVal Language As LanguageInterface, ByVal frmOwner As System.Windows.Forms.Form, Optional ByVal urlLastDownload As String = "") As Object
-        mClassCoreDownload = Utility.LoadClass(LoadAssmebly(Me.CoreModuleFolder), "Welmero.FuncHelper.Analyse115DownloadUrlForm", New Object() {source, strDownloadUrl, Language, frmOwner, String.Empty, urlLastDownload})
+        mClassCoreDownload = Utility.LoadClass(LoadAssmebly(Me.CoreModuleFile), "Welmero.FuncHelper.Analyse115DownloadUrlForm", New Object() {source, strDownloadUrl, Language, frmOwner, String.Empty, urlLastDownload})
         Return mClassCoreDownload
     End Function
 #End Region
@@ -156,7 +156,7 @@ Public Class CoreDownloadHelper
     Private RegularObj As Object = Nothing
     Public Function RegularClass() As Object
         If RegularObj Is Nothing Then
-            RegularObj = tbCallSharedFunctionByName(LoadAssmebly(Me.CoreModuleFolder), "Welmero.CoreFoundation.RegularClass", "GetInstance", Nothing)
+            RegularObj = tbCallSharedFunctionByName(LoadAssmebly(Me.CoreModuleFile), "Welmero.CoreFoundation.RegularClass", "GetInstance", Nothing)
         End If
         Return RegularObj
     End Function
@@ -190,7 +190,7 @@ Public Class CoreDownloadHelper
 
 #Region "事件绑定"
     Public Sub LoadCompleteAsyncAnalyseUrlEvent(ByVal dllObject As Object, ByVal target As Object, ByVal method As String)
-        tbCallEvent(LoadAssmebly(Me.CoreModuleFolder), "Welmero.FuncHelper.Analyse115DownloadUrlForm", "LoadCompleteAsyncAnalyseUrl", dllObject, target, method)
+        tbCallEvent(LoadAssmebly(Me.CoreModuleFile), "Welmero.FuncHelper.Analyse115DownloadUrlForm", "LoadCompleteAsyncAnalyseUrl", dllObject, target, method)
     End Sub
 #End Region
 
