@@ -20,7 +20,7 @@ Public Class ApplePackageReader
     Private _isLoadComleted As Boolean
 
     Private sd As SoftManageDB
-    Private _hasAddNew As Boolean
+    Private _isQuerying As Boolean
     Private Shared objLock As Object = New Object()
     Private lstDirEx As List(Of String)
     Private lstWatchers As New List(Of FileSystemWatcher)
@@ -142,7 +142,7 @@ Public Class ApplePackageReader
         ' The flag is read under the lock that QueryPackages holds while it copies DictSofts, so
         ' the package waits for that enumeration instead of changing the dictionary during it.
         SyncLock objLock
-            If Me._hasAddNew Then
+            If Me._isQuerying Then
                 Return
             End If
         End SyncLock
@@ -165,24 +165,24 @@ Public Class ApplePackageReader
     ''' 移除软件包
     ''' </summary>
     Public Function RemovePackage(ByVal packInfo As FileSharingPackageInfo) As Object
-        Dim flag As Boolean = False
+        Dim removed As Boolean = False
         Dim lstPackages As List(Of FileSharingPackageInfo)
 
         lstPackages = New List(Of FileSharingPackageInfo)
         lstPackages.Add(packInfo)
-        flag = Me.RemovePackage(lstPackages)
+        removed = Me.RemovePackage(lstPackages)
         lstPackages.Clear()
         lstPackages = Nothing
 
         ' The Boolean result is boxed, since this overload returns Object.
-        Return flag
+        Return removed
     End Function
 
     ''' <summary>
     ''' 移除包裹
     ''' </summary>
     Public Function RemovePackage(ByVal lstPackages As List(Of FileSharingPackageInfo)) As Boolean
-        Dim flag As Boolean = False
+        Dim removed As Boolean = False
         For Each package As FileSharingPackageInfo In lstPackages
             Dim key As String = ""
             ' A package with neither identifier nor name gets an empty key and is never removed.
@@ -198,7 +198,7 @@ Public Class ApplePackageReader
             SyncLock objLock
                 If key.Length > 0 AndAlso Me.DictSofts.ContainsKey(key) Then
                     Me.DictSofts.Remove(key)
-                    flag = True
+                    removed = True
                 End If
             End SyncLock
         Next
@@ -206,7 +206,7 @@ Public Class ApplePackageReader
         ' Raised with the whole input list, even when no entry matched.
         RaiseEvent PackageRemoved(lstPackages)
 
-        Return flag
+        Return removed
     End Function
 
     Private Sub WatchFolder(ByVal path As String)
@@ -292,21 +292,19 @@ Public Class ApplePackageReader
 
         Try
             Me.threadPackHandler = New Thread(AddressOf LoadPackages)
-            Dim th As Thread = Me.threadPackHandler
-            th.IsBackground = True
-            th.Start()
-            th = Nothing
+            Me.threadPackHandler.IsBackground = True
+            Me.threadPackHandler.Start()
         Catch ex As Exception
         End Try
     End Sub
 
     Private Function QueryPackages(ByVal queryType As PackageQueryType) As Object
-        Dim updateTaskObj As Object = New Object()
+        Dim result As Object = New Object()
 
         ' Holds the lock for the whole enumeration below, so AddPackage, removals and reloads wait
         ' for it. The flag is cleared after the Select, so an exception in a case would leave it set.
         SyncLock objLock
-            _hasAddNew = True
+            _isQuerying = True
 
         Select Case queryType
             Case PackageQueryType.All
@@ -314,7 +312,7 @@ Public Class ApplePackageReader
                 For Each packInfo As FileSharingPackageInfo In DictSofts.Values
                     lst.Add(packInfo)
                 Next
-                updateTaskObj = lst
+                result = lst
                 lst = Nothing
 
             Case PackageQueryType.ExceptiTunes
@@ -331,7 +329,7 @@ Public Class ApplePackageReader
                     End If
                     sb.Remove(0, sb.Length)
                 Next
-                updateTaskObj = lst
+                result = lst
                 lst = Nothing
 
             Case PackageQueryType.GroupBySource
@@ -353,13 +351,13 @@ Public Class ApplePackageReader
 
                 dict.Add(PackageSource.iTunes.ToString(), lstiTunesApp)
                 dict.Add(PackageSource.Others.ToString(), lstOtherApp)
-                updateTaskObj = dict
+                result = dict
         End Select
 
-            _hasAddNew = False
+            _isQuerying = False
         End SyncLock
 
-        Return updateTaskObj
+        Return result
     End Function
 
     Private Sub LoadPackages()
@@ -384,8 +382,7 @@ Public Class ApplePackageReader
                 Me.DictSofts = New Dictionary(Of String, FileSharingPackageInfo)
             End SyncLock
             Dim lstDir As List(Of String) = Me.GetDownloadFolders()
-            Dim lstNewManStoreFolder As New List(Of String)
-            Dim computer As Devices.Computer = My.Computer
+            Dim lstPackageFiles As New List(Of String)
 
             For Each folderPath As String In lstDir
                 Try
@@ -394,7 +391,7 @@ Public Class ApplePackageReader
                         ' Only top-level files matching the two patterns are found; a pattern that is
                         ' Nothing is left out, and with none every file is read. A folder that fails
                         ' is logged and skipped.
-                        lstNewManStoreFolder.AddRange(computer.FileSystem.GetFiles(folderPath, FileIO.SearchOption.SearchTopLevelOnly, {HiddenStrings.Table.GetString(594), HiddenStrings.Table.GetString(608)}.Where(Function(p) p IsNot Nothing).ToArray()))
+                        lstPackageFiles.AddRange(My.Computer.FileSystem.GetFiles(folderPath, FileIO.SearchOption.SearchTopLevelOnly, {HiddenStrings.Table.GetString(594), HiddenStrings.Table.GetString(608)}.Where(Function(p) p IsNot Nothing).ToArray()))
                     End If
                 Catch ex As Exception
                     Common.Log("加载包裹中获取到的文件夹" + ex.Message)
@@ -403,7 +400,7 @@ Public Class ApplePackageReader
 
             Dim packageCount As Integer = 0
 
-            For Each file As String In lstNewManStoreFolder
+            For Each file As String In lstPackageFiles
                 Dim packInfo As FileSharingPackageInfo = Nothing
                 Try
                     packInfo = PackageInfoReader.GetPackageInfo(file)
@@ -418,7 +415,7 @@ Public Class ApplePackageReader
                         Me.AddToDict(packInfo)
                         packageCount += 1
 
-                        RaiseEvent PackageReload(packInfo, packageCount, lstNewManStoreFolder.Count)
+                        RaiseEvent PackageReload(packInfo, packageCount, lstPackageFiles.Count)
                     Else
                         ' Counted without an event so the index still moves toward the total.
                         packageCount += 1
@@ -433,8 +430,8 @@ Public Class ApplePackageReader
                 Me._isLoadComleted = True
             End If
             Me._isLoaded = True
-            lstNewManStoreFolder.Clear()
-            lstNewManStoreFolder = Nothing
+            lstPackageFiles.Clear()
+            lstPackageFiles = Nothing
             lstDir.Clear()
             lstDir = Nothing
         Catch err As Exception
@@ -457,25 +454,25 @@ Public Class ApplePackageReader
     ''' Returns False when the key is empty or already present. The first package with a given key
     ''' is kept.
     ''' </summary>
-    Private Function AddToDict(ByRef e As FileSharingPackageInfo) As Boolean
-        Dim flag As Boolean = False
+    Private Function AddToDict(ByRef package As FileSharingPackageInfo) As Boolean
+        Dim added As Boolean = False
         Dim key As String = ""
-        Dim identifier As String = e.Identifier
+        Dim identifier As String = package.Identifier
 
         If identifier.Length > 0 Then
-            key = identifier + HiddenStrings.Table.GetString(632) + e.Version + HiddenStrings.Table.GetString(638) + e.PackagePath
-        ElseIf e.Name.Length > 0 Then
-            key = e.Name + HiddenStrings.Table.GetString(644) + e.Version + HiddenStrings.Table.GetString(650) + e.PackagePath
+            key = identifier + HiddenStrings.Table.GetString(632) + package.Version + HiddenStrings.Table.GetString(638) + package.PackagePath
+        ElseIf package.Name.Length > 0 Then
+            key = package.Name + HiddenStrings.Table.GetString(644) + package.Version + HiddenStrings.Table.GetString(650) + package.PackagePath
         End If
 
         SyncLock objLock
             If key.Length > 0 AndAlso Not Me.DictSofts.ContainsKey(key) Then
-                Me.DictSofts.Add(key, e)
-                flag = True
+                Me.DictSofts.Add(key, package)
+                added = True
             End If
         End SyncLock
 
-        Return flag
+        Return added
     End Function
 
     Public Sub AddNewFolders(ByVal lstFolders As List(Of String))
@@ -493,21 +490,20 @@ Public Class ApplePackageReader
         Me.threadAddNewPacks.Start(lstFolders)
     End Sub
 
-    Private Sub LoadNewFolders(ByVal e As Object)
+    Private Sub LoadNewFolders(ByVal folders As Object)
         Dim packInfo As FileSharingPackageInfo = Nothing
         Try
             ' Each path is looked up in lstDirEx as given, not trimmed. Folders are
             ' watched for deletions even if they do not exist yet, though WatchFolder ignores
             ' missing ones.
-            For Each folderPath As String In DirectCast(e, List(Of String))
+            For Each folderPath As String In DirectCast(folders, List(Of String))
                 If folderPath.Length > 0 AndAlso Not Me.lstDirEx.Contains(folderPath) Then
                     Me.WatchFolder(folderPath)
                     Dim lstFile As New List(Of String)
-                    Dim computer As Devices.Computer = My.Computer
 
                     Try
                         If Directory.Exists(folderPath) Then
-                            lstFile.AddRange(computer.FileSystem.GetFiles(folderPath, FileIO.SearchOption.SearchTopLevelOnly, {HiddenStrings.Table.GetString(656), HiddenStrings.Table.GetString(670)}.Where(Function(p) p IsNot Nothing).ToArray()))
+                            lstFile.AddRange(My.Computer.FileSystem.GetFiles(folderPath, FileIO.SearchOption.SearchTopLevelOnly, {HiddenStrings.Table.GetString(656), HiddenStrings.Table.GetString(670)}.Where(Function(p) p IsNot Nothing).ToArray()))
                         End If
                     Catch ex As Exception
                         Common.Log("AddNewFolders函数发生错误:" + ex.Message)
