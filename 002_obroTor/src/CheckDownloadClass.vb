@@ -82,9 +82,7 @@ Public Class CheckDownloadClass
                                               ByVal pInfo As PackageInfo) As MultiThreadDownloadItemInfo
 
         ' pInfo is read outside any Try, so Nothing here throws to the caller.
-        Dim downladInfo As MultiThreadDownloadItemInfo = GetNewDownloadInfo(url, pInfo.Identifier, pInfo.Version, pInfo.Name, strUrlId, strLoadId)
-
-        Return downladInfo
+        Return GetNewDownloadInfo(url, pInfo.Identifier, pInfo.Version, pInfo.Name, strUrlId, strLoadId)
     End Function
     Public Shared Function GetNewDownloadInfo(ByVal url As String, _
                                               ByVal softSKU As String, _
@@ -93,9 +91,7 @@ Public Class CheckDownloadClass
                                               ByVal strUrlId As String, _
                                               ByVal strLoadId As String) As MultiThreadDownloadItemInfo
 
-        Dim newDownloadInfo As MultiThreadDownloadItemInfo = GetNewDownloadInfo(url, softSKU, softVersion, softName, strUrlId, strLoadId, "", "")
-
-        Return newDownloadInfo
+        Return GetNewDownloadInfo(url, softSKU, softVersion, softName, strUrlId, strLoadId, "", "")
     End Function
     Public Shared Function GetNewDownloadInfo(ByVal url As String, _
                                               ByVal softSKU As String, _
@@ -105,9 +101,7 @@ Public Class CheckDownloadClass
                                               ByVal strLoadId As String, _
                                               ByVal strSourceUrl As String) As MultiThreadDownloadItemInfo
 
-        Dim newDownloadInfo As MultiThreadDownloadItemInfo = GetNewDownloadInfo(url, softSKU, softVersion, softName, strUrlId, strLoadId, "", strSourceUrl)
-
-        Return newDownloadInfo
+        Return GetNewDownloadInfo(url, softSKU, softVersion, softName, strUrlId, strLoadId, "", strSourceUrl)
     End Function
     Public Shared Function GetNewDownloadInfo(ByVal listUrl As List(Of KeyValuePair(Of String, String)), _
                                               ByVal strUrlId As String, _
@@ -117,9 +111,7 @@ Public Class CheckDownloadClass
 
         ' The url is passed as empty, so only listUrl supplies addresses; an empty list yields
         ' Nothing.
-        Dim newDownloadInfo As MultiThreadDownloadItemInfo = GetNewDownloadInfo("", "", "", "", strUrlId, strLoadId, "", soureUrl, strCategory, listUrl, False, taskSource)
-
-        Return newDownloadInfo
+        Return GetNewDownloadInfo("", "", "", "", strUrlId, strLoadId, "", soureUrl, strCategory, listUrl, False, taskSource)
     End Function
 
     ''' <param name="url">下载地址</param>
@@ -139,9 +131,7 @@ Public Class CheckDownloadClass
                                               ByVal strCookie As String,
                                               ByVal strSourceUrl As String) As MultiThreadDownloadItemInfo
 
-        Dim newDownloadInfo As MultiThreadDownloadItemInfo = GetNewDownloadInfo(url, softSKU, softVersion, softName, strUrlId, strLoadId, strCookie, strSourceUrl, "", New List(Of KeyValuePair(Of String, String)), False)
-
-        Return newDownloadInfo
+        Return GetNewDownloadInfo(url, softSKU, softVersion, softName, strUrlId, strLoadId, strCookie, strSourceUrl, "", New List(Of KeyValuePair(Of String, String)), False)
     End Function
     ''' <param name="url">下载地址</param>
     ''' <param name="softSKU">软件英文名称</param>
@@ -162,9 +152,7 @@ Public Class CheckDownloadClass
                                               ByVal strCategory As String, _
                                               ByVal listUrl As List(Of KeyValuePair(Of String, String))) As MultiThreadDownloadItemInfo
 
-        Dim newDownloadInfo As MultiThreadDownloadItemInfo = GetNewDownloadInfo(url, softSKU, softVersion, softName, strUrlId, strLoadId, strCookie, strSourceUrl, strCategory, listUrl, False)
-
-        Return newDownloadInfo
+        Return GetNewDownloadInfo(url, softSKU, softVersion, softName, strUrlId, strLoadId, strCookie, strSourceUrl, strCategory, listUrl, False)
     End Function
     Public Shared Function GetNewDownloadInfo(ByVal url As String, _
                                               ByVal softSKU As String, _

@@ -21,9 +21,7 @@ Public Class ProcForm
     Protected Overrides Sub WndProc(ByRef m As Message)
         Const WM_COPYDATA As Integer = &H4A
         If m.Msg = WM_COPYDATA AndAlso CInt(m.WParam) = &HF120 Then
-            Dim tType As Type = GetType(COPYDATASTRUCT)
-            Dim rst As Object = m.GetLParam(tType)
-            Dim ds As COPYDATASTRUCT = CType(rst, COPYDATASTRUCT)
+            Dim ds As COPYDATASTRUCT = CType(m.GetLParam(GetType(COPYDATASTRUCT)), COPYDATASTRUCT)
             Me.frmMain.ProcessAutoInstallArgs(ds.lpData, True, True, False)
         Else
             Call MyBase.WndProc(m)
