@@ -112,25 +112,25 @@ Public Class iPhoneDeviceHelper
 
             Dim sourceString As String = "Depends:"
             Dim subString As String = ""
-            Dim endPos As Integer = -1
-            Dim beginPos As Integer = -1
-            endPos = strControl.IndexOf(sourceString)
-            While endPos >= 0
+            Dim blockStart As Integer = -1
+            Dim nextBlockStart As Integer = -1
+            blockStart = strControl.IndexOf(sourceString)
+            While blockStart >= 0
                 subString = ""
-                beginPos = strControl.IndexOf(sourceString, endPos + 1)
-                If beginPos > endPos Then
+                nextBlockStart = strControl.IndexOf(sourceString, blockStart + 1)
+                If nextBlockStart > blockStart Then
 
                     ' Each block runs from one "Depends:" up to one character before the next
                     ' "Depends:"; the last block runs to the end of the text.
-                    subString = strControl.Substring(endPos, beginPos - 1 - endPos)
+                    subString = strControl.Substring(blockStart, nextBlockStart - 1 - blockStart)
 
                 Else
-                    subString = strControl.Substring(endPos)
+                    subString = strControl.Substring(blockStart)
 
                 End If
                 ' The next search starts at the following block, and the loop ends once no later
                 ' "Depends:" is found.
-                endPos = beginPos
+                blockStart = nextBlockStart
 
                 If subString <> "" Then
                     Dim strStatus As String = ReadContent(subString, "Status:")
