@@ -62,13 +62,13 @@ Public Class iPhoneDeviceHelper
             Dim isJailbreak As Boolean = device.Jailbreaked
             For Each pInfo As FileSharingPackageInfo In dicInstalledApps.Values
                 '选中jalibreak状态下，禁止显示非文件共享。或取消不支持文件共享（iTunes认为的）的
-                If isJailbreak AndAlso Not DirectCast(pInfo, PackageInfo).UIFileSharingEnabled Then
+                If isJailbreak AndAlso Not pInfo.UIFileSharingEnabled Then
                     Continue For
                 End If
 
                 ' This filter also applies on devices that are not jailbroken when the caller asks
                 ' for file-sharing items only.
-                If isFileSharingItemOnly AndAlso Not DirectCast(pInfo, PackageInfo).UIFileSharingEnabled Then
+                If isFileSharingItemOnly AndAlso Not pInfo.UIFileSharingEnabled Then
                     Continue For
                 End If
 
@@ -200,7 +200,7 @@ Public Class iPhoneDeviceHelper
     Public Shared Function CheckPackageIsInstalled(ByVal pInfo As PackageInfo, ByVal dictInstallApps As Dictionary(Of String, FileSharingPackageInfo)) As Boolean
         CheckPackageIsInstalled = False
         ' The version match here is exact and case-sensitive.
-        If dictInstallApps.ContainsKey(pInfo.Identifier) AndAlso DirectCast(dictInstallApps(pInfo.Identifier), PackageInfo).Version = pInfo.Version Then
+        If dictInstallApps.ContainsKey(pInfo.Identifier) AndAlso dictInstallApps(pInfo.Identifier).Version = pInfo.Version Then
 
             CheckPackageIsInstalled = True
         End If
