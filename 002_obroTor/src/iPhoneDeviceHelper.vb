@@ -62,13 +62,13 @@ Public Class iPhoneDeviceHelper
             Dim isJailbreak As Boolean = device.Jailbreaked
             For Each pInfo As FileSharingPackageInfo In dicInstalledApps.Values
                 '选中jalibreak状态下，禁止显示非文件共享。或取消不支持文件共享（iTunes认为的）的
-                If isJailbreak AndAlso Not DirectCast(pInfo, PackageInfo).UIFileSharingEnabled Then
+                If isJailbreak AndAlso Not pInfo.UIFileSharingEnabled Then
                     Continue For
                 End If
 
                 ' This filter also applies on devices that are not jailbroken when the caller asks
                 ' for file-sharing items only.
-                If isFileSharingItemOnly AndAlso Not DirectCast(pInfo, PackageInfo).UIFileSharingEnabled Then
+                If isFileSharingItemOnly AndAlso Not pInfo.UIFileSharingEnabled Then
                     Continue For
                 End If
 
@@ -112,25 +112,25 @@ Public Class iPhoneDeviceHelper
 
             Dim sourceString As String = "Depends:"
             Dim subString As String = ""
-            Dim endPos As Integer = -1
-            Dim beginPos As Integer = -1
-            endPos = strControl.IndexOf(sourceString)
-            While endPos >= 0
+            Dim blockStart As Integer = -1
+            Dim nextBlockStart As Integer = -1
+            blockStart = strControl.IndexOf(sourceString)
+            While blockStart >= 0
                 subString = ""
-                beginPos = strControl.IndexOf(sourceString, endPos + 1)
-                If beginPos > endPos Then
+                nextBlockStart = strControl.IndexOf(sourceString, blockStart + 1)
+                If nextBlockStart > blockStart Then
 
                     ' Each block runs from one "Depends:" up to one character before the next
                     ' "Depends:"; the last block runs to the end of the text.
-                    subString = strControl.Substring(endPos, beginPos - 1 - endPos)
+                    subString = strControl.Substring(blockStart, nextBlockStart - 1 - blockStart)
 
                 Else
-                    subString = strControl.Substring(endPos)
+                    subString = strControl.Substring(blockStart)
 
                 End If
                 ' The next search starts at the following block, and the loop ends once no later
                 ' "Depends:" is found.
-                endPos = beginPos
+                blockStart = nextBlockStart
 
                 If subString <> "" Then
                     Dim strStatus As String = ReadContent(subString, "Status:")
@@ -200,7 +200,7 @@ Public Class iPhoneDeviceHelper
     Public Shared Function CheckPackageIsInstalled(ByVal pInfo As PackageInfo, ByVal dictInstallApps As Dictionary(Of String, FileSharingPackageInfo)) As Boolean
         CheckPackageIsInstalled = False
         ' The version match here is exact and case-sensitive.
-        If dictInstallApps.ContainsKey(pInfo.Identifier) AndAlso DirectCast(dictInstallApps(pInfo.Identifier), PackageInfo).Version = pInfo.Version Then
+        If dictInstallApps.ContainsKey(pInfo.Identifier) AndAlso dictInstallApps(pInfo.Identifier).Version = pInfo.Version Then
 
             CheckPackageIsInstalled = True
         End If
