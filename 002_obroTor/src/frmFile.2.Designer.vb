@@ -1,4 +1,0 @@
-Partial Class frmFile
-    Inherits obroTor.frmFileBase
-
-End Class
