@@ -7,10 +7,10 @@ Partial Public Class frmFile
     Inherits frmFileBase
 
 #Region "私有成员"
-    Private vdgyqJSxC0 As Boolean
-    Private fm As tbListView
-    Private SOCyYYg483 As String
-    Private deXyAlvElU As String
+    Private mIsUserExpand As Boolean
+    Private mFileListView As tbListView
+    Private mFileSharingRootPath As String
+    Private mAfcAppIdentifier As String
 #End Region
 
 #Region "方法"
@@ -22,11 +22,11 @@ Partial Public Class frmFile
             Return result
         End If
         path = Me.tvwLeft.SelectedNode.Name
-        If path <> Me.SOCyYYg483 Then
-            Me.fm.AllowDrop = True
+        If path <> Me.mFileSharingRootPath Then
+            Me.mFileListView.AllowDrop = True
             Return result
         End If
-        Me.fm.AllowDrop = False
+        Me.mFileListView.AllowDrop = False
         result = False
         Return result
     End Function
@@ -43,7 +43,7 @@ Partial Public Class frmFile
             Return result
         End If
         Dim text As String = value.Substring(0, num)
-        If Not Me.r8dytqHAD2.ContainsKey(text) Then
+        If Not Me.mAppPackages.ContainsKey(text) Then
             Return result
         End If
         result = result.Replace(text, HiddenStrings.Table.GetString(18854))
@@ -52,7 +52,7 @@ Partial Public Class frmFile
 
     ''' <summary>
     ''' Climbs from the node toward the root and returns the first name that is a key of
-    ''' r8dytqHAD2. Reaching the node named SOCyYYg483, or passing the root, yields an empty
+    ''' mAppPackages. Reaching the node named mFileSharingRootPath, or passing the root, yields an empty
     ''' string, so such nodes belong to no app.
     ''' </summary>
     Private Function GetNodeIdentifier(ByVal node As TreeNode) As String
@@ -61,16 +61,16 @@ Partial Public Class frmFile
         Do
             If nodeCurrent.Tag IsNot Nothing AndAlso TypeOf nodeCurrent.Tag Is TreeNodeType Then
                 ' A node whose TreeNodeType tag equals 17 holds a FileSharingType name rather
-                ' than an identifier, so it is translated through KC1yrRxpdX before the
+                ' than an identifier, so it is translated through mTypeAppIdentifiers before the
                 ' lookup.
                 If CInt(nodeCurrent.Tag) = 17 Then
                     mName = Me.GetFileSharingTypeName(mName)
                 End If
             End If
-            If Me.r8dytqHAD2.ContainsKey(mName) Then
+            If Me.mAppPackages.ContainsKey(mName) Then
                 Return mName
             End If
-            If mName = Me.SOCyYYg483 Then
+            If mName = Me.mFileSharingRootPath Then
                 mName = ""
                 Return mName
             End If
@@ -89,9 +89,9 @@ Partial Public Class frmFile
     ''' </summary>
     Private Function GetFileSharingTypeName(ByVal dev As String) As String
         Dim result As String = ""
-        For Each fsType As FileSharingType In Me.KC1yrRxpdX.Keys
+        For Each fsType As FileSharingType In Me.mTypeAppIdentifiers.Keys
             If dev = fsType.ToString() Then
-                result = Me.KC1yrRxpdX(fsType)
+                result = Me.mTypeAppIdentifiers(fsType)
                 Exit For
             End If
         Next
@@ -107,11 +107,11 @@ Partial Public Class frmFile
         If mIdentifier.Length <= 0 Then
             Return
         End If
-        If Me.deXyAlvElU = mIdentifier Then
+        If Me.mAfcAppIdentifier = mIdentifier Then
             Return
         End If
-        Me.deXyAlvElU = mIdentifier
-        Me.miTunesFileSharingAfc = Me.mDevice.GetAfcByFileSharing(Me.deXyAlvElU, HouseArrestType.Documents)
+        Me.mAfcAppIdentifier = mIdentifier
+        Me.miTunesFileSharingAfc = Me.mDevice.GetAfcByFileSharing(Me.mAfcAppIdentifier, HouseArrestType.Documents)
     End Sub
 
     ''' <summary>
@@ -123,18 +123,18 @@ Partial Public Class frmFile
             Me.Invoke(New ThreadStart(AddressOf Me.LoadAppIcons))
             Return
         End If
-        If Me.r8dytqHAD2 Is Nothing Then
+        If Me.mAppPackages Is Nothing Then
             Return
         End If
-        If Me.r8dytqHAD2.Count <= 0 Then
+        If Me.mAppPackages.Count <= 0 Then
             Return
         End If
-        For Each fileSharingPackageInfo As FileSharingPackageInfo In Me.r8dytqHAD2.Values
-            If fileSharingPackageInfo.AppIcon IsNot Nothing AndAlso Not Me.fk.Images.ContainsKey(fileSharingPackageInfo.Identifier) Then
-                Me.fk.Images.Add(fileSharingPackageInfo.Identifier, fileSharingPackageInfo.AppIcon)
+        For Each fileSharingPackageInfo As FileSharingPackageInfo In Me.mAppPackages.Values
+            If fileSharingPackageInfo.AppIcon IsNot Nothing AndAlso Not Me.mSmallImages.Images.ContainsKey(fileSharingPackageInfo.Identifier) Then
+                Me.mSmallImages.Images.Add(fileSharingPackageInfo.Identifier, fileSharingPackageInfo.AppIcon)
             End If
-            If fileSharingPackageInfo.AppSmallIcon IsNot Nothing AndAlso Not Me.fl.Images.ContainsKey(fileSharingPackageInfo.Identifier) Then
-                Me.fl.Images.Add(fileSharingPackageInfo.Identifier, fileSharingPackageInfo.AppSmallIcon)
+            If fileSharingPackageInfo.AppSmallIcon IsNot Nothing AndAlso Not Me.mLargeImages.Images.ContainsKey(fileSharingPackageInfo.Identifier) Then
+                Me.mLargeImages.Images.Add(fileSharingPackageInfo.Identifier, fileSharingPackageInfo.AppSmallIcon)
             End If
         Next
     End Sub
@@ -152,15 +152,15 @@ Partial Public Class frmFile
     End Sub
 
     ''' <summary>
-    ''' The indexer throws if fo has no entry in KC1yrRxpdX. Keys are unique, so at most one
+    ''' The indexer throws if mCurrentSharingType has no entry in mTypeAppIdentifiers. Keys are unique, so at most one
     ''' package matches, and Nothing is returned when none does.
     ''' </summary>
     Private Function GetCurrentPackageInfo() As FileSharingPackageInfo
         Dim result As FileSharingPackageInfo = Nothing
-        Dim text As String = Me.KC1yrRxpdX(Me.fo)
-        For Each key As String In Me.r8dytqHAD2.Keys
+        Dim text As String = Me.mTypeAppIdentifiers(Me.mCurrentSharingType)
+        For Each key As String In Me.mAppPackages.Keys
             If key = text Then
-                result = Me.r8dytqHAD2(key)
+                result = Me.mAppPackages(key)
             End If
         Next
         Return result
@@ -220,7 +220,7 @@ Partial Public Class frmFile
     End Function
 
     Public Overrides Function IsLargeIcon() As Boolean
-        Return Me.OR9yXtb6tH = View.LargeIcon
+        Return Me.mCurrentView = View.LargeIcon
     End Function
 
     Private Function GotoPath(ByVal path As String) As Boolean
@@ -279,9 +279,9 @@ Partial Public Class frmFile
             ' The flag is false only while this Expand call runs and is set back right after,
             ' so code reading it can tell this expansion came from here.
             If Not nodeSelected.IsExpanded Then
-                Me.vdgyqJSxC0 = False
+                Me.mIsUserExpand = False
                 nodeSelected.Expand()
-                Me.vdgyqJSxC0 = True
+                Me.mIsUserExpand = True
             End If
             nodeFound.EnsureVisible()
             Me.tvwLeft.SelectedNode = nodeFound

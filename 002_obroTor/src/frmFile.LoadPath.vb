@@ -6,12 +6,12 @@ Imports Welmero.CoreFoundation
 Partial Public Class frmFile
     Inherits frmFileBase
 
-    Private BNqyBl1ZrM As Dictionary(Of String, Thread)
-    Private OR9yXtb6tH As View
-    Private fk As ImageList
-    Private qgsy0V7lpW As ImageList
-    Private hddyTDbQa9 As ImageList
-    Private VnWy8H4Ep4 As View
+    Private mLoadThreadsByPath As Dictionary(Of String, Thread)
+    Private mCurrentView As View
+    Private mSmallImages As ImageList
+    Private mTreeSmallImages As ImageList
+    Private mTreeLargeImages As ImageList
+    Private mIconView As View
 
     ''' <summary>
     ''' Renames app folder nodes, and their list items when details are loaded, to display names
@@ -109,14 +109,14 @@ Partial Public Class frmFile
         End If
         ' Only the small list is checked, so both lists must always gain the same key together.
         ' Small icons use the path as key and large ones use path & "_tree".
-        If Not fk.Images.ContainsKey(path) Then
+        If Not mSmallImages.Images.ContainsKey(path) Then
             ' isDirectory is a string converted with CBool, so it must hold "True", "False" or a
             ' number. Any other text throws InvalidCastException.
             Dim icon As System.Drawing.Icon = SystemIcon.GetFileIcon(path, False, CBool(isDirectory))
             Dim largeIcon As System.Drawing.Icon = SystemIcon.GetFileIcon(path, True, CBool(isDirectory))
-            Dim largeImage As Image = New Bitmap(largeIcon.ToBitmap, fl.ImageSize)
-            fk.Images.Add(path, icon)
-            fl.Images.Add(path & "_tree", largeImage)
+            Dim largeImage As Image = New Bitmap(largeIcon.ToBitmap, mLargeImages.ImageSize)
+            mSmallImages.Images.Add(path, icon)
+            mLargeImages.Images.Add(path & "_tree", largeImage)
         End If
     End Sub
 
@@ -132,12 +132,12 @@ Partial Public Class frmFile
         End If
         ' The same caching rule applies to the second pair of lists. The small list is keyed by
         ' path and the large list by path & "_tree".
-        If Not qgsy0V7lpW.Images.ContainsKey(path) Then
+        If Not mTreeSmallImages.Images.ContainsKey(path) Then
             Dim icon As System.Drawing.Icon = SystemIcon.GetFileIcon(path, False, CBool(isDirectory))
             Dim largeIcon As System.Drawing.Icon = SystemIcon.GetFileIcon(path, True, CBool(isDirectory))
-            Dim largeImage As Image = New Bitmap(largeIcon.ToBitmap, hddyTDbQa9.ImageSize)
-            qgsy0V7lpW.Images.Add(path, icon)
-            hddyTDbQa9.Images.Add(path & "_tree", largeImage)
+            Dim largeImage As Image = New Bitmap(largeIcon.ToBitmap, mTreeLargeImages.ImageSize)
+            mTreeSmallImages.Images.Add(path, icon)
+            mTreeLargeImages.Images.Add(path & "_tree", largeImage)
         End If
     End Sub
 
@@ -224,12 +224,12 @@ Partial Public Class frmFile
                     ' iinfo is filled by IsDirectory, and entries without info get no list item.
                     If param.LoadDetail AndAlso iinfo IsNot Nothing Then
                         Dim bigIcon As Boolean = False
-                        ' Big icons are used only when VnWy8H4Ep4 is Tile or LargeIcon and either
+                        ' Big icons are used only when mIconView is Tile or LargeIcon and either
                         ' it or the current view is LargeIcon. Tile with a non-LargeIcon view
                         ' gives small icons.
-                        If VnWy8H4Ep4 <> View.Tile AndAlso VnWy8H4Ep4 <> View.LargeIcon Then
+                        If mIconView <> View.Tile AndAlso mIconView <> View.LargeIcon Then
                             bigIcon = False
-                        ElseIf currListView.View = View.LargeIcon OrElse VnWy8H4Ep4 = View.LargeIcon Then
+                        ElseIf currListView.View = View.LargeIcon OrElse mIconView = View.LargeIcon Then
                             bigIcon = True
                         End If
                         Dim lsvItem As ListViewItem = Me.CreateListviewItem(fs, iinfo, bigIcon, False, False, "")
@@ -243,7 +243,7 @@ Partial Public Class frmFile
                                 ' front so they are listed first. Insert(0) reverses their
                                 ' enumeration order, and Continue For also skips the DoEvents
                                 ' below for that entry.
-                                Select Case fo
+                                Select Case mCurrentSharingType
                                     Case FileSharingType.MyMusic
                                         If fs.ToLower.EndsWith(".mp3") OrElse fs.ToLower.EndsWith(".m4a") Then
                                             fileListDoc.Insert(0, lsvItem)
@@ -281,7 +281,7 @@ Partial Public Class frmFile
                     End If
                 Next
                 Dim docFolder As String = "/Documents/"
-                If Me.mfrmType = FileFormType.Document AndAlso fo = FileSharingType.MyVideo AndAlso path = "/Documents" AndAlso mDevice.Exists(afcHandle, docFolder) Then
+                If Me.mfrmType = FileFormType.Document AndAlso mCurrentSharingType = FileSharingType.MyVideo AndAlso path = "/Documents" AndAlso mDevice.Exists(afcHandle, docFolder) Then
                     Dim strSubPath() As String = mDevice.GetFiles(afcHandle, docFolder, True)
                     For Each subFile As String In strSubPath
                         Dim fsdoc As String = docFolder.TrimEnd("/"c) & "/" & subFile
@@ -313,7 +313,7 @@ Partial Public Class frmFile
                 End If
                 ' Thumbnails are queued with BeginInvoke so they load after the list has been
                 ' filled.
-                If param.LoadDetail AndAlso OR9yXtb6tH = View.LargeIcon Then
+                If param.LoadDetail AndAlso mCurrentView = View.LargeIcon Then
                     Me.BeginInvoke(New LoadTbThumbnailsEventArgs(AddressOf Me.UpdateThumbnailOther), currListView)
                 End If
                 ' This runs after AddTreeNodeList so that freshly created child nodes exist and
@@ -322,10 +322,10 @@ Partial Public Class frmFile
                 ' Only remove the registry entry if it still belongs to this thread, matched by
                 ' name. A newer load for the same path may have replaced it and must stay
                 ' registered.
-                If BNqyBl1ZrM.ContainsKey(param.Path) Then
-                    Dim tmpthread As Thread = BNqyBl1ZrM.Item(param.Path)
+                If mLoadThreadsByPath.ContainsKey(param.Path) Then
+                    Dim tmpthread As Thread = mLoadThreadsByPath.Item(param.Path)
                     If tmpthread.Name = param.Name Then
-                        BNqyBl1ZrM.Remove(param.Path)
+                        mLoadThreadsByPath.Remove(param.Path)
                     End If
                 End If
                 ControlStatusChangedCall()

@@ -10,17 +10,17 @@ Partial Public Class frmFile
     Inherits frmFileBase
 
 #Region "IOC内部成员"
-    Private fl As ImageList
+    Private mLargeImages As ImageList
 #End Region
 
-    Private qCkyRgkWZc As String
-    Private BGOyduE74n As String
-    Private pKqyjsGdWB As Boolean
-    Private r8dytqHAD2 As Dictionary(Of String, FileSharingPackageInfo)
-    Private Df0yhonuE4 As Boolean
-    Private KC1yrRxpdX As Dictionary(Of FileSharingType, String)
-    Private fo As FileSharingType
-    Private ammyphfMW1 As String
+    Private mSearchedText As String
+    Private mFindText As String
+    Private mIsSearchMode As Boolean
+    Private mAppPackages As Dictionary(Of String, FileSharingPackageInfo)
+    Private mIsSearching As Boolean
+    Private mTypeAppIdentifiers As Dictionary(Of FileSharingType, String)
+    Private mCurrentSharingType As FileSharingType
+    Private mKeyBeforeSearch As String
 
 #Region "搜索文件"
 
@@ -28,16 +28,16 @@ Partial Public Class frmFile
         Dim iNodes As TreeNode()
         Dim strfind As String
         If mfrmType = FileFormType.Document OrElse mfrmType = FileFormType.FileSharing OrElse mfrmType = FileFormType.Video Then
-            If pKqyjsGdWB Then
-                pKqyjsGdWB = False
+            If mIsSearchMode Then
+                mIsSearchMode = False
             End If
             ' A search result node jumps back to the node whose key is the search text, or to the
             ' saved key when the search found nothing. In every other case the selection moves up
             ' to the parent.
             If GetTreeNodeType(tvwLeft.SelectedNode) = TreeNodeType.FileSearch Then
-                strfind = qCkyRgkWZc
-                If qCkyRgkWZc = sSearchNotFound Then
-                    strfind = ammyphfMW1
+                strfind = mSearchedText
+                If mSearchedText = sSearchNotFound Then
+                    strfind = mKeyBeforeSearch
                 End If
                 ' Find matches node keys (Name), not the displayed text, and searches all levels.
                 iNodes = tvwLeft.Nodes.Find(strfind, True)
@@ -180,7 +180,7 @@ Partial Public Class frmFile
             ' Only an empty search text clears the stored value; any other text leaves it
             ' unchanged.
             Case ""
-                BGOyduE74n = ""
+                mFindText = ""
         End Select
     End Sub
 
@@ -192,19 +192,19 @@ Partial Public Class frmFile
         Dim iPackage As FileSharingPackageInfo
         Dim strAppName As String = ""
         Dim img As Image
-        If KC1yrRxpdX IsNot Nothing AndAlso r8dytqHAD2 IsNot Nothing Then
+        If mTypeAppIdentifiers IsNot Nothing AndAlso mAppPackages IsNot Nothing Then
             ' Throws if the current type has no key in the map.
-            strKey = KC1yrRxpdX(fo)
-            If r8dytqHAD2.ContainsKey(strKey) Then
-                iPackage = r8dytqHAD2(strKey)
-                If iPackage IsNot Nothing AndAlso fo <> FileSharingType.Unknown Then
+            strKey = mTypeAppIdentifiers(mCurrentSharingType)
+            If mAppPackages.ContainsKey(strKey) Then
+                iPackage = mAppPackages(strKey)
+                If iPackage IsNot Nothing AndAlso mCurrentSharingType <> FileSharingType.Unknown Then
                     If iPackage.OriginalImage Is Nothing Then
                         img = mDevice.GetAppImage(iPackage.Identifier, iPackage.GetDefaultImageName)
                         If img IsNot Nothing Then
                             iPackage.OriginalImage = img
                             '本地已经有了就不再加载了
-                            If Not fl.Images.ContainsKey(iPackage.Identifier) Then
-                                fl.Images.Add(iPackage.Identifier, img)
+                            If Not mLargeImages.Images.ContainsKey(iPackage.Identifier) Then
+                                mLargeImages.Images.Add(iPackage.Identifier, img)
                             End If
                         End If
                     End If
@@ -296,7 +296,7 @@ Partial Public Class frmFile
         Else
             ' The early exits run in this order. The two share items are only ever disabled here,
             ' never enabled, and the last step always disables exactly one of them.
-            If Me.mTreeNodeType = TreeNodeType.FileSearch AndAlso Df0yhonuE4 Then
+            If Me.mTreeNodeType = TreeNodeType.FileSearch AndAlso mIsSearching Then
                 Exit Sub
             End If
             If IsSharedFilePath(strPath) Then

@@ -24,7 +24,7 @@ Partial Public Class frmFile
         mListviewSharing = mListFileSharing
         lvwFileSharing = mListFileSharing
         mListViewFile = mListFileSharing
-        fm = mListFileSharing
+        mFileListView = mListFileSharing
         lvwCenter = mListFileSharing
         lvwFile = mListFileSharing
         mListviewSearchResult = mFileSearchNode
@@ -64,7 +64,7 @@ Partial Public Class frmFile
     ''' <summary>The package dictionaries of the several designs are one dictionary.</summary>
     Public Sub LoadFileSharingApps()
         mPackages = New Dictionary(Of String, FileSharingPackageInfo)
-        r8dytqHAD2 = mPackages
+        mAppPackages = mPackages
         md_tvwFileSharingNode = mPackages
         mFileSharingPackages = mPackages
         mDictFileSharingApps = mPackages
