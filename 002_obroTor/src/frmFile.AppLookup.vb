@@ -38,15 +38,15 @@ Partial Public Class frmFile
     ''' </summary>
     Private Function GetDisplayName(ByVal value As String) As String
         Dim result As String = value
-        Dim num As Integer = value.IndexOf(HiddenStrings.Table.GetString(18848))
-        If num <= 0 Then
+        Dim separatorIndex As Integer = value.IndexOf(HiddenStrings.Table.GetString(18848))
+        If separatorIndex <= 0 Then
             Return result
         End If
-        Dim text As String = value.Substring(0, num)
-        If Not Me.mAppPackages.ContainsKey(text) Then
+        Dim prefix As String = value.Substring(0, separatorIndex)
+        If Not Me.mAppPackages.ContainsKey(prefix) Then
             Return result
         End If
-        result = result.Replace(text, HiddenStrings.Table.GetString(18854))
+        result = result.Replace(prefix, HiddenStrings.Table.GetString(18854))
         Return result
     End Function
 
@@ -87,10 +87,10 @@ Partial Public Class frmFile
     ''' Types are matched by their ToString text. An empty string comes back when no type
     ''' matches.
     ''' </summary>
-    Private Function GetFileSharingTypeName(ByVal dev As String) As String
+    Private Function GetFileSharingTypeName(ByVal typeName As String) As String
         Dim result As String = ""
         For Each fsType As FileSharingType In Me.mTypeAppIdentifiers.Keys
-            If dev = fsType.ToString() Then
+            If typeName = fsType.ToString() Then
                 result = Me.mTypeAppIdentifiers(fsType)
                 Exit For
             End If
@@ -103,14 +103,14 @@ Partial Public Class frmFile
     ''' connection is reopened only when the app changes.
     ''' </summary>
     Private Sub SelectFileSharingApp(ByVal node As TreeNode)
-        Dim mIdentifier As String = Me.GetNodeIdentifier(node)
-        If mIdentifier.Length <= 0 Then
+        Dim identifier As String = Me.GetNodeIdentifier(node)
+        If identifier.Length <= 0 Then
             Return
         End If
-        If Me.mAfcAppIdentifier = mIdentifier Then
+        If Me.mAfcAppIdentifier = identifier Then
             Return
         End If
-        Me.mAfcAppIdentifier = mIdentifier
+        Me.mAfcAppIdentifier = identifier
         Me.miTunesFileSharingAfc = Me.mDevice.GetAfcByFileSharing(Me.mAfcAppIdentifier, HouseArrestType.Documents)
     End Sub
 
@@ -157,9 +157,9 @@ Partial Public Class frmFile
     ''' </summary>
     Private Function GetCurrentPackageInfo() As FileSharingPackageInfo
         Dim result As FileSharingPackageInfo = Nothing
-        Dim text As String = Me.mTypeAppIdentifiers(Me.mCurrentSharingType)
+        Dim identifier As String = Me.mTypeAppIdentifiers(Me.mCurrentSharingType)
         For Each key As String In Me.mAppPackages.Keys
-            If key = text Then
+            If key = identifier Then
                 result = Me.mAppPackages(key)
             End If
         Next

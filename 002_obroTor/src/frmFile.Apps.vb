@@ -176,13 +176,13 @@ Partial Public Class frmFile
     ''' <summary>
     ''' This may be called from any thread.
     ''' </summary>
-    Private Sub ShowNoApp(ByVal handleIt As Boolean)
+    Private Sub ShowNoApp(ByVal showPanel As Boolean)
         If Me.InvokeRequired Then
-            Me.Invoke(New Action(Of Boolean)(AddressOf ShowNoApp), handleIt)
+            Me.Invoke(New Action(Of Boolean)(AddressOf ShowNoApp), showPanel)
             Return
         End If
 
-        If handleIt Then
+        If showPanel Then
             pnlNoApp.Visible = True
             pnlNoApp.BringToFront()
         Else

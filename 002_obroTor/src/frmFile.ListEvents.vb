@@ -70,7 +70,7 @@ Partial Public Class frmFile
         Dim strNewName As String
         Dim strLabel As String
         Dim strExt As String
-        Dim itsNewName As String
+        Dim strOldName As String
 
         tsmiCopyPath.ShortcutKeys = Keys.C Or Keys.Control
         lvw = CType(sender, ListView)
@@ -146,11 +146,11 @@ Partial Public Class frmFile
         End If
         ' For file sharing, the source path is resolved from the item text. Otherwise, the item
         ' Name holds the full device path.
-        itsNewName = CStr(IIf(mTreeNodeType = TreeNodeType.FileSharing, GetSharingFilePath(lvw.Items(e.Item).Text), lvw.Items(e.Item).Name))
+        strOldName = CStr(IIf(mTreeNodeType = TreeNodeType.FileSharing, GetSharingFilePath(lvw.Items(e.Item).Text), lvw.Items(e.Item).Name))
         ' The new path is the source's parent folder plus the label, with backslashes turned into
         ' slashes. For example, "/var/mobile/Media/a.jpg" renamed to "b.jpg" becomes
         ' "/var/mobile/Media/b.jpg".
-        strNewName = mDevice.GetDirectoryName(itsNewName.Replace("\", "/")).TrimEnd(New Char() {"/"c}) & "/" & strLabel
+        strNewName = mDevice.GetDirectoryName(strOldName.Replace("\", "/")).TrimEnd(New Char() {"/"c}) & "/" & strLabel
 
         readWriteDevice = Me.GetAfcHandle
 
@@ -174,10 +174,10 @@ Partial Public Class frmFile
             Me.RefreshTitle(lvw.Items.Count)
             btnNewFolder.Enabled = True
         Else
-            Me.mDevice.Rename(readWriteDevice, itsNewName, strNewName)
+            Me.mDevice.Rename(readWriteDevice, strOldName, strNewName)
             ' Folder renames record the old and new paths as an alias.
             If lvwi.Tag = ListViewItemType.Folder Then
-                Me.AddAlias(itsNewName, strNewName)
+                Me.AddAlias(strOldName, strNewName)
             End If
         End If
 

@@ -165,12 +165,12 @@ Partial Public Class frmFile
         lblTitle.Text = String.Format("{0} ({1})", mDevice.DeviceName, count)
     End Sub
 
-    Public Overloads Function CreateListviewItem(ByVal fs As Object, ByVal info As iPhoneFileInfo, ByVal bigIcon As Boolean, ByVal a3 As Boolean, ByVal a4 As Boolean, ByVal a5 As String) As ListViewItem
+    Public Overloads Function CreateListviewItem(ByVal fs As Object, ByVal info As iPhoneFileInfo, ByVal bigIcon As Boolean, ByVal a3 As Boolean, ByVal a4 As Boolean, ByVal name As String) As ListViewItem
         Dim isFolder As Boolean = info IsNot Nothing AndAlso info.isDirectory
         Dim item As New ListViewItem()
         item.Name = CStr(fs)
-        item.Text = a5
-        item.ImageKey = CStr(GetExtension(a5, bigIcon, isFolder))
+        item.Text = name
+        item.ImageKey = CStr(GetExtension(name, bigIcon, isFolder))
         item.SubItems.Add(If(isFolder OrElse info Is Nothing, "", Utility.FormatFileSize(info.st_size)))
         item.SubItems.Add("")
         item.SubItems.Add(If(info Is Nothing, "", info.st_mtime.ToString("yyyy-MM-dd HH:mm")))
@@ -386,8 +386,8 @@ Partial Public Class frmFile
         DoRename()
     End Sub
 
-    Public Sub AddAlias(ByVal a0 As String, ByVal a1 As String)
-        UpdateTreeNode(a0, a1)
+    Public Sub AddAlias(ByVal oldPath As String, ByVal newPath As String)
+        UpdateTreeNode(oldPath, newPath)
     End Sub
 
 #End Region
