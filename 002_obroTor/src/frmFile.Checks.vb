@@ -195,7 +195,7 @@ Partial Public Class frmFile
     ''' name, then 1, 2 and so on are appended. For example, if "photo" and "photo1" exist, the
     ''' result is "photo2". The loop has no upper bound, and one AFC handle serves every probe.
     ''' </summary>
-    Private Function InvertedFile(ByVal vFolder As String, ByVal vName As String) As String
+    Private Function GetUnusedName(ByVal vFolder As String, ByVal vName As String) As String
         Dim strResult As String = ""
         Dim x As Integer = 0
         Dim hAfc As IntPtr = GetAfcHandle()

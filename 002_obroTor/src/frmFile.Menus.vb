@@ -58,11 +58,11 @@ Partial Public Class frmFile
         DoSearchFile()
     End Sub
 
-    Private Sub OpenToolStripMenuItem_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles tsmiOpenFolder.Click
+    Private Sub tsmiOpenFolder_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles tsmiOpenFolder.Click
         OpenFolder()
     End Sub
 
-    Private Sub UploadClickTVWLeft(ByVal sender As Object, ByVal e As System.EventArgs) Handles tsmiUploadToPhone.Click
+    Private Sub UploadFiles_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles tsmiUploadToPhone.Click
         UploadToPhone()
     End Sub
 
@@ -169,7 +169,7 @@ Partial Public Class frmFile
 
     End Sub
 
-    Private Sub CMenuFile_Opening(ByVal sender As System.Object, ByVal e As System.ComponentModel.CancelEventArgs) Handles munOperate.Opening
+    Private Sub munOperate_Opening(ByVal sender As System.Object, ByVal e As System.ComponentModel.CancelEventArgs) Handles munOperate.Opening
         Me.CopyToPasteStripMenuItem.Enabled = CopyPaste
     End Sub
 

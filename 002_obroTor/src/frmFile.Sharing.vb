@@ -40,18 +40,18 @@ Partial Public Class frmFile
 
     Public Sub InitContextMenus()
         AddHandler tsmiCopyPath.Click, Sub(s, e) CopyItemPath()
-        AddHandler tsmiUploadDirectory.Click, AddressOf OnFileSharingMouseDown
+        AddHandler tsmiUploadDirectory.Click, AddressOf UploadFolder_Click
         AddHandler tsmiDownLoadToPC.Click, AddressOf CopyToPCTSMI_Click
         AddHandler tsmiRefresh.Click, AddressOf RefreshFolderToolStripMenuItem_Click
         AddHandler tsmiOpenFile.Click, Sub(s, e) OpenSelectedItem(GetCurrentListView())
         AddHandler tsmiNewFolder.Click, AddressOf NewDirToolStripMenuItem_Click
         AddHandler tsmiCopyFromPC.Click, AddressOf CopyToPhoneTSMI_Click
         AddHandler tsmiDelete.Click, AddressOf DeleteTSMI_Click
-        AddHandler menuUploadFiles.Click, AddressOf UploadClickTVWLeft
+        AddHandler menuUploadFiles.Click, AddressOf UploadFiles_Click
         AddHandler btnAbrot.Click, AddressOf btnAbrot_Click
-        AddHandler btnRefresh.Click, AddressOf OnRefreshMouseDown
-        AddHandler btnDelete.Click, AddressOf OnDeleteButtonMouseDown
-        AddHandler btnUpload.Click, AddressOf OnUploadButtonMouseDown
+        AddHandler btnRefresh.Click, AddressOf btnRefresh_Click
+        AddHandler btnDelete.Click, AddressOf btnDelete_Click
+        AddHandler btnUpload.Click, AddressOf btnUpload_Click
         AddHandler btnNewFolder.Click, AddressOf NewDirToolStripMenuItem_Click
         AddHandler btnGoUpControl.Click, AddressOf GoToPrevClick
         AddHandler mfrmHeadFront.KeyDown, Sub(s, e) If e.KeyCode = Keys.Enter Then If e.Shift Then SearchUpClick(s, e) Else SearchDownClick(s, e)
@@ -416,7 +416,7 @@ Partial Public Class frmFile
                                   Try
                                       UpdateTranslateStatus(False)
                                       For i As Integer = 0 To lstFiles.Count - 1
-                                          Dim name As String = InvertedFile(folder, Path.GetFileName(lstFiles(i).TrimEnd(Path.DirectorySeparatorChar)))
+                                          Dim name As String = GetUnusedName(folder, Path.GetFileName(lstFiles(i).TrimEnd(Path.DirectorySeparatorChar)))
                                           mDevice.CopyToPhone(afc, lstFiles(i), folder.TrimEnd("/"c) & "/" & name)
                                           ShowProgress(name, i + 1, lstFiles.Count, Welmero.Device.ProgressAction.ProgressSyncing)
                                           If mCancel Then Exit For
@@ -434,7 +434,7 @@ Partial Public Class frmFile
         thd.Start()
     End Sub
 
-    Public Sub ShowExportContactMenu()
+    Public Sub ExportToPC()
         DoExport()
     End Sub
 

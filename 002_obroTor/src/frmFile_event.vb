@@ -176,24 +176,24 @@ Partial Public Class frmFile
         End If
     End Sub
 
-    Private Sub DisbaleCurrentDownBtn(ByVal btn As Welmero.Components.tbButton)
+    Private Sub FocusRefreshButton(ByVal btn As Welmero.Components.tbButton)
         ' Focus moves to the refresh button in every load type except Pic.
         If mLoadType <> FileLoadType.Pic AndAlso btnRefresh IsNot Nothing Then
             btnRefresh.Select()
         End If
     End Sub
 
-    Private Sub OnRefreshMouseDown(ByVal sender As System.Object, ByVal e As System.EventArgs)
-        DisbaleCurrentDownBtn(CType(sender, Welmero.Components.tbButton))
+    Private Sub btnRefresh_Click(ByVal sender As System.Object, ByVal e As System.EventArgs)
+        FocusRefreshButton(CType(sender, Welmero.Components.tbButton))
         Refresh_btn()
     End Sub
 
-    Private Sub OnDeleteButtonMouseDown(ByVal sender As System.Object, ByVal e As System.EventArgs)
-        DisbaleCurrentDownBtn(CType(sender, Welmero.Components.tbButton))
+    Private Sub btnDelete_Click(ByVal sender As System.Object, ByVal e As System.EventArgs)
+        FocusRefreshButton(CType(sender, Welmero.Components.tbButton))
         DoDelete()
     End Sub
 
-    Private Sub OnUploadButtonMouseDown(ByVal sender As System.Object, ByVal e As System.EventArgs)
+    Private Sub btnUpload_Click(ByVal sender As System.Object, ByVal e As System.EventArgs)
         uploadContextMenu.Show(Me.btnUpload, New Point(0, btnUpload.Bottom))
     End Sub
 
@@ -201,22 +201,22 @@ Partial Public Class frmFile
         DoCommand()
     End Sub
 
-    Private Sub OnExportContactButtonMouseDown(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btnExport.Click
-        ShowExportContactMenu()
+    Private Sub btnExport_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btnExport.Click
+        ExportToPC()
 
     End Sub
 
-    Private Sub OnFileSharingMouseDown(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles menuUploadFolder.Click
+    Private Sub UploadFolder_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles menuUploadFolder.Click
         UploadFolder()
     End Sub
 
     Private Sub OnDownloadMouseDown(ByVal sender As System.Object, ByVal e As System.EventArgs)
-        DisbaleCurrentDownBtn(CType(sender, Welmero.Components.tbButton))
+        FocusRefreshButton(CType(sender, Welmero.Components.tbButton))
         CopySdFile()
     End Sub
 
     Private Sub OnActionButtonMouseDown(ByVal sender As System.Object, ByVal e As System.EventArgs)
-        DisbaleCurrentDownBtn(CType(sender, Welmero.Components.tbButton))
+        FocusRefreshButton(CType(sender, Welmero.Components.tbButton))
         DoAction()
     End Sub
 
