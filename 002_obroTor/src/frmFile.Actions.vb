@@ -26,8 +26,7 @@ Partial Public Class frmFile
 		End If
 		fileDg.Multiselect = True
 		fileDg.Title = "选择要上传文件"
-		Dim result As DialogResult = fileDg.ShowDialog()
-		If result = DialogResult.OK Then
+		If fileDg.ShowDialog() = DialogResult.OK Then
 			Dim lstFiles As New List(Of String)(), filenames() As String = fileDg.FileNames
 			For Each f As String In filenames
 				lstFiles.Add(f)
@@ -65,14 +64,13 @@ Partial Public Class frmFile
 		sendFolder.Title = "选择/新建保存到本地的文件夹"
 		sendFolder.FileName = packageName
 
-		Dim result As DialogResult = sendFolder.ShowDialog()
-		If result = DialogResult.OK Then
+		If sendFolder.ShowDialog() = DialogResult.OK Then
 			strSource = IO.Path.GetDirectoryName(sendFolder.FileName)
 			Dim strFileName As String = ""
 			' Only a single exported item gets the full chosen name. Otherwise only the chosen
 			' folder is used.
 			If lstFiles IsNot Nothing AndAlso lstFiles.Count = 1 Then
-				strFileName = CStr(sendFolder.FileName)
+				strFileName = sendFolder.FileName
 			End If
 
 			Me.DownLoadToPC(strSource, lstFiles, strFileName, True, True, lstPackage)
@@ -158,7 +156,7 @@ Partial Public Class frmFile
 		Dim listview As ListView = Me.GetCurrentListView()
 		For Each item As ListViewItem In listview.Items
 			' Inverts the selection of every item.
-			item.Selected = CBool(IIf(item.Selected, False, True))
+			item.Selected = Not item.Selected
 		Next
 	End Sub
 #End Region

@@ -60,10 +60,10 @@ Partial Public Class frmFile
         Dim nodeCurrent As TreeNode = node
         Do
             If nodeCurrent.Tag IsNot Nothing AndAlso TypeOf nodeCurrent.Tag Is TreeNodeType Then
-                ' A node whose TreeNodeType tag equals 17 holds a FileSharingType name rather
+                ' A node whose TreeNodeType tag is Document holds a FileSharingType name rather
                 ' than an identifier, so it is translated through mTypeAppIdentifiers before the
                 ' lookup.
-                If CInt(nodeCurrent.Tag) = 17 Then
+                If CType(nodeCurrent.Tag, TreeNodeType) = TreeNodeType.Document Then
                     mName = Me.GetFileSharingTypeName(mName)
                 End If
             End If

@@ -156,9 +156,7 @@ Partial Public Class frmFile
 
         Dim lvw As tbListView = Me.GetCurrentListView()
 
-        Dim tv As System.Windows.Forms.TreeView = Me.tvwLeft
-
-        tv.Nodes.RemoveByKey(pkgidentifier)
+        Me.tvwLeft.Nodes.RemoveByKey(pkgidentifier)
 
         ' Removing the selected node leaves nothing selected, so the file list is emptied and the
         ' buttons are refreshed.

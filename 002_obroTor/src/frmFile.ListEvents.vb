@@ -214,7 +214,6 @@ Partial Public Class frmFile
                 Return
             End If
             Dim arrFiles As String() = CType(objData, String())
-            Dim lstTemp As New List(Of String)
             If mTreeNodeType <> TreeNodeType.Device Then
                 arrFiles = CType(e.Data.GetData(DataFormats.FileDrop), String())
             End If

@@ -105,9 +105,7 @@ Partial Public Class frmFile
             ' FileInfo is only read in the file branch, after IsDirectory has been given it for
             ' this path.
             If Not mDevice.IsDirectory(strFilePath, FileInfo) Then
-                Dim lines As String = strFilePath & vbTab & FileInfo.st_mtime.ToString("yyyy-MM-dd HH:mm:ss") & vbTab & FileInfo.st_size
-
-                stream.WriteLine(lines)
+                stream.WriteLine(strFilePath & vbTab & FileInfo.st_mtime.ToString("yyyy-MM-dd HH:mm:ss") & vbTab & FileInfo.st_size)
             Else
                 ShowFileName(strFilePath, stream)
             End If

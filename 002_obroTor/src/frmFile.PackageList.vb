@@ -271,11 +271,8 @@ Partial Public Class frmFile
     End Sub
 
     Private Function GetCurrentFolderString() As String
-        Dim FileSharing_annotation As String = ""
         ' Throws if mFileSharingTypeNames has no entry for mFileSharingType.
-        FileSharing_annotation = mFileSharingTypeNames(mFileSharingType)
-
-        Return FileSharing_annotation
+        Return mFileSharingTypeNames(mFileSharingType)
     End Function
 
     Private Sub SelectPackage(ByVal packagename As String, ByVal identifier As String)

@@ -144,7 +144,7 @@ Partial Public Class frmFile
                     tsmiNewFolder.Enabled = True
                     tsmiRename.Enabled = blnSelected
                     tsmiDelete.Enabled = blnSelected
-                    tsmiAddToMyFavorite.Enabled = CBool(IIf(mTreeNodeType = TreeNodeType.Media OrElse mTreeNodeType = TreeNodeType.Root OrElse mTreeNodeType = TreeNodeType.Other, True, False))
+                    tsmiAddToMyFavorite.Enabled = mTreeNodeType = TreeNodeType.Media OrElse mTreeNodeType = TreeNodeType.Root OrElse mTreeNodeType = TreeNodeType.Other
                     tsmiCopyFromPC.Enabled = CheckCopyFromPC()
                 Else
                     lvwRight.ContextMenuStrip = Nothing
@@ -171,7 +171,7 @@ Partial Public Class frmFile
                 tsmiDelete.Enabled = blnSelected
                 ' In the general case, favourites can only be added for Media, Root, Other and
                 ' UDisk nodes.
-                tsmiAddToMyFavorite.Enabled = CBool(IIf(mTreeNodeType = TreeNodeType.Media OrElse mTreeNodeType = TreeNodeType.Root OrElse mTreeNodeType = TreeNodeType.Other OrElse mTreeNodeType = TreeNodeType.UDisk, True, False))
+                tsmiAddToMyFavorite.Enabled = mTreeNodeType = TreeNodeType.Media OrElse mTreeNodeType = TreeNodeType.Root OrElse mTreeNodeType = TreeNodeType.Other OrElse mTreeNodeType = TreeNodeType.UDisk
                 tsmiCopyFromPC.Enabled = CheckCopyFromPC()
         End Select
         ' The menu's Opening applies the paste state decided here.
@@ -192,7 +192,7 @@ Partial Public Class frmFile
                 ' one instead of doubling it.
                 If blnCheckExist AndAlso lvw.Items.ContainsKey(item.Name) Then
                     For Each lvwItem As ListViewItem In lvw.Items
-                        If CType(lvwItem, ListViewItem).Text = item.Text Then
+                        If lvwItem.Text = item.Text Then
                             lvw.Items.Remove(lvwItem)
                         End If
                     Next

@@ -112,7 +112,7 @@ Partial Public Class frmFile
                     Else
                         ' The fallback picks the large or small extension icon from mOldView, with
                         ' the Tag marking folders.
-                        item.ImageKey = GetExtension(item.Name, mOldView = View.LargeIcon, CBool(IIf(item.Tag = ListViewItemType.Folder, True, False)))
+                        item.ImageKey = GetExtension(item.Name, mOldView = View.LargeIcon, item.Tag = ListViewItemType.Folder)
                     End If
                 Next
         End Select

@@ -57,7 +57,7 @@ Partial Public Class frmFile
                     selectedFiles.Add(CStr(item.Tag))
                 Next
                 If files IsNot Nothing AndAlso files.Count > 0 Then
-                    Dim tempFolder As String = CStr(Path.Combine(Folder.DragOutFolder, ""))
+                    Dim tempFolder As String = Path.Combine(Folder.DragOutFolder, "")
                     Try
                         ' Any error from the delete is ignored. CheckFolder then makes sure the
                         ' folder exists before the download writes into it.
