@@ -23,7 +23,7 @@ Partial Public Class frmFile
         If mListFileSharing Is Nothing Then InitDevice()
     End Sub
 
-    ''' <summary>The plainest layout that holds the controls frmFile.designer.vb declares.</summary>
+    ''' <summary>Makes and lays out the controls frmFile.designer.vb declares.</summary>
     Private Sub InitializeComponent()
         Me.components = New System.ComponentModel.Container()
         Me.tlpMain = New TableLayoutPanel()

@@ -20,7 +20,7 @@ Partial Public Class frmFile
         ilLarge_FileSearch = New ImageList()
         ilFileSearch = New ImageList()
         LoadFileSharingExtra()
-        ' The candidate names of the one file-sharing list view all point at it.
+        ' The file list's fields (the next six) all name the one file-sharing list view.
         mListviewSharing = mListFileSharing
         lvwFileSharing = mListFileSharing
         mListViewFile = mListFileSharing
@@ -61,7 +61,7 @@ Partial Public Class frmFile
         Me.Text = mDevice.DeviceName
     End Sub
 
-    ''' <summary>The package dictionaries of the several designs are one dictionary.</summary>
+    ''' <summary>Every package dictionary field is the one dictionary of the device's apps, keyed by identifier.</summary>
     Public Sub LoadFileSharingApps()
         mPackages = New Dictionary(Of String, FileSharingPackageInfo)
         mAppPackages = mPackages
