@@ -42,7 +42,7 @@ Partial Public Class frmFile
 
         Dim item As ListViewItem = Nothing
 
-        Dim lvi As Integer = 4
+        Dim itemCount As Integer = 4
 
         ' The string indexer of TreeNodeCollection returns Nothing for a missing key, so this
         ' check keeps the nested lookup from throwing.
@@ -65,7 +65,7 @@ Partial Public Class frmFile
         ' otherwise only the user entry is added.
         If mDevice.Jailbreaked Then
 
-            lvi = 4
+            itemCount = 4
 
             item = CreateListviewItem(FrameworkText, "framework", New String() {"", "", "", "", ""}, "")
 
@@ -77,7 +77,7 @@ Partial Public Class frmFile
 
                 mlist.Add(item)
 
-                lvi += 1
+                itemCount += 1
             End If
 
             If mDevice.Exists(mDevice.iPath.CydiaInstallFolder) Then
@@ -85,7 +85,7 @@ Partial Public Class frmFile
 
                 mlist.Add(item)
 
-                lvi += 1
+                itemCount += 1
             End If
 
             item = CreateListviewItem(UserApplictionText, "user", New String() {"", "", "", "", ""}, mDevice.iPath.UserApplictionFolder)
@@ -111,7 +111,7 @@ Partial Public Class frmFile
 
         ' The count shown is the number of entries built. For example, a jailbroken device with
         ' both package folders and a software node gives 9.
-        lvi = mlist.Count
+        itemCount = mlist.Count
 
         Me.CreateTreeView()
 
@@ -123,7 +123,7 @@ Partial Public Class frmFile
 
         Me.UpdateButtonStatus()
 
-        Me.UpdateListViewItemCount(lvi)
+        Me.UpdateListViewItemCount(itemCount)
 
         ' BeginInvoke queues the thumbnail update to run after this method returns, once the items
         ' are in the list. Thumbnails are only loaded for the large icon view.
@@ -145,7 +145,7 @@ Partial Public Class frmFile
 
         Dim mlist As New List(Of ListViewItem)
 
-        Dim lvi As Integer = 4
+        Dim itemCount As Integer = 4
 
         If tvwLeft.Nodes.Item("SoftwareNode") Is Nothing = False Then
 
@@ -162,7 +162,7 @@ Partial Public Class frmFile
 
         mlist.Add(item)
 
-        lvi = mlist.Count
+        itemCount = mlist.Count
 
         Me.CreateTreeView()
 
@@ -174,7 +174,7 @@ Partial Public Class frmFile
 
         Me.UpdateButtonStatus()
 
-        Me.UpdateListViewItemCount(lvi)
+        Me.UpdateListViewItemCount(itemCount)
 
         If mViewStyle = View.LargeIcon Then
 
@@ -190,7 +190,7 @@ Partial Public Class frmFile
 
         Dim mlist As New List(Of ListViewItem)
 
-        Dim lvi As Integer = 4
+        Dim itemCount As Integer = 4
 
         If mDevice.Jailbreaked Then
             mlistItem = CreateListviewItem(FrameworkText, "framework", New String() {"", "", "", "", ""}, "")
@@ -199,13 +199,13 @@ Partial Public Class frmFile
             If mDevice.Exists(mDevice.iPath.InstallousFolder) Then
                 mlistItem = CreateListviewItem(InstallousText, "InstallousBackFolder", New String() {"", "", "", "", ""}, mDevice.iPath.InstallousFolder)
                 mlist.Add(mlistItem)
-                lvi += 1
+                itemCount += 1
             End If
 
             If mDevice.Exists(mDevice.iPath.CydiaInstallFolder) Then
                 mlistItem = CreateListviewItem(CydiaInstallText, "InstallousFolder", New String() {"", "", "", "", ""}, mDevice.iPath.CydiaInstallFolder)
                 mlist.Add(mlistItem)
-                lvi += 1
+                itemCount += 1
             End If
 
             mlistItem = CreateListviewItem(UserApplictionText, "user", New String() {"", "", "", "", ""}, mDevice.iPath.UserApplictionFolder)
@@ -222,7 +222,7 @@ Partial Public Class frmFile
 
         ' A jailbroken device gives 3 to 5 entries, depending on which package folders exist;
         ' otherwise the count is 1.
-        lvi = mlist.Count
+        itemCount = mlist.Count
 
         Me.CreateTreeView()
 
@@ -233,7 +233,7 @@ Partial Public Class frmFile
         Me.UpdateShowButtonStatus("")
 
         Me.UpdateButtonStatus()
-        Me.UpdateListViewItemCount(lvi)
+        Me.UpdateListViewItemCount(itemCount)
 
         If mViewStyle = View.LargeIcon Then
 
@@ -249,7 +249,7 @@ Partial Public Class frmFile
 
         Dim mlist As New List(Of ListViewItem)
 
-        Dim lvi As Integer = 0
+        Dim itemCount As Integer = 0
 
         ' The media folder is only listed on a jailbroken device, so the other-files entry may be
         ' the only item.
@@ -261,7 +261,7 @@ Partial Public Class frmFile
         mlistItem = CreateListviewItem(GetOtherFilesText(), "", New String() {"", "", "", "", ""}, "")
         mlist.Add(mlistItem)
 
-        lvi = mlist.Count
+        itemCount = mlist.Count
 
         Me.CreateTreeView()
 
@@ -273,7 +273,7 @@ Partial Public Class frmFile
 
         Me.UpdateButtonStatus()
 
-        Me.UpdateListViewItemCount(lvi)
+        Me.UpdateListViewItemCount(itemCount)
 
         If mViewStyle = View.LargeIcon Then
 

@@ -165,28 +165,28 @@ Partial Public Class frmFile
         thd.Start()
     End Sub
 
-    Public Sub SetTreeNode(ByVal sku As String)
-        Dim bl As Boolean
+    Public Sub SetTreeNode(ByVal nodeName As String)
+        Dim found As Boolean
 
-        bl = False
+        found = False
 
         ' Only top-level nodes are searched; with no match the selection is cleared and the
         ' controls are disabled.
         For Each nd As TreeNode In Me.tvwFileSystem.Nodes
-            If nd.Name = sku Then
+            If nd.Name = nodeName Then
                 Me.tvwFileSystem.SelectedNode = nd
-                bl = True
+                found = True
                 Exit For
             End If
         Next
 
-        If Not bl Then
+        If Not found Then
             Me.tvwLeft.SelectedNode = Nothing
             Me.mListFileSharing.SelectedItems.Clear()
         End If
 
-        Me.pnlControl.Enabled = bl
-        Me.mListFileSharing.Enabled = bl
+        Me.pnlControl.Enabled = found
+        Me.mListFileSharing.Enabled = found
     End Sub
 
     '获取一个 TreeNodeType
