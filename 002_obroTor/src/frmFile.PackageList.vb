@@ -42,11 +42,11 @@ Partial Public Class frmFile
         End If
 
         If mFileSharingPackages.ContainsKey(node.Name) Then
-            Dim iPad_package As FileSharingPackageInfo = mFileSharingPackages(node.Name)
+            Dim package As FileSharingPackageInfo = mFileSharingPackages(node.Name)
             ' The file-sharing AFC handle is opened only when a different package is chosen.
             ' Reselecting the same package reuses miTunesFileSharingAfc.
-            If iPad_package.Identifier <> mCurrentIdentifier Then
-                mCurrentIdentifier = iPad_package.Identifier
+            If package.Identifier <> mCurrentIdentifier Then
+                mCurrentIdentifier = package.Identifier
                 miTunesFileSharingAfc = mDevice.GetAfcByFileSharing(node.Name, Welmero.Device.HouseArrestType.VendContainer)
             End If
             SelectPackage(node.Name, mCurrentIdentifier)
