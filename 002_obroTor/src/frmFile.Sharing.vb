@@ -20,11 +20,11 @@ Partial Public Class frmFile
         ilLarge_FileSearch = New ImageList()
         ilFileSearch = New ImageList()
         LoadFileSharingExtra()
-        ' The candidate names of the one file-sharing list view all point at it.
+        ' The file list's fields (the next six) all name the one file-sharing list view.
         mListviewSharing = mListFileSharing
         lvwFileSharing = mListFileSharing
         mListViewFile = mListFileSharing
-        fm = mListFileSharing
+        mFileListView = mListFileSharing
         lvwCenter = mListFileSharing
         lvwFile = mListFileSharing
         mListviewSearchResult = mFileSearchNode
@@ -40,18 +40,18 @@ Partial Public Class frmFile
 
     Public Sub InitContextMenus()
         AddHandler tsmiCopyPath.Click, Sub(s, e) CopyItemPath()
-        AddHandler tsmiUploadDirectory.Click, AddressOf OnFileSharingMouseDown
+        AddHandler tsmiUploadDirectory.Click, AddressOf UploadFolder_Click
         AddHandler tsmiDownLoadToPC.Click, AddressOf CopyToPCTSMI_Click
         AddHandler tsmiRefresh.Click, AddressOf RefreshFolderToolStripMenuItem_Click
         AddHandler tsmiOpenFile.Click, Sub(s, e) OpenSelectedItem(GetCurrentListView())
         AddHandler tsmiNewFolder.Click, AddressOf NewDirToolStripMenuItem_Click
         AddHandler tsmiCopyFromPC.Click, AddressOf CopyToPhoneTSMI_Click
         AddHandler tsmiDelete.Click, AddressOf DeleteTSMI_Click
-        AddHandler menuUploadFiles.Click, AddressOf UploadClickTVWLeft
+        AddHandler menuUploadFiles.Click, AddressOf UploadFiles_Click
         AddHandler btnAbrot.Click, AddressOf btnAbrot_Click
-        AddHandler btnRefresh.Click, AddressOf OnRefreshMouseDown
-        AddHandler btnDelete.Click, AddressOf OnDeleteButtonMouseDown
-        AddHandler btnUpload.Click, AddressOf OnUploadButtonMouseDown
+        AddHandler btnRefresh.Click, AddressOf btnRefresh_Click
+        AddHandler btnDelete.Click, AddressOf btnDelete_Click
+        AddHandler btnUpload.Click, AddressOf btnUpload_Click
         AddHandler btnNewFolder.Click, AddressOf NewDirToolStripMenuItem_Click
         AddHandler btnGoUpControl.Click, AddressOf GoToPrevClick
         AddHandler mfrmHeadFront.KeyDown, Sub(s, e) If e.KeyCode = Keys.Enter Then If e.Shift Then SearchUpClick(s, e) Else SearchDownClick(s, e)
@@ -61,10 +61,10 @@ Partial Public Class frmFile
         Me.Text = mDevice.DeviceName
     End Sub
 
-    ''' <summary>The package dictionaries of the several designs are one dictionary.</summary>
+    ''' <summary>Every package dictionary field is the one dictionary of the device's apps, keyed by identifier.</summary>
     Public Sub LoadFileSharingApps()
         mPackages = New Dictionary(Of String, FileSharingPackageInfo)
-        r8dytqHAD2 = mPackages
+        mAppPackages = mPackages
         md_tvwFileSharingNode = mPackages
         mFileSharingPackages = mPackages
         mDictFileSharingApps = mPackages
@@ -165,12 +165,12 @@ Partial Public Class frmFile
         lblTitle.Text = String.Format("{0} ({1})", mDevice.DeviceName, count)
     End Sub
 
-    Public Overloads Function CreateListviewItem(ByVal fs As Object, ByVal info As iPhoneFileInfo, ByVal bigIcon As Boolean, ByVal a3 As Boolean, ByVal a4 As Boolean, ByVal a5 As String) As ListViewItem
+    Public Overloads Function CreateListviewItem(ByVal fs As Object, ByVal info As iPhoneFileInfo, ByVal bigIcon As Boolean, ByVal a3 As Boolean, ByVal a4 As Boolean, ByVal name As String) As ListViewItem
         Dim isFolder As Boolean = info IsNot Nothing AndAlso info.isDirectory
         Dim item As New ListViewItem()
         item.Name = CStr(fs)
-        item.Text = a5
-        item.ImageKey = CStr(GetExtension(a5, bigIcon, isFolder))
+        item.Text = name
+        item.ImageKey = CStr(GetExtension(name, bigIcon, isFolder))
         item.SubItems.Add(If(isFolder OrElse info Is Nothing, "", Utility.FormatFileSize(info.st_size)))
         item.SubItems.Add("")
         item.SubItems.Add(If(info Is Nothing, "", info.st_mtime.ToString("yyyy-MM-dd HH:mm")))
@@ -386,8 +386,8 @@ Partial Public Class frmFile
         DoRename()
     End Sub
 
-    Public Sub AddAlias(ByVal a0 As String, ByVal a1 As String)
-        UpdateTreeNode(a0, a1)
+    Public Sub AddAlias(ByVal oldPath As String, ByVal newPath As String)
+        UpdateTreeNode(oldPath, newPath)
     End Sub
 
 #End Region
@@ -416,7 +416,7 @@ Partial Public Class frmFile
                                   Try
                                       UpdateTranslateStatus(False)
                                       For i As Integer = 0 To lstFiles.Count - 1
-                                          Dim name As String = InvertedFile(folder, Path.GetFileName(lstFiles(i).TrimEnd(Path.DirectorySeparatorChar)))
+                                          Dim name As String = GetUnusedName(folder, Path.GetFileName(lstFiles(i).TrimEnd(Path.DirectorySeparatorChar)))
                                           mDevice.CopyToPhone(afc, lstFiles(i), folder.TrimEnd("/"c) & "/" & name)
                                           ShowProgress(name, i + 1, lstFiles.Count, Welmero.Device.ProgressAction.ProgressSyncing)
                                           If mCancel Then Exit For
@@ -434,7 +434,7 @@ Partial Public Class frmFile
         thd.Start()
     End Sub
 
-    Public Sub ShowExportContactMenu()
+    Public Sub ExportToPC()
         DoExport()
     End Sub
 

@@ -156,9 +156,7 @@ Partial Public Class frmFile
 
         Dim lvw As tbListView = Me.GetCurrentListView()
 
-        Dim tv As System.Windows.Forms.TreeView = Me.tvwLeft
-
-        tv.Nodes.RemoveByKey(pkgidentifier)
+        Me.tvwLeft.Nodes.RemoveByKey(pkgidentifier)
 
         ' Removing the selected node leaves nothing selected, so the file list is emptied and the
         ' buttons are refreshed.
@@ -176,13 +174,13 @@ Partial Public Class frmFile
     ''' <summary>
     ''' This may be called from any thread.
     ''' </summary>
-    Private Sub ShowNoApp(ByVal handleIt As Boolean)
+    Private Sub ShowNoApp(ByVal showPanel As Boolean)
         If Me.InvokeRequired Then
-            Me.Invoke(New Action(Of Boolean)(AddressOf ShowNoApp), handleIt)
+            Me.Invoke(New Action(Of Boolean)(AddressOf ShowNoApp), showPanel)
             Return
         End If
 
-        If handleIt Then
+        If showPanel Then
             pnlNoApp.Visible = True
             pnlNoApp.BringToFront()
         Else
