@@ -187,7 +187,7 @@ Partial Public Class MainForm
 	''' </summary>
 	''' <param name="sender"></param>
 	''' <param name="e"></param>
-	Private Sub cmsTransfer_Opening(sender As Object, e As CancelEventArgs) Handles menuDownload.Opening
+	Private Sub menuDownload_Opening(sender As Object, e As CancelEventArgs) Handles menuDownload.Opening
 		If dgvTransfer.Rows.Count > 0 Then
 			SetMenuItemState()
 		Else

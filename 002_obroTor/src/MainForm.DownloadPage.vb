@@ -26,7 +26,7 @@ Partial Public Class MainForm
     Dim blLockCallBack As Boolean
 #End Region
 
-    Private Sub btnClearSuccessDownloadOffline_MouseDownExecute(ByVal sender As Object, ByVal e As System.EventArgs) Handles lblClearDownloaded.Click
+    Private Sub lblClearDownloaded_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles lblClearDownloaded.Click
 
         ' The confirmation appears only when the grid has rows. An empty grid clears with no
         ' prompt, and the loop below finds nothing.
@@ -100,7 +100,7 @@ Partial Public Class MainForm
                     ' Devices with an empty identifier are left out of the menu.
                     If Len(device.Identifier) = 0 Then Continue For
 
-                    Dim its As New ToolStripMenuItem(device.DeviceName, GetDeviceIcon(device), New EventHandler(AddressOf btnSelecDevice_Click))
+                    Dim its As New ToolStripMenuItem(device.DeviceName, GetDeviceIcon(device), New EventHandler(AddressOf ChangeDownloadDevice))
 
                     its.Tag = device
 
@@ -146,7 +146,7 @@ Partial Public Class MainForm
 
     End Function
 
-    Private Sub btnSelecDevice_Click(ByVal sender As Object, ByVal e As EventArgs)
+    Private Sub ChangeDownloadDevice(ByVal sender As Object, ByVal e As EventArgs)
         Dim its As ToolStripMenuItem = CType(sender, ToolStripMenuItem)
 
         Dim device As iPhoneDevice = CType(its.Tag, iPhoneDevice)
@@ -173,7 +173,7 @@ Partial Public Class MainForm
 #End Region
 
 
-    Private Sub TbTextBox2_KeyDown(ByVal sender As Object, ByVal e As System.Windows.Forms.KeyEventArgs) Handles tbSearchOut.KeyDown
+    Private Sub tbSearchOut_KeyDown(ByVal sender As Object, ByVal e As System.Windows.Forms.KeyEventArgs) Handles tbSearchOut.KeyDown
 
         Dim str As String
 
@@ -193,7 +193,7 @@ Partial Public Class MainForm
         ' Callers trim the text, so blank or whitespace-only input opens no page.
         If str.Length > 0 Then
 
-            Dim downLevel As Integer = BuildMenuSelectDeviceDown()
+            Dim downLevel As Integer = GetDownLevel()
 
             ' The level fills the path and the query is URL-encoded. For example, level 1 with "a
             ' b" gives ".../pages/1/index?q=a+b".
@@ -205,7 +205,7 @@ Partial Public Class MainForm
 
     End Sub
 
-    Private Sub txtTemp_KeyDown(ByVal sender As Object, ByVal e As System.Windows.Forms.KeyEventArgs) Handles txtSearchOut.KeyDown
+    Private Sub txtSearchOut_KeyDown(ByVal sender As Object, ByVal e As System.Windows.Forms.KeyEventArgs) Handles txtSearchOut.KeyDown
 
         Dim strSearchKeyWord As String
 
@@ -221,7 +221,7 @@ Partial Public Class MainForm
 
     End Sub
 
-    Private Sub ts_tridacna_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles btnSearchOut.Click
+    Private Sub btnSearchOut_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles btnSearchOut.Click
 
         Dim strSearchKeyWord As String = CStr(txtSearchOut.Text).Trim
 
@@ -234,7 +234,7 @@ Partial Public Class MainForm
     ''' Returns 0 when no device is connected or phones and iPads are mixed, 1 for phones only and 2
     ''' for iPads only. One iPad plus one iPhone gives 0.
     ''' </summary>
-    Private Function BuildMenuSelectDeviceDown() As Integer
+    Private Function GetDownLevel() As Integer
         Dim downLevel As Integer = 0
 
         If _deviceManager.ConnectedDevices.Count = 1 Then
@@ -281,7 +281,7 @@ Partial Public Class MainForm
     ''' <summary>
     ''' Only selected rows are handled, and only paused or failed ones are restarted.
     ''' </summary>
-    Private Sub ClearStoppedDownload(ByVal sender As Object, ByVal e As System.EventArgs) Handles menuItemRedownload.Click
+    Private Sub menuItemRedownload_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles menuItemRedownload.Click
         '停止的也是等待下载
         For Each row As DataGridViewRow In tbDownloadOffline.SelectedRows
 

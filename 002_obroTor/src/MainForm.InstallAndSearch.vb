@@ -13,7 +13,7 @@ Partial Public Class MainForm
     Dim grid As Welmero.Components.tbDataGridView
     Dim _menuItemState As MenuItemState
 
-    Private Sub installApp(ByVal sender As Object, ByVal e As EventArgs) Handles btnInstall.Click
+    Private Sub btnInstall_Click(ByVal sender As Object, ByVal e As EventArgs) Handles btnInstall.Click
         Dim ofd As OpenFileDialog
         Dim listPackage As List(Of FileSharingPackageInfo)
         Dim pkinfo As FileSharingPackageInfo

@@ -41,7 +41,7 @@ Partial Public Class MainForm
 #Region "方法"
 
 #Region "事件"
-    Private Sub btnSoftDownload_OnClick(ByVal sender As Object, ByVal e As EventArgs) Handles rbtnSoft.CheckedChanged
+    Private Sub rbtnSoft_CheckedChanged(ByVal sender As Object, ByVal e As EventArgs) Handles rbtnSoft.CheckedChanged
         Dim radio As tbRadioButton = CType(sender, tbRadioButton)
 
         If radio.Checked Then
@@ -60,7 +60,7 @@ Partial Public Class MainForm
         End If
     End Sub
 
-    Private Sub btnDownload_OnClick(ByVal sender As Object, ByVal e As EventArgs) Handles rbtnDownload.CheckedChanged
+    Private Sub rbtnDownload_CheckedChanged(ByVal sender As Object, ByVal e As EventArgs) Handles rbtnDownload.CheckedChanged
         Dim radio As tbRadioButton = CType(sender, tbRadioButton)
 
         If radio.Checked Then
@@ -72,7 +72,7 @@ Partial Public Class MainForm
         End If
     End Sub
 
-    Private Sub btnJiaoBenSyncSoft_OnClick(ByVal sender As Object, ByVal e As EventArgs) Handles rbtnJailbreak.CheckedChanged
+    Private Sub rbtnJailbreak_CheckedChanged(ByVal sender As Object, ByVal e As EventArgs) Handles rbtnJailbreak.CheckedChanged
         If Not m_isLoadJailbreak Then
             m_isLoadJailbreak = True
             LoadJailbreakData()
@@ -81,7 +81,7 @@ Partial Public Class MainForm
         ResetDeviceStatus()
     End Sub
 
-    Private Sub btnSystemBackUpConfirm_OnClick(ByVal sender As Object, ByVal e As EventArgs) Handles rbtnFileSharing.CheckedChanged
+    Private Sub rbtnFileSharing_CheckedChanged(ByVal sender As Object, ByVal e As EventArgs) Handles rbtnFileSharing.CheckedChanged
         Dim radio As tbRadioButton = CType(sender, tbRadioButton)
 
         If Not radio.Checked Then
@@ -106,7 +106,7 @@ Partial Public Class MainForm
         End If
     End Sub
 
-    Private Sub btn_CurrentPastClick(ByVal sender As Object, ByVal e As EventArgs) Handles rbtnRecommend.CheckedChanged
+    Private Sub rbtnRecommend_CheckedChanged(ByVal sender As Object, ByVal e As EventArgs) Handles rbtnRecommend.CheckedChanged
         If Not m_isLoadFeature Then
             m_isLoadFeature = True
             wbsRecommend.Navigate("")

@@ -50,7 +50,7 @@ Partial Public Class MainForm
     ''' Does check upgrade in other thread.
     ''' </summary>
     ''' <remarks></remarks>
-    Private Sub bgwCheckUpgrade_DoWork(ByVal sender As Object, ByVal e As System.ComponentModel.DoWorkEventArgs) Handles bgwCheckUpdate.DoWork
+    Private Sub bgwCheckUpdate_DoWork(ByVal sender As Object, ByVal e As System.ComponentModel.DoWorkEventArgs) Handles bgwCheckUpdate.DoWork
         Try
             InitializeDir()
 
@@ -151,7 +151,7 @@ gnotify:
 
     End Sub
 
-    Private Sub bgwCheckUpgrade_RunWorkerCompleted(ByVal sender As Object, ByVal e As System.ComponentModel.RunWorkerCompletedEventArgs) Handles bgwCheckUpdate.RunWorkerCompleted
+    Private Sub bgwCheckUpdate_RunWorkerCompleted(ByVal sender As Object, ByVal e As System.ComponentModel.RunWorkerCompletedEventArgs) Handles bgwCheckUpdate.RunWorkerCompleted
 
         If File.Exists(m_iframeupfolder) Then
             Dim liveUpdatePath As String = Path.Combine(m_iupfolder, "")
