@@ -19,7 +19,7 @@ Partial Public Class MainForm
     Private dataGridView1 As tbDataGridView
     'key为devie.Identifier
 
-    Private Sub onProgressChanged(ByVal ee As InstallState, ByVal dataRow As DataGridViewRow, ByVal downNotice As MultiThreadDownloadItem)
+    Private Sub onProgressChanged(ByVal state As InstallState, ByVal dataRow As DataGridViewRow, ByVal downNotice As MultiThreadDownloadItem)
         Dim installApps As List(Of FileSharingPackageInfo)
         Dim filePath As String
         Dim app As FileSharingPackageInfo
@@ -28,7 +28,7 @@ Partial Public Class MainForm
         Dim pHelper As iPhoneInstallHelper
         Dim btn As tbDataGridViewButtonCellEX
 
-        Select Case ee
+        Select Case state
             Case InstallState.Waiting
                 pDevice = dataRow.Cells.Item("m_cDevice").Value
                 btn = dataRow.Cells.Item("m_cButton")

@@ -45,14 +45,14 @@ Partial Public Class MainForm
     ''' Both the panel control and the dictionary entry are keyed by the device identifier, and a
     ''' missing key is ignored.
     ''' </summary>
-    Private Sub OnDeviceDisconnect(ByVal iDevice As String)
+    Private Sub OnDeviceDisconnect(ByVal identifier As String)
 
-        If pnlSoft.Controls.ContainsKey(iDevice) Then
-            pnlSoft.Controls.RemoveByKey(iDevice)
+        If pnlSoft.Controls.ContainsKey(identifier) Then
+            pnlSoft.Controls.RemoveByKey(identifier)
         End If
 
-        If _dicSoftDgvEX.ContainsKey(iDevice) Then
-            _dicSoftDgvEX.Remove(iDevice)
+        If _dicSoftDgvEX.ContainsKey(identifier) Then
+            _dicSoftDgvEX.Remove(identifier)
         End If
 
     End Sub
@@ -102,10 +102,10 @@ Partial Public Class MainForm
     ''' Hidden rows and rows already InstallSucceed are not counted. With 5 rows, 1 hidden and 1
     ''' succeeded, this returns 3.
     ''' </summary>
-    Private Function GetSoftwareCount(ByVal C_dgv As Welmero.Components.tbDataGridView) As Integer
+    Private Function GetSoftwareCount(ByVal dgv As Welmero.Components.tbDataGridView) As Integer
         Dim counts As Integer = 0
         Dim cell As tbDataGridViewButtonCellEX
-        For Each dr As Welmero.Components.tbDataGridViewRow In DirectCast(C_dgv, DataGridView).Rows
+        For Each dr As Welmero.Components.tbDataGridViewRow In dgv.Rows
 
             cell = DirectCast(dr.Cells("colButton"), tbDataGridViewButtonCellEX)
             If dr.Visible AndAlso cell.tbButtonState <> ButtonState.InstallSucceed Then
@@ -207,19 +207,19 @@ Partial Public Class MainForm
         End If
     End Sub
 
-    Private Delegate Sub DeleteRowDeletegate(ByVal lstRows As List(Of DataGridViewRow), ByVal lstpackages As List(Of FileSharingPackageInfo), ByVal e As String)
-    Private Sub DeleteRow(ByVal lstRows As List(Of DataGridViewRow), ByVal lstpackages As List(Of FileSharingPackageInfo), ByVal e As String)
+    Private Delegate Sub DeleteRowDeletegate(ByVal lstRows As List(Of DataGridViewRow), ByVal lstpackages As List(Of FileSharingPackageInfo), ByVal skipName As String)
+    Private Sub DeleteRow(ByVal lstRows As List(Of DataGridViewRow), ByVal lstpackages As List(Of FileSharingPackageInfo), ByVal skipName As String)
 
         If Me.InvokeRequired Then
 
 
-            Me.Invoke(New DeleteRowDeletegate(AddressOf DeleteRow), lstRows, lstpackages, e)
+            Me.Invoke(New DeleteRowDeletegate(AddressOf DeleteRow), lstRows, lstpackages, skipName)
 
         Else
             For Each dgvEX As Control In pnlSoft.Controls
                 ' The type is matched by its exact name, so subclasses of tbDataGridViewEX are
-                ' skipped, as is the list whose Name equals e.
-                If String.Compare(dgvEX.GetType().Name, "tbDataGridViewEX") = 0 AndAlso dgvEX.Name <> e Then
+                ' skipped, as is the list whose Name equals skipName.
+                If String.Compare(dgvEX.GetType().Name, "tbDataGridViewEX") = 0 AndAlso dgvEX.Name <> skipName Then
                     ' A copy of the rows is walked, as matching rows are removed from the grid.
                     For Each dgvRow As DataGridViewRow In DirectCast(dgvEX, tbDataGridViewEX).Rows.Cast(Of DataGridViewRow)().ToList()
                         For Each dr As DataGridViewRow In lstRows
@@ -302,11 +302,11 @@ Partial Public Class MainForm
         dgvSoft.Cursor = Cursors.Default
     End Sub
 
-    Private Sub SoftInstallOrDelete(ByVal e As DataGridViewRow)
+    Private Sub SoftInstallOrDelete(ByVal row As DataGridViewRow)
 
-        Dim cell As tbDataGridViewButtonCellEX = DirectCast(e.Cells("colButton"), tbDataGridViewButtonCellEX)
+        Dim cell As tbDataGridViewButtonCellEX = DirectCast(row.Cells("colButton"), tbDataGridViewButtonCellEX)
 
-        Dim _download As MultiThreadDownloadItem = CType(e.Tag, MultiThreadDownloadItem)
+        Dim _download As MultiThreadDownloadItem = CType(row.Tag, MultiThreadDownloadItem)
 
         ' Start and ReStart both resume the download item; CancelInstall returns the row to
         ' Waiting, and CancelUpload passes Transfering.
@@ -323,13 +323,13 @@ Partial Public Class MainForm
                 StartDownload(_download)
             Case ButtonState.CancelInstall
                 ''取消安装 到等待安装
-                UpdateStateChanged(InstallState.Waiting, e, _download)
+                UpdateStateChanged(InstallState.Waiting, row, _download)
             Case ButtonState.Install
                 ''开始安装
-                UpdateStateChanged(InstallState.Installing, e, _download)
+                UpdateStateChanged(InstallState.Installing, row, _download)
             Case ButtonState.CancelUpload
                 ''停止上传 
-                UpdateStateChanged(InstallState.Transfering, e, _download)
+                UpdateStateChanged(InstallState.Transfering, row, _download)
         End Select
 
     End Sub

@@ -4,17 +4,17 @@ Imports Welmero.CoreFoundation
 Partial Public Class MainForm
     Inherits Welmero.Components.tbBaseGuiForm
 
-    Dim m_stop As Boolean
+    Dim m_isDownloadDataLoaded As Boolean
     Private dgDownload As tbDataGridView
 
     Public Sub LoadDownloadData()
         Dim list As List(Of MultiThreadDownloadItem)
         ' Once set, later calls return at once, so the three state queries below load into the
         ' grid only once.
-        If m_stop Then
+        If m_isDownloadDataLoaded Then
             Exit Sub
         End If
-        m_stop = True
+        m_isDownloadDataLoaded = True
 
         list = _DownManage.GetItems(ResourceClass.XAP, ResourceType.Any, TaskState.Downloading, TaskSource.Search)
         Me.UpdateDGDownloadState(list, False)
@@ -26,23 +26,23 @@ Partial Public Class MainForm
 
     End Sub
 
-    Private Sub UpdateDGDownloadState(ByRef e As System.Collections.Generic.List(Of Welmero.CoreFoundation.MultiThreadDownloadItem), Optional ByVal g As Boolean = False)
+    Private Sub UpdateDGDownloadState(ByRef items As System.Collections.Generic.List(Of Welmero.CoreFoundation.MultiThreadDownloadItem), Optional ByVal atTop As Boolean = False)
 
         Try
             If Me.InvokeRequired Then
                 ' Invoke is synchronous, so this call returns only after the UI thread has run the
                 ' whole update.
-                Me.Invoke(New DownloadAddHandler(AddressOf UpdateDGDownloadState), e, g)
+                Me.Invoke(New DownloadAddHandler(AddressOf UpdateDGDownloadState), items, atTop)
                 Exit Sub
             End If
 
             dgDownload.SuspendLayout()
             Dim index As Integer = 0
             Dim item As Welmero.CoreFoundation.MultiThreadDownloadItem
-            For Each item In e
-                ' When g is True, items are inserted at rows 0, 1, 2… in list order at the top.
+            For Each item In items
+                ' When atTop is True, items are inserted at rows 0, 1, 2… in list order at the top.
                 ' Otherwise they are appended at the bottom.
-                If g Then
+                If atTop Then
                     UpdateDgDownloadItem(item, index)
                     index += 1
                 Else
@@ -61,9 +61,9 @@ Partial Public Class MainForm
 
     End Sub
 
-    Private Sub UpdateDgDownloadItem(ByVal e As MultiThreadDownloadItem, Optional ByVal g As Integer = -1)
+    Private Sub UpdateDgDownloadItem(ByVal downloadItem As MultiThreadDownloadItem, Optional ByVal index As Integer = -1)
 
-        Dim Item As MultiThreadDownloadItemInfo = e.ItemInfo
+        Dim Item As MultiThreadDownloadItemInfo = downloadItem.ItemInfo
         Dim m_iconImage As Image = My.Resources.software_default
 
         Dim m_progress As Integer
@@ -114,7 +114,7 @@ Partial Public Class MainForm
 
         m_progress = -1
 
-        If g > -1 Then
+        If index > -1 Then
 
             ' An unknown size (0 or less) leaves progress at -1.
             If Item.ResourceSize > 0 Then
@@ -122,11 +122,11 @@ Partial Public Class MainForm
             End If
 
             ' If the text starts with "na ", every "na " in it is stripped.
-            dgDownload.Rows.Insert(g, m_iconImage, Item.Name & "  " & _
+            dgDownload.Rows.Insert(index, m_iconImage, Item.Name & "  " & _
                                    IIf(m_speed.StartsWith("na "), m_speed.Replace("na ", ""), m_speed), _
                                    "", "", "", "")
 
-            rowindex = g
+            rowindex = index
 
             Try
                 ' Scroll only when the new row is at the top. FirstDisplayedScrollingRowIndex
@@ -164,7 +164,7 @@ Partial Public Class MainForm
         If m_status = Status.Complete Then
 
             ' Lowercasing lets ".ZIP" match ".zip".
-            FileTypeText = LCase(System.IO.Path.GetExtension(e.ItemInfo.FilePath))
+            FileTypeText = LCase(System.IO.Path.GetExtension(downloadItem.ItemInfo.FilePath))
             If FileTypeText <> ".zip" Then
                 If FileTypeText <> "" Then
                     row_status = ""
@@ -178,7 +178,7 @@ Partial Public Class MainForm
         Dim btn = DirectCast(dgDownload.Rows(rowindex).Cells("dgdnlcol_action"), tbDataGridViewButtonCellEX)
         btn.tbButtonState = ButtonState.Delete
         ' The Tag carries the item. Schedule updates and removal find a row by its TaskID.
-        dgDownload.Rows(rowindex).Tag = e
+        dgDownload.Rows(rowindex).Tag = downloadItem
 
     End Sub
 

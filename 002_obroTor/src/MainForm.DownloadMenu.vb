@@ -94,8 +94,7 @@ Partial Public Class MainForm
 				download115Url_TaskIDList.Remove(item.ItemInfo.TaskID)
 			End If
 			Dim msg As String = ""
-			Dim f As Object = sender
-			With f
+			With sender
 				' On success the resolved address replaces the item's URL and is passed as a
 				' single-entry list, and the item starts; without one nothing is downloaded.
 				If .CompleteAsyncAnalyseUrl() = True Then

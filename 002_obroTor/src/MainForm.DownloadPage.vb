@@ -294,33 +294,33 @@ Partial Public Class MainForm
 
     End Sub
 
-    Private Sub StartDownload(ByVal e As MultiThreadDownloadItem)
+    Private Sub StartDownload(ByVal item As MultiThreadDownloadItem)
 
         Try
-            Dim b As Boolean = False
-            If e Is Nothing Then Exit Sub
+            Dim isDownloading As Boolean = False
+            If item Is Nothing Then Exit Sub
 
             ' Items the manager already has waiting or downloading are skipped.
-            If _DownManage.IsWaitingOrDownloading(e, b) Then Exit Sub
+            If _DownManage.IsWaitingOrDownloading(item, isDownloading) Then Exit Sub
 
-            Dim source As NetDiskSource = Utility.CheckUrlIsNetDisk(e.ItemInfo.SourceUrl)
+            Dim source As NetDiskSource = Utility.CheckUrlIsNetDisk(item.ItemInfo.SourceUrl)
 
             ' Direct links, and links of no net disk, start at once and never enter the pending queue.
             If source = NetDiskSource.Direct OrElse source = NetDiskSource.Other Then
-                _DownManage.Start(e)
+                _DownManage.Start(item)
                 Exit Sub
             End If
 
             ' Tasks listed in lstAutoStartDown are not queued again.
-            If lstAutoStartDown.Contains(e.ItemInfo.TaskID) Then Exit Sub
+            If lstAutoStartDown.Contains(item.ItemInfo.TaskID) Then Exit Sub
 
             ' The Contains check keeps an item from being queued twice. A newly queued item's row
             ' is shown as waiting.
-            If Not PendingDownloadQueue.Contains(e) Then
-                PendingDownloadQueue.Enqueue(e)
+            If Not PendingDownloadQueue.Contains(item) Then
+                PendingDownloadQueue.Enqueue(item)
 
-                Dim row As DataGridViewRow = GetDownloadRowByFilePath(e.ItemInfo.FilePath)
-                SetDownloadRowStatus(row, Status.DownloadWaiting, e.ItemInfo.Progress, "", "", "")
+                Dim row As DataGridViewRow = GetDownloadRowByFilePath(item.ItemInfo.FilePath)
+                SetDownloadRowStatus(row, Status.DownloadWaiting, item.ItemInfo.Progress, "", "", "")
             End If
 
             ' While blLockCallBack is set, queued items stay in the queue.

@@ -5,11 +5,11 @@ Partial Public Class MainForm
     Inherits Welmero.Components.tbBaseGuiForm
 
     ''' <summary>Shows the file-sharing page with a device's window (True) or with the no-device note (False).</summary>
-    Private Sub ShowFileSharing(ByVal b As Boolean)
-        lblFileSharingNoDevice.Visible = Not b
-        picUsb.Visible = Not b
-        picConnect.Visible = Not b
-        If Not b Then
+    Private Sub ShowFileSharing(ByVal hasDevice As Boolean)
+        lblFileSharingNoDevice.Visible = Not hasDevice
+        picUsb.Visible = Not hasDevice
+        picConnect.Visible = Not hasDevice
+        If Not hasDevice Then
             lblFileSharingNoDevice.BringToFront()
             For Each frm As frmFile In m_DeviceFiles.Values
                 frm.Hide()

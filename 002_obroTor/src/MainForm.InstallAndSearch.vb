@@ -193,9 +193,7 @@ Partial Public Class MainForm
     ''' <summary>
     ''' Any earlier search thread still running is aborted, so only the latest text gets applied.
     ''' </summary>
-    Private Sub SearchFilterShowImpl(ByVal e As Object)
-        Dim _thread As Threading.Thread
-
+    Private Sub SearchFilterShowImpl(ByVal text As Object)
         If _thds IsNot Nothing Then
             If _thds.ThreadState <> Threading.ThreadState.Stopped Then
                 _thds.Abort()
@@ -203,30 +201,27 @@ Partial Public Class MainForm
         End If
 
         _thds = New Threading.Thread(New Threading.ParameterizedThreadStart(AddressOf StartSearchFilterThread))
-        _thread = _thds
         ' The thread is a background thread, so it does not keep the process alive.
-        _thread.IsBackground = True
-        _thread.Start(e)
-
-        _thread = Nothing
+        _thds.IsBackground = True
+        _thds.Start(text)
     End Sub
 
-    Private Sub StartSearchFilterThread(ByVal e As Object)
+    Private Sub StartSearchFilterThread(ByVal text As Object)
         Try
             ' The filter touches grid rows, so the work is marshalled onto the UI thread.
             If Me.InvokeRequired Then
-                Me.Invoke(New CallBackFunc(AddressOf StartSearchFilterThread), e)
+                Me.Invoke(New CallBackFunc(AddressOf StartSearchFilterThread), text)
             Else
-                SearchFilterImpl(e)
+                SearchFilterImpl(text)
             End If
         Catch ex As Exception
             Common.Log(ex.ToString)
         End Try
     End Sub
 
-    Private Sub SearchFilterImpl(ByVal e As Object)
+    Private Sub SearchFilterImpl(ByVal text As Object)
         If Me.InvokeRequired Then
-            Me.Invoke(New CallBackFunc(AddressOf SearchFilterImpl), e)
+            Me.Invoke(New CallBackFunc(AddressOf SearchFilterImpl), text)
             Exit Sub
         End If
 
@@ -237,7 +232,7 @@ Partial Public Class MainForm
         ' After filtering, the first visible row is selected, so a match stays highlighted when
         ' one exists.
         _AppList.ClearSelection()
-        ShowCaseAppList(_AppList, CStr(e))
+        ShowCaseAppList(_AppList, CStr(text))
         UpdateBtnSelectDeviceText()
 
         For Each selectRow As tbDataGridViewRow In _AppList.Rows
@@ -248,15 +243,15 @@ Partial Public Class MainForm
         Next
     End Sub
 
-    Private Sub ShowCaseAppList(ByVal e As DataGridView, ByVal g As String)
+    Private Sub ShowCaseAppList(ByVal appList As DataGridView, ByVal text As String)
         Dim selectRow As DataGridViewRow
         Dim pyComplete As String
         Dim pyShort As String
 
         ' Matching ignores case. An empty query shows every row.
-        g = g.ToLower
+        text = text.ToLower
 
-        For Each selectRow In e.Rows
+        For Each selectRow In appList.Rows
             Dim canSearchName As String = ""
 
             Select Case _menuItemState
@@ -274,7 +269,7 @@ Partial Public Class MainForm
 
             ' A row matches on its raw text, its full pinyin or its pinyin initials. For example,
             ' "wx" matches a name whose initials read "WX".
-            If g.Length <= 0 OrElse canSearchName.ToLower.Contains(g) OrElse pyComplete.ToLower.Contains(g) OrElse pyShort.ToLower.Contains(g) Then
+            If text.Length <= 0 OrElse canSearchName.ToLower.Contains(text) OrElse pyComplete.ToLower.Contains(text) OrElse pyShort.ToLower.Contains(text) Then
                 selectRow.Visible = True
             Else
                 selectRow.Visible = False
@@ -282,11 +277,11 @@ Partial Public Class MainForm
         Next
     End Sub
 
-    Private Sub StartFilter(ByVal e As String)
+    Private Sub StartFilter(ByVal name As String)
         For Each ctrl As Control In pnlSoft.Controls
             ' Names are compared without case. Only the matching grid stays visible, and it is
             ' re-filtered only when it was hidden before.
-            If String.Compare(ctrl.Name, e, True) = 0 Then
+            If String.Compare(ctrl.Name, name, True) = 0 Then
                 If Not ctrl.Visible Then
                     ctrl.Visible = True
                     _AppList = CType(ctrl, tbDataGridViewEX)
@@ -298,9 +293,9 @@ Partial Public Class MainForm
         Next
     End Sub
 
-    Private Sub SelectAppList(ByVal e As String)
+    Private Sub SelectAppList(ByVal name As String)
         For Each ctrl As Control In pnlSoft.Controls
-            If String.Compare(ctrl.Name, e, True) = 0 Then
+            If String.Compare(ctrl.Name, name, True) = 0 Then
                 ctrl.Visible = True
                 _AppList = CType(ctrl, tbDataGridViewEX)
                 ' Unlike StartFilter, switching lists this way clears the search text.

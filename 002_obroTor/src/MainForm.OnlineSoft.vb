@@ -18,17 +18,17 @@ Partial Public Class MainForm
     ''' </summary>
     Private _CanInstallQueue As New Queue(Of KeyValuePair(Of MultiThreadDownloadItem, FileSharingPackageInfo))
 
-    Private Sub _DownManage_BeginDownload(ByVal e As Object, ByVal g As CoreFoundation.MultiThreadDownloadEventArgs)
+    Private Sub _DownManage_BeginDownload(ByVal sender As Object, ByVal e As CoreFoundation.MultiThreadDownloadEventArgs)
         If Me.InvokeRequired Then
             ' Download events arrive on worker threads, but grid rows may only be touched on the
             ' UI thread, so the call is marshalled there.
-            Me.Invoke(New MultiThreadDownloadHandler(AddressOf _DownManage_BeginDownload), e, g)
+            Me.Invoke(New MultiThreadDownloadHandler(AddressOf _DownManage_BeginDownload), sender, e)
         Else
             If Me Is Nothing OrElse Me.IsDisposed Then
                 Return
             End If
             Try
-                Dim item As MultiThreadDownloadItem = e
+                Dim item As MultiThreadDownloadItem = sender
                 ' Without a known size no progress text can be built, so the row is left
                 ' unchanged.
                 If item.ItemInfo.ResourceSize = 0 Then
@@ -38,12 +38,12 @@ Partial Public Class MainForm
                     Dim rowItem As MultiThreadDownloadItem = row.Tag
                     If rowItem.ItemInfo.TaskID = item.ItemInfo.TaskID Then
                         Me._SoftDataGridView.SuspendLayout()
-                        row.Cells("m_cImageStyle").Value = rowItem.ItemInfo.Name & "[" & Utility.FormatFileSize(g.CurPosition) & "/" _
-                            & IIf(g.CurrentLength <= 0, "", Utility.FormatFileSize(g.ResourceSize))
+                        row.Cells("m_cImageStyle").Value = rowItem.ItemInfo.Name & "[" & Utility.FormatFileSize(e.CurPosition) & "/" _
+                            & IIf(e.CurrentLength <= 0, "", Utility.FormatFileSize(e.ResourceSize))
 
                         ' A negative time left shows as an empty cell instead of a time.
-                        SetDownloadRowStatus(row, Status.Download, g.Progress, Utility.FormatFileSize(g.Speed) & "/S", _
-                                         CStr(IIf(g.LeftTime < 0, "", SecondToTime(CInt(g.LeftTime)))), "")
+                        SetDownloadRowStatus(row, Status.Download, e.Progress, Utility.FormatFileSize(e.Speed) & "/S", _
+                                         CStr(IIf(e.LeftTime < 0, "", SecondToTime(CInt(e.LeftTime)))), "")
                         Me._SoftDataGridView.ResumeLayout()
                         Exit For
                     End If
@@ -55,42 +55,42 @@ Partial Public Class MainForm
 
     End Sub
 
-    Private Sub _DownManage_CompletedDownload(ByVal e As Object, ByVal g As CoreFoundation.MultiThreadDownloadCompletedEventArgs)
+    Private Sub _DownManage_CompletedDownload(ByVal sender As Object, ByVal e As CoreFoundation.MultiThreadDownloadCompletedEventArgs)
         If Me.InvokeRequired Then
             ' Invoke is synchronous, so the download thread that raised the event waits until this
             ' handler has finished on the UI thread.
-            Me.Invoke(New MultiThreadDownloadCompletedHandler(AddressOf _DownManage_CompletedDownload), e, g)
+            Me.Invoke(New MultiThreadDownloadCompletedHandler(AddressOf _DownManage_CompletedDownload), sender, e)
         Else
             If Me Is Nothing OrElse Me.IsDisposed Then
                 Return
             End If
             Try
-                Dim item As MultiThreadDownloadItem = e
+                Dim item As MultiThreadDownloadItem = sender
                 For Each row As DataGridViewRow In Me._SoftDataGridView.Rows
                     Dim rowItem As MultiThreadDownloadItem = row.Tag
                     If rowItem.ItemInfo.TaskID = item.ItemInfo.TaskID Then
                         ' A cancelled task still in the waiting list shows as waiting. Any other
                         ' cancelled task shows as paused.
-                        If g.Cancel Then
+                        If e.Cancel Then
                             'Cancel
                             If Me._DownManage.WaitingList.Contains(rowItem) Then
-                                SetDownloadRowStatus(row, Status.DownloadWaiting, g.Progress, "", "", "")
+                                SetDownloadRowStatus(row, Status.DownloadWaiting, e.Progress, "", "", "")
                             Else
-                                SetDownloadRowStatus(row, Status.Pause, g.Progress, "", "", "")
+                                SetDownloadRowStatus(row, Status.Pause, e.Progress, "", "", "")
                             End If
                         Else
                             ' A download counts as finished only when the size is known (above
                             ' zero) and the position has reached it. Any other non-cancelled end
                             ' is a failure, or a pause when ExceptionCancle is set.
-                            If (Not g.Cancel) AndAlso (g.ResourceSize > 0 AndAlso g.CurPosition >= g.ResourceSize) Then
-                                Dim i As String = Path.GetExtension(item.ItemInfo.FilePath).ToLower
+                            If (Not e.Cancel) AndAlso (e.ResourceSize > 0 AndAlso e.CurPosition >= e.ResourceSize) Then
+                                Dim ext As String = Path.GetExtension(item.ItemInfo.FilePath).ToLower
                                 Dim strErr As String = ""
                                 Dim pkg As FileSharingPackageInfo = Nothing
                                 If System.IO.File.Exists(item.ItemInfo.FilePath) Then
                                     ' Only .ipa and .solf files are read as packages. Other files,
                                     ' or a missing file, are still marked complete but carry an
                                     ' error text.
-                                    If (i = ".ipa" OrElse i = ".solf") Then
+                                    If (ext = ".ipa" OrElse ext = ".solf") Then
                                         pkg = PackageInfoReader.GetPackageInfo(item.ItemInfo.FilePath)
                                         ' Only items with a source address are queued for link reporting.
                                         ' The cracked status is resolved first because
@@ -127,7 +127,7 @@ Partial Public Class MainForm
                                 End If
                                 Me._SoftDataGridView.SuspendLayout()
                                 Dim rrow As DataGridViewRow = row
-                                rrow.Cells("m_cImageStyle").Value = rowItem.ItemInfo.Name & "[" & IIf(g.CurrentLength <= 0, "", Utility.FormatFileSize(g.ResourceSize))
+                                rrow.Cells("m_cImageStyle").Value = rowItem.ItemInfo.Name & "[" & IIf(e.CurrentLength <= 0, "", Utility.FormatFileSize(e.ResourceSize))
                                 SetDownloadRowStatus(rrow, Status.Complete, -1, "", "", strErr)
                                 rrow = Nothing
                                 Me._SoftDataGridView.ResumeLayout()
@@ -194,10 +194,10 @@ Partial Public Class MainForm
                             Else
                                 Me._SoftDataGridView.SuspendLayout()
                                 Dim rrow As DataGridViewRow = row
-                                If Not g.ExceptionCancle Then
-                                    SetDownloadRowStatus(rrow, Status.Fail, g.Progress, "", "", "")
+                                If Not e.ExceptionCancle Then
+                                    SetDownloadRowStatus(rrow, Status.Fail, e.Progress, "", "", "")
                                 Else
-                                    SetDownloadRowStatus(rrow, Status.Pause, g.Progress, "", "", "")
+                                    SetDownloadRowStatus(rrow, Status.Pause, e.Progress, "", "", "")
                                 End If
                                 rrow = Nothing
                                 Me._SoftDataGridView.ResumeLayout()
@@ -240,16 +240,16 @@ Partial Public Class MainForm
     ''' </summary>
     Private Sub DoInstallQueue()
         Do
-            Dim i As KeyValuePair(Of MultiThreadDownloadItem, FileSharingPackageInfo)
+            Dim entry As KeyValuePair(Of MultiThreadDownloadItem, FileSharingPackageInfo)
             SyncLock _CanInstallQueue
                 If _CanInstallQueue.Count = 0 Then
                     _InstallAppThread = Nothing
                     Exit Do
                 End If
-                i = _CanInstallQueue.Dequeue
+                entry = _CanInstallQueue.Dequeue
             End SyncLock
             Try
-                Dim item As MultiThreadDownloadItem = i.Key
+                Dim item As MultiThreadDownloadItem = entry.Key
                 Dim url As String = item.ItemInfo.Url
                 Dim realurl As String = item.ItemInfo.SourceUrl
                 ' The source address replaces the download address only when it is recognised as a
@@ -265,7 +265,7 @@ Partial Public Class MainForm
                 If url.Contains("url_filter_2") Then Continue Do
                 If url.Contains("url_filter_3") Then Continue Do
                 If url.Contains("url_filter_4") Then Continue Do
-                Dim pkg As FileSharingPackageInfo = i.Value
+                Dim pkg As FileSharingPackageInfo = entry.Value
                 If pkg Is Nothing Then Continue Do
                 ' Only packages with a non-empty identifier and CrackedInfo None are reported.
                 If pkg.Identifier.Length > 0 AndAlso pkg.CrackedInfo = CrakedInfo.None Then

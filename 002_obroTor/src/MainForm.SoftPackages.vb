@@ -18,16 +18,16 @@ Partial Public Class MainForm
     Private _isLoadFileSharingInfoFinished As Boolean
 #End Region
 
-    Private Sub RemoveTab(ByVal e As iPhoneDevice)
+    Private Sub RemoveTab(ByVal device As iPhoneDevice)
         Try
             ' A device without a tab entry is passed over here and still has its page control
             ' removed.
-            If m_dicTabs.ContainsKey(e.Identifier) Then
-                m_dicTabs.Remove(e.Identifier)
+            If m_dicTabs.ContainsKey(device.Identifier) Then
+                m_dicTabs.Remove(device.Identifier)
             End If
             Dim ctrlRemove As Control = Nothing
             For Each ctrl As Control In Me.pnlSoft.Controls
-                If ctrl.Name = e.Identifier Then
+                If ctrl.Name = device.Identifier Then
                     ctrlRemove = ctrl
                     Exit For
                 End If
@@ -49,11 +49,11 @@ Partial Public Class MainForm
         _PackageReader.Load(True)
     End Sub
 
-    Private Sub OnFileSharingProgress(ByVal e As FileSharingPackageInfo, ByVal g As Integer, ByVal m As Integer)
+    Private Sub OnFileSharingProgress(ByVal package As FileSharingPackageInfo, ByVal index As Integer, ByVal count As Integer)
         If Me.InvokeRequired Then
             ' Re-enters this method on the UI thread with the same arguments, so the dictionary
             ' and the loading picture are only touched there.
-            Me.Invoke(New OnFileSharingProgressHandle(AddressOf OnFileSharingProgress), New Object() {e, g, m})
+            Me.Invoke(New OnFileSharingProgressHandle(AddressOf OnFileSharingProgress), New Object() {package, index, count})
         Else
             picLoading.Visible = True
 
@@ -61,8 +61,8 @@ Partial Public Class MainForm
 
             ' A package keyed by a path already seen is ignored, so the first entry for a path is
             ' kept.
-            If Not m_dicSoftPackage.ContainsKey(e.PackagePath) Then
-                m_dicSoftPackage.Add(e.PackagePath, e)
+            If Not m_dicSoftPackage.ContainsKey(package.PackagePath) Then
+                m_dicSoftPackage.Add(package.PackagePath, package)
             End If
 
         End If
@@ -218,7 +218,7 @@ Partial Public Class MainForm
 
             device = CType(e, iPhoneDevice)
 
-            LoadDeviceInfo(CType(e, iPhoneDevice))
+            LoadDeviceInfo(device)
 
             device.InstalledApplications(ApplicationType.Any, False)
 
