@@ -137,7 +137,7 @@ Partial Public Class MainForm
                 End If
                 Return
             Else
-                btnSelectDevice.Text = GetDeviceShortName(CStr(currentDevice._Device.DeviceName), btnSelectDevice.Font)
+                btnSelectDevice.Text = GetDeviceShortName(currentDevice._Device.DeviceName, btnSelectDevice.Font)
                 btnSelectDevice.tbIconImage = GetDeviceIcon(currentDevice._Device)
             End If
 

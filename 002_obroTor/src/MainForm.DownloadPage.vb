@@ -179,7 +179,7 @@ Partial Public Class MainForm
 
         If e.KeyCode = Keys.Enter Then
 
-            str = CStr(tbSearchOut.Text).Trim
+            str = tbSearchOut.Text.Trim
 
             SearchByString(str)
 
@@ -213,7 +213,7 @@ Partial Public Class MainForm
 
             Case Keys.Enter
 
-                strSearchKeyWord = CStr(txtSearchOut.Text).Trim
+                strSearchKeyWord = txtSearchOut.Text.Trim
 
                 SearchByString(strSearchKeyWord)
 
@@ -223,7 +223,7 @@ Partial Public Class MainForm
 
     Private Sub btnSearchOut_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles btnSearchOut.Click
 
-        Dim strSearchKeyWord As String = CStr(txtSearchOut.Text).Trim
+        Dim strSearchKeyWord As String = txtSearchOut.Text.Trim
 
         SearchByString(strSearchKeyWord)
 
@@ -241,7 +241,7 @@ Partial Public Class MainForm
 
             Dim device As iPhoneDevice = _deviceManager.ConnectedDevices(0)
 
-            If CStr(device.ProductType).StartsWith("iPad") Then
+            If device.ProductType.StartsWith("iPad") Then
                 downLevel = 2
             Else
                 downLevel = 1
@@ -255,7 +255,7 @@ Partial Public Class MainForm
 
             For Each device As iPhoneDevice In _deviceManager.ConnectedDevices
 
-                If CStr(device.ProductType).StartsWith("iPad") Then
+                If device.ProductType.StartsWith("iPad") Then
                     bIsIPad = True
                 Else
                     bIsIPhone = True

@@ -61,7 +61,7 @@ Partial Public Class MainForm
             Folder.CheckFolder()
             InitSoftAndDevices()
 
-            CType(Me, Form).Size = _formSize
+            Me.Size = _formSize
 
             lstDownloaded = New tbDataGridView()
             InitializeTempControls()

@@ -126,13 +126,10 @@ Partial Public Class MainForm
                                     strErr = "下载好的文件不存在"
                                 End If
                                 Me._SoftDataGridView.SuspendLayout()
-                                Dim rrow As DataGridViewRow = row
-                                rrow.Cells("m_cImageStyle").Value = rowItem.ItemInfo.Name & "[" & IIf(e.CurrentLength <= 0, "", Utility.FormatFileSize(e.ResourceSize))
-                                SetDownloadRowStatus(rrow, Status.Complete, -1, "", "", strErr)
-                                rrow = Nothing
+                                row.Cells("m_cImageStyle").Value = rowItem.ItemInfo.Name & "[" & IIf(e.CurrentLength <= 0, "", Utility.FormatFileSize(e.ResourceSize))
+                                SetDownloadRowStatus(row, Status.Complete, -1, "", "", strErr)
                                 Me._SoftDataGridView.ResumeLayout()
-                                Dim bolSoundValue As Boolean = IniSetting.GetSoundValue
-                                If bolSoundValue Then
+                                If IniSetting.GetSoundValue Then
                                     ' While a sound thread is still running, further completions
                                     ' play no extra sound.
                                     If Me._DownloadCompleteSoundThread Is Nothing OrElse (Me._DownloadCompleteSoundThread.ThreadState And System.Threading.ThreadState.Stopped) = System.Threading.ThreadState.Stopped Then
@@ -141,8 +138,7 @@ Partial Public Class MainForm
                                         Me._DownloadCompleteSoundThread.Start()
                                     End If
                                 End If
-                                Dim bolFormValue As Boolean = IniSetting.GetFormValue
-                                If bolFormValue Then
+                                If IniSetting.GetFormValue Then
                                     ' Only one popup is shown at a time. When one is already open,
                                     ' its content is replaced instead.
                                     If Common.CheckFormExist(GetType(DownloadNotifyForm)) Is Nothing Then
@@ -193,13 +189,11 @@ Partial Public Class MainForm
                                 End If
                             Else
                                 Me._SoftDataGridView.SuspendLayout()
-                                Dim rrow As DataGridViewRow = row
                                 If Not e.ExceptionCancle Then
-                                    SetDownloadRowStatus(rrow, Status.Fail, e.Progress, "", "", "")
+                                    SetDownloadRowStatus(row, Status.Fail, e.Progress, "", "", "")
                                 Else
-                                    SetDownloadRowStatus(rrow, Status.Pause, e.Progress, "", "", "")
+                                    SetDownloadRowStatus(row, Status.Pause, e.Progress, "", "", "")
                                 End If
-                                rrow = Nothing
                                 Me._SoftDataGridView.ResumeLayout()
                             End If
                         End If

@@ -68,7 +68,7 @@ Partial Public Class MainForm
             End If
 
             'Notify User
-            doNotify(hints, CType(Language.GetString(""), String))
+            doNotify(hints, Language.GetString(""))
 
             Try
                 If (Directory.Exists(m_iupfolder)) Then
@@ -125,7 +125,7 @@ Partial Public Class MainForm
                         File.Move(tmpUrl, m_iframeupfolder)
                     Catch ex As Exception
                         _CheckUpgrade = False
-                        doNotify(hints, CType(Language.GetString(""), String))
+                        doNotify(hints, Language.GetString(""))
 
                         Exit Sub
                     End Try
@@ -164,13 +164,13 @@ gnotify:
             End If
 
         ElseIf (ExistNew) Then
-            Dim resulr As DialogResult = MessageBox.Show(CStr(Language.GetString("")), Language.GetString(""), MessageBoxButtons.YesNo, MessageBoxIcon.Question, MessageBoxDefaultButton.Button2)
+            Dim resulr As DialogResult = MessageBox.Show(Language.GetString(""), Language.GetString(""), MessageBoxButtons.YesNo, MessageBoxIcon.Question, MessageBoxDefaultButton.Button2)
 
             If resulr = Windows.Forms.DialogResult.Yes Then
                 _IsClose = True
                 Me.Close()
 
-                Dim exePath As String = CStr(Folder.AppFolder & "")
+                Dim exePath As String = Folder.AppFolder & ""
 
                 If File.Exists(exePath) Then
                     Dim proc As New Process
@@ -246,7 +246,7 @@ gnotify:
     Private Sub InitializeDir()
 
         m_iframeupfolder = Path.Combine(Directory.GetCurrentDirectory, "")
-        m_iupfolder = Path.Combine(CStr(Folder.UpgradeFolder), "")
+        m_iupfolder = Path.Combine(Folder.UpgradeFolder, "")
     End Sub
 
     Private Function GetUpgradeUrl(ByVal version As String, ByRef newVersion As String) As String
@@ -254,7 +254,7 @@ gnotify:
         Dim content As String
         Dim downUrl As String = ""
 
-        ' The version service's address is a setting (WebUrl); the code's own text is blank.
+        ' The version service's address is a setting (WebUrl).
         Dim url As String = WebUrl.CheckUpgrade & ""
         content = Common.GetContentStringFromUrl(url & version, System.Text.Encoding.UTF8, 40000)
 
@@ -332,12 +332,10 @@ gnotify:
                 Exit Sub
             End If
 
-            Dim mainNotify As NotifyIcon = mNotifyIcon
 
-            mainNotify.BalloonTipIcon = ToolTipIcon.None
-            mainNotify.BalloonTipText = strText
-            mainNotify.ShowBalloonTip(If(timeOut > 0, timeOut * 1000, 2000))
-            mainNotify = Nothing
+            mNotifyIcon.BalloonTipIcon = ToolTipIcon.None
+            mNotifyIcon.BalloonTipText = strText
+            mNotifyIcon.ShowBalloonTip(If(timeOut > 0, timeOut * 1000, 2000))
         Catch ex As Exception
         End Try
     End Sub
