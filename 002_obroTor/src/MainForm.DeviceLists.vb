@@ -16,7 +16,7 @@ Partial Public Class MainForm
     ''' <summary>
     ''' 当前页的设备管理类
     ''' </summary>
-    Private currentDevice As tbDataGridViewEX
+    Private currentDeviceList As tbDataGridViewEX
 
     ''' <summary>
     ''' 软件包路径(小写)=软件包信息
@@ -82,11 +82,11 @@ Partial Public Class MainForm
 
                     ' Item throws if no install helper is registered for this identifier; the
                     ' Catch then logs it, enables the buttons and puts back the label's text, so no
-                    ' list is added and currentDevice keeps its previous value.
+                    ' list is added and currentDeviceList keeps its previous value.
                     Dim sflist As New tbDataGridViewEX(Language, iDevice.Identifier, iDevice, _dicInstallHelper.Item(iDevice.Identifier))
 
                     pnlSoft.Controls.Add(sflist)
-                    Me.currentDevice = sflist
+                    Me.currentDeviceList = sflist
                     LoadDeviceSoftware(iDevice.Identifier)
                 Catch ex As Exception
                     Common.LogException(ex.ToString())
@@ -123,25 +123,25 @@ Partial Public Class MainForm
 
         Else
             ' Without a device list shown there is nothing to show on the button.
-            If currentDevice Is Nothing Then Return
+            If currentDeviceList Is Nothing Then Return
             ' A list named "IpodSofwareNum" stands for the page with no usable device; it shows
             ' the device mode instead of a count and returns early.
-            If currentDevice.Name = "IpodSofwareNum" Then
+            If currentDeviceList.Name = "IpodSofwareNum" Then
                 btnSelectDevice.Text = "没有找到设备"
                 btnSelectDevice.tbIconImage = Nothing
 
-                lblSoftNum.Text = String.Format("正处于{0}状态下", GetDeviceMode(currentDevice))
+                lblSoftNum.Text = String.Format("正处于{0}状态下", GetDeviceMode(currentDeviceList))
 
                 If deviceType = MainFormType.Simple Then
                     btnSelectDevice.Visible = False
                 End If
                 Return
             Else
-                btnSelectDevice.Text = GetDeviceShortName(currentDevice._Device.DeviceName, btnSelectDevice.Font)
-                btnSelectDevice.tbIconImage = GetDeviceIcon(currentDevice._Device)
+                btnSelectDevice.Text = GetDeviceShortName(currentDeviceList._Device.DeviceName, btnSelectDevice.Font)
+                btnSelectDevice.tbIconImage = GetDeviceIcon(currentDeviceList._Device)
             End If
 
-            lblSoftNum.Text = String.Format("共{0}个可安装的软件", GetSoftwareCount(currentDevice))
+            lblSoftNum.Text = String.Format("共{0}个可安装的软件", GetSoftwareCount(currentDeviceList))
 
             If deviceType = MainFormType.Simple Then
                 btnSelectDevice.Size = New Size(150, 28)

@@ -103,7 +103,7 @@ Partial Public Class MainForm
     End Function
 
     ''' <summary>Stops the selected tasks that wait or download.</summary>
-    Private Sub MenuStateChange(rows As DataGridViewSelectedRowCollection, b As Boolean)
+    Private Sub StopTasks(rows As DataGridViewSelectedRowCollection, hasCompleted As Boolean)
         For Each r As DataGridViewRow In rows
             Dim item As MultiThreadDownloadItem = TryCast(r.Tag, MultiThreadDownloadItem)
             If item IsNot Nothing AndAlso item.ItemInfo.Status <> TaskState.Completed Then _DownManage.Stop(item)

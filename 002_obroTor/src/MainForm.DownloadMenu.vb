@@ -131,16 +131,16 @@ Partial Public Class MainForm
 	End Sub
 	
 	Private Sub menuItemStop_Click(sender As Object, e As EventArgs) Handles menuItemStop.Click
-		Dim b As Boolean = False
-		' b becomes True if any selected row is Complete.
+		Dim hasCompleted As Boolean = False
+		' hasCompleted becomes True if any selected row is Complete.
 		For Each r As tbDataGridViewRow In dgvTransfer.SelectedRows
 			Dim img As tbDataGridViewImageCellEX = DirectCast(r.Cells("m_cImageStyle"), tbDataGridViewImageCellEX)
 			If img.tbImageStyle = Status.Complete Then
-				b = True
+				hasCompleted = True
 				Exit For
 			End If
 		Next
-		MenuStateChange(dgvTransfer.SelectedRows, b)
+		StopTasks(dgvTransfer.SelectedRows, hasCompleted)
 	End Sub
 	
 	''' <summary>

@@ -7,7 +7,7 @@ Partial Public Class MainForm
     Inherits Welmero.Components.tbBaseGuiForm
 
     Dim _CurrentPageKey As PageKey
-    Dim _thds As Threading.Thread
+    Dim _searchThread As Threading.Thread
     Dim _curDevice As iPhoneDevice
     Dim _AppList As tbDataGridViewEX
     Dim grid As Welmero.Components.tbDataGridView
@@ -179,9 +179,9 @@ Partial Public Class MainForm
 
     Private Sub SearchFilterShowImpl()
         Try
-            If Not _thds Is Nothing Then
-                If _thds.ThreadState <> Threading.ThreadState.Stopped Then
-                    Common.KillThread(_thds)
+            If Not _searchThread Is Nothing Then
+                If _searchThread.ThreadState <> Threading.ThreadState.Stopped Then
+                    Common.KillThread(_searchThread)
                 End If
             End If
         Catch ex As Exception
@@ -194,16 +194,16 @@ Partial Public Class MainForm
     ''' Any earlier search thread still running is aborted, so only the latest text gets applied.
     ''' </summary>
     Private Sub SearchFilterShowImpl(ByVal text As Object)
-        If _thds IsNot Nothing Then
-            If _thds.ThreadState <> Threading.ThreadState.Stopped Then
-                _thds.Abort()
+        If _searchThread IsNot Nothing Then
+            If _searchThread.ThreadState <> Threading.ThreadState.Stopped Then
+                _searchThread.Abort()
             End If
         End If
 
-        _thds = New Threading.Thread(New Threading.ParameterizedThreadStart(AddressOf StartSearchFilterThread))
+        _searchThread = New Threading.Thread(New Threading.ParameterizedThreadStart(AddressOf StartSearchFilterThread))
         ' The thread is a background thread, so it does not keep the process alive.
-        _thds.IsBackground = True
-        _thds.Start(text)
+        _searchThread.IsBackground = True
+        _searchThread.Start(text)
     End Sub
 
     Private Sub StartSearchFilterThread(ByVal text As Object)

@@ -15,7 +15,7 @@ Partial Public Class MainForm
 
     Private m_loadSoftData As Boolean
 
-    Private m_SelectShouQuanDevice As tbDataGridViewEX
+    Private m_shownSoftList As tbDataGridViewEX
 
     Private m_sizMainFormSize As System.Drawing.Size    '主窗口的大小
     Private m_isFormReady As Boolean
@@ -219,7 +219,7 @@ Partial Public Class MainForm
                     _dicInstallHelper.Remove(e.Device.Identifier)
                 End If
                 If m_loadSoftData Then
-                    If m_SelectShouQuanDevice.Name = e.Device.Identifier Then
+                    If m_shownSoftList.Name = e.Device.Identifier Then
                         CloseGridView("")
                     End If
                 End If

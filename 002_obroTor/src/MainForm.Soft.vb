@@ -34,7 +34,7 @@ Partial Public Class MainForm
     Private Sub InitGridView()
         dgvSoft = m_sftDLGridView
         dgvSoftMirror = m_sftDLGridView
-        m_SelectShouQuanDevice = m_sftDLGridView
+        m_shownSoftList = m_sftDLGridView
         _softMenu = New ContextMenuStrip()
         _softMenu.Items.Add("Select all", Nothing, AddressOf btnSelectAll_Click)
         _softMenu.Items.Add("Invert selection", Nothing, AddressOf btnReverseSelect_Click)
@@ -103,9 +103,9 @@ Partial Public Class MainForm
         If m_sftDLGridView Is Nothing Then Return
         If name.Length = 0 Then name = m_sftDLGridView.Name
         SelectAppList(name)
-        m_SelectShouQuanDevice = _AppList
+        m_shownSoftList = _AppList
         If _AppList Is m_sftDLGridView Then
-            currentDevice = Nothing
+            currentDeviceList = Nothing
             btnSelectDevice.Text = ""
             btnSelectDevice.tbIconImage = Nothing
             UpdateSoftNum(dgvSoft, EventArgs.Empty)
@@ -117,7 +117,7 @@ Partial Public Class MainForm
         If id = "PC" Then
             CloseGridView("")
         ElseIf _dicSoftDgvEX.ContainsKey(id) Then
-            currentDevice = _dicSoftDgvEX(id)
+            currentDeviceList = _dicSoftDgvEX(id)
             CloseGridView(id)
         End If
     End Sub
@@ -128,8 +128,8 @@ Partial Public Class MainForm
 
     ''' <summary>Forgets a device that went: its list, and the soft list's installs onto it.</summary>
     Private Sub ClearDeviceInfo(device As iPhoneDevice)
-        If currentDevice IsNot Nothing AndAlso currentDevice._Device IsNot Nothing AndAlso currentDevice._Device.Identifier = device.Identifier Then
-            currentDevice = Nothing
+        If currentDeviceList IsNot Nothing AndAlso currentDeviceList._Device IsNot Nothing AndAlso currentDeviceList._Device.Identifier = device.Identifier Then
+            currentDeviceList = Nothing
             btnSelectDevice.Text = ""
             btnSelectDevice.tbIconImage = Nothing
         End If
@@ -162,7 +162,7 @@ Partial Public Class MainForm
         pnlSoft.Controls.Add(grid)
         _dicSoftDgvEX(device.Identifier) = grid
         JoinSoftGrid(grid)
-        currentDevice = grid
+        currentDeviceList = grid
         dgvSoftMirror = grid
     End Sub
 
@@ -172,8 +172,8 @@ Partial Public Class MainForm
             Me.Invoke(New ThreadStart(AddressOf LoadPnlSoft))
             Return
         End If
-        SelectAppList(currentDevice.Name)
-        m_SelectShouQuanDevice = currentDevice
+        SelectAppList(currentDeviceList.Name)
+        m_shownSoftList = currentDeviceList
         UpdateBtnSelectDeviceText()
         picLoading.Visible = False
     End Sub
@@ -251,7 +251,7 @@ Partial Public Class MainForm
         If Me.IsDisposed OrElse Not Me.IsHandleCreated Then Return
         Me.BeginInvoke(New Action(Sub()
                                       txtStatus.Text = "Finished."
-                                      If currentDevice IsNot Nothing AndAlso currentDevice Is _AppList Then UpdateBtnSelectDeviceText()
+                                      If currentDeviceList IsNot Nothing AndAlso currentDeviceList Is _AppList Then UpdateBtnSelectDeviceText()
                                   End Sub))
     End Sub
 

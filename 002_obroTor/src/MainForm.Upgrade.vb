@@ -28,7 +28,7 @@ Partial Public Class MainForm
 
     Private m_frmupgrader As LiveUpdateForm
 
-    Private m_iframeupfolder As String
+    Private m_upgradePackage As String
 
     ''' <summary>
     ''' 更新文件夹
@@ -84,12 +84,12 @@ Partial Public Class MainForm
 
                 Dim http As New Http
 
-                Dim tmpUrl As String = m_iframeupfolder & "LU.exe"
+                Dim tmpPackage As String = m_upgradePackage & "LU.exe"
 
-                If File.Exists(m_iframeupfolder) Then
+                If File.Exists(m_upgradePackage) Then
 
                     Try
-                        Dim fileI As New FileInfo(m_iframeupfolder)
+                        Dim fileI As New FileInfo(m_upgradePackage)
 
                         Dim filelen As Long = fileI.Length
 
@@ -107,22 +107,22 @@ Partial Public Class MainForm
                 doNotify(hints, Language.GetString(""))
 
                 Try
-                    If File.Exists(tmpUrl) Then
+                    If File.Exists(tmpPackage) Then
                         ' Delete file if it exists
-                        File.Delete(tmpUrl)
+                        File.Delete(tmpPackage)
                     End If
 
                 Catch ex As Exception
                 End Try
 
-                If http.DownLoadFile(newversion, tmpUrl) Then
+                If http.DownLoadFile(newversion, tmpPackage) Then
                     ' If file has downloada done, then do move file at this thread.
                     Try
 
-                        If File.Exists(m_iframeupfolder) Then
-                            File.Delete(m_iframeupfolder)
+                        If File.Exists(m_upgradePackage) Then
+                            File.Delete(m_upgradePackage)
                         End If
-                        File.Move(tmpUrl, m_iframeupfolder)
+                        File.Move(tmpPackage, m_upgradePackage)
                     Catch ex As Exception
                         _CheckUpgrade = False
                         doNotify(hints, Language.GetString(""))
@@ -132,8 +132,8 @@ Partial Public Class MainForm
                 End If
             Else
                 ' Currently Welmero is the latest version.
-                If File.Exists(m_iframeupfolder) Then
-                    File.Delete(m_iframeupfolder)
+                If File.Exists(m_upgradePackage) Then
+                    File.Delete(m_upgradePackage)
                 End If
 
                 ExistNew = CheckMobileClientUpgrade()
@@ -153,10 +153,10 @@ gnotify:
 
     Private Sub bgwCheckUpdate_RunWorkerCompleted(ByVal sender As Object, ByVal e As System.ComponentModel.RunWorkerCompletedEventArgs) Handles bgwCheckUpdate.RunWorkerCompleted
 
-        If File.Exists(m_iframeupfolder) Then
+        If File.Exists(m_upgradePackage) Then
             Dim liveUpdatePath As String = Path.Combine(m_iupfolder, "")
-            LiveUpdateHelper.ExtractFiles(m_iframeupfolder, m_iupfolder, New String() {""})
-            m_frmupgrader = New LiveUpdateForm(Application.ExecutablePath, m_downversion, liveUpdatePath, m_iframeupfolder, m_iupfolder, Language)
+            LiveUpdateHelper.ExtractFiles(m_upgradePackage, m_iupfolder, New String() {""})
+            m_frmupgrader = New LiveUpdateForm(Application.ExecutablePath, m_downversion, liveUpdatePath, m_upgradePackage, m_iupfolder, Language)
 
             If Common.CheckFormExist(m_frmupgrader.GetType) Is Nothing Then
                 m_frmupgrader.BringToFront()
@@ -164,9 +164,9 @@ gnotify:
             End If
 
         ElseIf (ExistNew) Then
-            Dim resulr As DialogResult = MessageBox.Show(Language.GetString(""), Language.GetString(""), MessageBoxButtons.YesNo, MessageBoxIcon.Question, MessageBoxDefaultButton.Button2)
+            Dim result As DialogResult = MessageBox.Show(Language.GetString(""), Language.GetString(""), MessageBoxButtons.YesNo, MessageBoxIcon.Question, MessageBoxDefaultButton.Button2)
 
-            If resulr = Windows.Forms.DialogResult.Yes Then
+            If result = Windows.Forms.DialogResult.Yes Then
                 _IsClose = True
                 Me.Close()
 
@@ -245,7 +245,7 @@ gnotify:
 
     Private Sub InitializeDir()
 
-        m_iframeupfolder = Path.Combine(Directory.GetCurrentDirectory, "")
+        m_upgradePackage = Path.Combine(Directory.GetCurrentDirectory, "")
         m_iupfolder = Path.Combine(Folder.UpgradeFolder, "")
     End Sub
 
@@ -279,7 +279,7 @@ gnotify:
 
         InitializeDir()
 
-        If Not File.Exists(m_iframeupfolder) Then
+        If Not File.Exists(m_upgradePackage) Then
             Exit Sub
         End If
 
@@ -299,13 +299,13 @@ gnotify:
             End Try
 
             Try
-                File.Delete(m_iframeupfolder)
+                File.Delete(m_upgradePackage)
             Catch ex As Exception
             End Try
 
         Else
 
-            LiveUpdateHelper.StartLiveUpdateExe(m_iframeupfolder, m_iupfolder, CStr(GetParentProcess()), "")
+            LiveUpdateHelper.StartLiveUpdateExe(m_upgradePackage, m_iupfolder, CStr(GetParentProcess()), "")
 
         End If
 
