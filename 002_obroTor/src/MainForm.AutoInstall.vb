@@ -90,10 +90,10 @@ Partial Public Class MainForm
     End Sub
 
     Private Sub UpdateTaskStatus()
-        Dim UnSuccedCell As tbDataGridViewStatusCell
+        Dim statusCell As tbDataGridViewStatusCell
         For Each dt As DataGridViewRow In Me.dataGridView1.Rows
-            UnSuccedCell = dt.Cells("m_cStatus")
-            If UnSuccedCell.DispalyStatus = Status.InstallSucceed OrElse UnSuccedCell.DispalyStatus = Status.InstallFailed Then
+            statusCell = dt.Cells("m_cStatus")
+            If statusCell.DispalyStatus = Status.InstallSucceed OrElse statusCell.DispalyStatus = Status.InstallFailed Then
                 SetDownloadRowStatus(dt, Status.Complete, -1, "", "", "")
             End If
         Next

@@ -183,10 +183,10 @@ Partial Public Class MainForm
     End Sub
 
 
-    Private Sub OnTaskSchedule(ByVal e As MultiThreadDownloadItem)
+    Private Sub OnTaskSchedule(ByVal task As MultiThreadDownloadItem)
 
         If dgDownload.InvokeRequired Then
-            dgDownload.Invoke(New TaskChangedHandler(AddressOf OnTaskSchedule), e)
+            dgDownload.Invoke(New TaskChangedHandler(AddressOf OnTaskSchedule), task)
             Exit Sub
         End If
 
@@ -195,7 +195,7 @@ Partial Public Class MainForm
 
                 ' A row without an item Tag throws here, and the catch then ends the scan.
                 Dim item = DirectCast(row.Tag, MultiThreadDownloadItem)
-                If item.ItemInfo.TaskID = e.ItemInfo.TaskID Then
+                If item.ItemInfo.TaskID = task.ItemInfo.TaskID Then
 
                     Dim ico As Image = My.Resources.Pause
                     Dim m_status As Status = Status.Pause
@@ -203,14 +203,14 @@ Partial Public Class MainForm
 
                     ' The downloading list is checked first. A task in neither list shows as
                     ' paused with no progress.
-                    If _DownManage.DownloadingList.Contains(e) Then
+                    If _DownManage.DownloadingList.Contains(task) Then
                         ico = My.Resources.Download
                         m_status = Status.Download
 
                         SetDownloadRowStatus(row, m_status, item.ItemInfo.Progress, "", "", "")
 
 
-                    ElseIf _DownManage.WaitingList.Contains(e) Then
+                    ElseIf _DownManage.WaitingList.Contains(task) Then
                         ico = My.Resources.Waiting
                         m_status = Status.DownloadWaiting
 
@@ -227,10 +227,10 @@ Partial Public Class MainForm
         End Try
     End Sub
 
-    Private Sub UpdateDgDownloadItemAddOrRemove(ByVal e As MultiThreadDownloadItem)
+    Private Sub UpdateDgDownloadItemAddOrRemove(ByVal task As MultiThreadDownloadItem)
 
         If dgDownload.InvokeRequired Then
-            dgDownload.Invoke(New TaskChangedHandler(AddressOf UpdateDgDownloadItemAddOrRemove), e)
+            dgDownload.Invoke(New TaskChangedHandler(AddressOf UpdateDgDownloadItemAddOrRemove), task)
             Exit Sub
         End If
 
@@ -238,7 +238,7 @@ Partial Public Class MainForm
 
             For Each row As DataGridViewRow In dgDownload.Rows
                 Dim item = DirectCast(row.Tag, MultiThreadDownloadItem)
-                If item.ItemInfo.TaskID = e.ItemInfo.TaskID Then
+                If item.ItemInfo.TaskID = task.ItemInfo.TaskID Then
                     ' Exit For is required because the row collection changes under the For Each
                     ' after a removal.
                     dgDownload.Rows.Remove(row)

@@ -93,7 +93,7 @@ Partial Public Class MainForm
 
             ' Device entries are listed only when several devices are connected or none has been
             ' picked yet. With one device already picked, the menu opens with no items.
-            If _deviceManager.ConnectedDevices.Count > 1 OrElse m_downloadDeviceChange Is Nothing Then
+            If _deviceManager.ConnectedDevices.Count > 1 OrElse m_downloadDevice Is Nothing Then
 
                 For Each device As iPhoneDevice In _deviceManager.ConnectedDevices
 
@@ -155,7 +155,7 @@ Partial Public Class MainForm
 
         btnSelectDeviceDownload.tbIconImage = its.Image
 
-        m_downloadDeviceChange = device
+        m_downloadDevice = device
         If m_sftDLGridView IsNot Nothing Then m_sftDLGridView.SetInstallHelper(_dicInstallHelper(device.Identifier))
 
         ' With zero devices the flag keeps its previous value.

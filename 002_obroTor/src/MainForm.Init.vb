@@ -41,20 +41,20 @@ Partial Public Class MainForm
             Me.mNotifyIcon.Icon = My.Resources.notifyicon
             REFERENCEMainFormForWpfForm(Me)
 
-            Dim SysCultrue As System.Globalization.CultureInfo = System.Globalization.CultureInfo.CurrentCulture
+            Dim culture As System.Globalization.CultureInfo = System.Globalization.CultureInfo.CurrentCulture
             ' An empty key keeps the system culture. A culture name that fails to parse is
             ' ignored, so the system culture stays in use.
-            Dim lAnguage As String = IniClass.GetIniSectionKey(SysLanguageSectinKey, SysLanguageKey, Folder.ConfigIniFile)
-            If lAnguage.Length > 0 Then
+            Dim cultureName As String = IniClass.GetIniSectionKey(SysLanguageSectinKey, SysLanguageKey, Folder.ConfigIniFile)
+            If cultureName.Length > 0 Then
                 Try
-                    SysCultrue = New System.Globalization.CultureInfo(lAnguage)
+                    culture = New System.Globalization.CultureInfo(cultureName)
                 Catch ex As Exception
                 End Try
 
             End If
 
 
-            Me.Language = New LanguageInterface(ResManager.Language, SysCultrue)
+            Me.Language = New LanguageInterface(ResManager.Language, culture)
 
             CleanFilterDir()
 

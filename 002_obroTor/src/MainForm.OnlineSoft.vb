@@ -158,7 +158,7 @@ Partial Public Class MainForm
                                 End If
                                 If Not pkg Is Nothing Then
                                     Me.AddPackage(pkg)
-                                    If Not Me.m_downloadDeviceChange Is Nothing Then
+                                    If Not Me.m_downloadDevice Is Nothing Then
                                         Dim bolNeedInstall As Boolean = False
                                         If IniSetting.GetAutoInstallValue() Then
                                             bolNeedInstall = True
@@ -168,19 +168,19 @@ Partial Public Class MainForm
                                             ' connected device; only that device's task is deleted,
                                             ' as the install goes only there.
                                             Dim alIPhoneIdentifier As List(Of String) = Database.Get_InstallTask_PhoneIdentifier_ByFilePath(pkg.PackagePath)
-                                            If alIPhoneIdentifier.Contains(Me.m_downloadDeviceChange.DeviceIdentifier) Then 'bolFromInstallTask
+                                            If alIPhoneIdentifier.Contains(Me.m_downloadDevice.DeviceIdentifier) Then 'bolFromInstallTask
                                                 bolNeedInstall = True
-                                                Database.Delete_InstallTask(pkg.Identifier, Me.m_downloadDeviceChange.DeviceIdentifier)
+                                                Database.Delete_InstallTask(pkg.Identifier, Me.m_downloadDevice.DeviceIdentifier)
                                             End If
                                         End If
                                         If bolNeedInstall Then
                                             ' The indexer throws when no helper exists for this
                                             ' device. That exception is caught and logged below,
                                             ' and any remaining steps are skipped.
-                                            Dim iih As iPhoneInstallHelper = _dicInstallHelper(Me.m_downloadDeviceChange.DeviceIdentifier)
+                                            Dim iih As iPhoneInstallHelper = _dicInstallHelper(Me.m_downloadDevice.DeviceIdentifier)
                                             Dim al As New List(Of FileSharingPackageInfo)
                                             al.Add(pkg)
-                                            row.Cells("m_cDevice").Tag = Me.m_downloadDeviceChange
+                                            row.Cells("m_cDevice").Tag = Me.m_downloadDevice
                                             iih.StartToInstallApp(al)
                                         End If
 

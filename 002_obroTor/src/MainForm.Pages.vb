@@ -23,7 +23,7 @@ Partial Public Class MainForm
 #End Region
 
 #Region "软件下载"
-    Private m_downloadDeviceChange As iPhoneDevice
+    Private m_downloadDevice As iPhoneDevice
     Private m_loadDownloadData As Boolean
 #End Region
 
@@ -189,10 +189,10 @@ Partial Public Class MainForm
 
                 ' Only the first device to connect while nothing is selected becomes the download
                 ' target. Later devices leave the selection as it is.
-                If m_downloadDeviceChange Is Nothing Then
+                If m_downloadDevice Is Nothing Then
                     btnSelectDeviceDownload.tbButtonText = GetDeviceShortName(e.Device.DeviceName, btnSelectDeviceDownload.Font)
                     btnSelectDeviceDownload.tbIconImage = GetDeviceIcon(e.Device)
-                    m_downloadDeviceChange = e.Device
+                    m_downloadDevice = e.Device
                 End If
 
                 ' With a count of zero, neither branch runs and tbIconMore keeps its previous
@@ -227,14 +227,14 @@ Partial Public Class MainForm
 
                 ' Disconnecting the device used as the download target clears that selection. The
                 ' next device to connect then fills it.
-                If m_downloadDeviceChange IsNot Nothing AndAlso m_downloadDeviceChange.Identifier = e.Device.Identifier Then
+                If m_downloadDevice IsNot Nothing AndAlso m_downloadDevice.Identifier = e.Device.Identifier Then
                     btnSelectDeviceDownload.tbIconMore = True
                     If _deviceManager.ConnectedDevices.Count = 1 Then
                         btnSelectDeviceDownload.tbIconMore = False
                     End If
                     btnSelectDeviceDownload.tbButtonText = ""
                     btnSelectDeviceDownload.tbIconImage = Nothing
-                    m_downloadDeviceChange = Nothing
+                    m_downloadDevice = Nothing
                 ElseIf _deviceManager.ConnectedDevices.Count = 1 Then
                     btnSelectDeviceDownload.tbIconMore = False
                 End If

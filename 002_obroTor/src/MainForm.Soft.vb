@@ -41,8 +41,8 @@ Partial Public Class MainForm
         _softMenu.Items.Add("Install", Nothing, Sub(s, e) _AppList.StartToInstallApp(SelectedPackages(_AppList)))
         _softMenu.Items.Add("Delete", Nothing, Sub(s, e) DeleteSoftware(_AppList.SelectedRows.Cast(Of DataGridViewRow).ToList(), True))
         JoinSoftGrid(m_sftDLGridView)
-        If m_downloadDeviceChange IsNot Nothing AndAlso _dicInstallHelper.ContainsKey(m_downloadDeviceChange.Identifier) Then
-            m_sftDLGridView.SetInstallHelper(_dicInstallHelper(m_downloadDeviceChange.Identifier))
+        If m_downloadDevice IsNot Nothing AndAlso _dicInstallHelper.ContainsKey(m_downloadDevice.Identifier) Then
+            m_sftDLGridView.SetInstallHelper(_dicInstallHelper(m_downloadDevice.Identifier))
         End If
         Dim dic As New Dictionary(Of String, FileSharingPackageInfo)
         Try
@@ -135,7 +135,7 @@ Partial Public Class MainForm
         End If
         If m_sftDLGridView IsNot Nothing Then
             Dim helper As iPhoneInstallHelper = Nothing
-            If m_downloadDeviceChange IsNot Nothing AndAlso _dicInstallHelper.ContainsKey(m_downloadDeviceChange.Identifier) Then helper = _dicInstallHelper(m_downloadDeviceChange.Identifier)
+            If m_downloadDevice IsNot Nothing AndAlso _dicInstallHelper.ContainsKey(m_downloadDevice.Identifier) Then helper = _dicInstallHelper(m_downloadDevice.Identifier)
             m_sftDLGridView.SetInstallHelper(helper)
         End If
     End Sub
@@ -215,8 +215,8 @@ Partial Public Class MainForm
 
     ''' <summary>A download row's install button: install onto the download device, or stop.</summary>
     Private Sub UpdateStateChanged(state As InstallState, e As Object, item As Object)
-        If m_downloadDeviceChange Is Nothing OrElse Not _dicInstallHelper.ContainsKey(m_downloadDeviceChange.Identifier) Then Return
-        Dim helper As iPhoneInstallHelper = _dicInstallHelper(m_downloadDeviceChange.Identifier)
+        If m_downloadDevice Is Nothing OrElse Not _dicInstallHelper.ContainsKey(m_downloadDevice.Identifier) Then Return
+        Dim helper As iPhoneInstallHelper = _dicInstallHelper(m_downloadDevice.Identifier)
         Dim pkg As FileSharingPackageInfo = PackageInfoReader.GetPackageInfo(CType(item, MultiThreadDownloadItem).ItemInfo.FilePath)
         Select Case state
             Case InstallState.Installing

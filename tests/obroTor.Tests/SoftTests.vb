@@ -198,7 +198,7 @@ Public Class SoftTests
             Dim btn = frm.btnSelectDeviceDownload
             Dim menu = frm.menuSyncToDevice
             Dim one As String = MakeDevice("udid-4a", "Phone One")
-            Assert.True(Ui.WaitUntil(Function() Field(Of Object)(frm, "m_downloadDeviceChange") IsNot Nothing))
+            Assert.True(Ui.WaitUntil(Function() Field(Of Object)(frm, "m_downloadDevice") IsNot Nothing))
             Assert.StartsWith("P", Ui.Run(Function() btn.Text))
             Dim two As String = MakeDevice("udid-4b", "Phone Two")
             Assert.True(Ui.WaitUntil(Function() frm._dicInstallHelper.Count = 2))
@@ -206,14 +206,14 @@ Public Class SoftTests
             Ui.Run(Sub() Click(btn))
             Assert.Equal("Phone One|Phone Two", Ui.Run(Function() String.Join("|", From i As ToolStripItem In menu.Items Select i.Text)))
             Ui.Run(Sub() menu.Items(1).PerformClick())
-            Assert.Equal("udid-4b", CType(Field(Of Object)(frm, "m_downloadDeviceChange"), iPhoneDevice).Identifier)
+            Assert.Equal("udid-4b", CType(Field(Of Object)(frm, "m_downloadDevice"), iPhoneDevice).Identifier)
             Assert.Same(frm._dicInstallHelper("udid-4b"), Field(Of Object)(Grid(frm), "_installHelper"))
             ' The soft list's device button lists this PC and both devices.
             Ui.Run(Sub() Click(frm.btnSelectDevice))
             Assert.Equal(4, Ui.Run(Function() menu.Items.Count))
             Ui.Run(Sub() menu.Close())
             Directory.Delete(two, True)
-            Assert.True(Ui.WaitUntil(Function() Field(Of Object)(frm, "m_downloadDeviceChange") Is Nothing AndAlso frm._deviceManager.ConnectedDevices.Count = 1))
+            Assert.True(Ui.WaitUntil(Function() Field(Of Object)(frm, "m_downloadDevice") Is Nothing AndAlso frm._deviceManager.ConnectedDevices.Count = 1))
             Assert.Equal("", Ui.Run(Function() btn.Text))
             Directory.Delete(one, True)
             Assert.True(Ui.WaitUntil(Function() frm._deviceManager.ConnectedDevices.Count = 0 AndAlso frm._dicInstallHelper.Count = 0))
