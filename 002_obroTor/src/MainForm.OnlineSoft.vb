@@ -18,17 +18,17 @@ Partial Public Class MainForm
     ''' </summary>
     Private _CanInstallQueue As New Queue(Of KeyValuePair(Of MultiThreadDownloadItem, FileSharingPackageInfo))
 
-    Private Sub _DownManage_BeginDownload(ByVal e As Object, ByVal g As CoreFoundation.MultiThreadDownloadEventArgs)
+    Private Sub _DownManage_BeginDownload(ByVal sender As Object, ByVal e As CoreFoundation.MultiThreadDownloadEventArgs)
         If Me.InvokeRequired Then
             ' Download events arrive on worker threads, but grid rows may only be touched on the
             ' UI thread, so the call is marshalled there.
-            Me.Invoke(New MultiThreadDownloadHandler(AddressOf _DownManage_BeginDownload), e, g)
+            Me.Invoke(New MultiThreadDownloadHandler(AddressOf _DownManage_BeginDownload), sender, e)
         Else
             If Me Is Nothing OrElse Me.IsDisposed Then
                 Return
             End If
             Try
-                Dim item As MultiThreadDownloadItem = e
+                Dim item As MultiThreadDownloadItem = sender
                 ' Without a known size no progress text can be built, so the row is left
                 ' unchanged.
                 If item.ItemInfo.ResourceSize = 0 Then
@@ -38,12 +38,12 @@ Partial Public Class MainForm
                     Dim rowItem As MultiThreadDownloadItem = row.Tag
                     If rowItem.ItemInfo.TaskID = item.ItemInfo.TaskID Then
                         Me._SoftDataGridView.SuspendLayout()
-                        row.Cells("m_cImageStyle").Value = rowItem.ItemInfo.Name & "[" & Utility.FormatFileSize(g.CurPosition) & "/" _
-                            & IIf(g.CurrentLength <= 0, "", Utility.FormatFileSize(g.ResourceSize))
+                        row.Cells("m_cImageStyle").Value = rowItem.ItemInfo.Name & "[" & Utility.FormatFileSize(e.CurPosition) & "/" _
+                            & IIf(e.CurrentLength <= 0, "", Utility.FormatFileSize(e.ResourceSize))
 
                         ' A negative time left shows as an empty cell instead of a time.
-                        SetDownloadRowStatus(row, Status.Download, g.Progress, Utility.FormatFileSize(g.Speed) & "/S", _
-                                         CStr(IIf(g.LeftTime < 0, "", SecondToTime(CInt(g.LeftTime)))), "")
+                        SetDownloadRowStatus(row, Status.Download, e.Progress, Utility.FormatFileSize(e.Speed) & "/S", _
+                                         CStr(IIf(e.LeftTime < 0, "", SecondToTime(CInt(e.LeftTime)))), "")
                         Me._SoftDataGridView.ResumeLayout()
                         Exit For
                     End If
@@ -55,42 +55,42 @@ Partial Public Class MainForm
 
     End Sub
 
-    Private Sub _DownManage_CompletedDownload(ByVal e As Object, ByVal g As CoreFoundation.MultiThreadDownloadCompletedEventArgs)
+    Private Sub _DownManage_CompletedDownload(ByVal sender As Object, ByVal e As CoreFoundation.MultiThreadDownloadCompletedEventArgs)
         If Me.InvokeRequired Then
             ' Invoke is synchronous, so the download thread that raised the event waits until this
             ' handler has finished on the UI thread.
-            Me.Invoke(New MultiThreadDownloadCompletedHandler(AddressOf _DownManage_CompletedDownload), e, g)
+            Me.Invoke(New MultiThreadDownloadCompletedHandler(AddressOf _DownManage_CompletedDownload), sender, e)
         Else
             If Me Is Nothing OrElse Me.IsDisposed Then
                 Return
             End If
             Try
-                Dim item As MultiThreadDownloadItem = e
+                Dim item As MultiThreadDownloadItem = sender
                 For Each row As DataGridViewRow In Me._SoftDataGridView.Rows
                     Dim rowItem As MultiThreadDownloadItem = row.Tag
                     If rowItem.ItemInfo.TaskID = item.ItemInfo.TaskID Then
                         ' A cancelled task still in the waiting list shows as waiting. Any other
                         ' cancelled task shows as paused.
-                        If g.Cancel Then
+                        If e.Cancel Then
                             'Cancel
                             If Me._DownManage.WaitingList.Contains(rowItem) Then
-                                SetDownloadRowStatus(row, Status.DownloadWaiting, g.Progress, "", "", "")
+                                SetDownloadRowStatus(row, Status.DownloadWaiting, e.Progress, "", "", "")
                             Else
-                                SetDownloadRowStatus(row, Status.Pause, g.Progress, "", "", "")
+                                SetDownloadRowStatus(row, Status.Pause, e.Progress, "", "", "")
                             End If
                         Else
                             ' A download counts as finished only when the size is known (above
                             ' zero) and the position has reached it. Any other non-cancelled end
                             ' is a failure, or a pause when ExceptionCancle is set.
-                            If (Not g.Cancel) AndAlso (g.ResourceSize > 0 AndAlso g.CurPosition >= g.ResourceSize) Then
-                                Dim i As String = Path.GetExtension(item.ItemInfo.FilePath).ToLower
+                            If (Not e.Cancel) AndAlso (e.ResourceSize > 0 AndAlso e.CurPosition >= e.ResourceSize) Then
+                                Dim ext As String = Path.GetExtension(item.ItemInfo.FilePath).ToLower
                                 Dim strErr As String = ""
                                 Dim pkg As FileSharingPackageInfo = Nothing
                                 If System.IO.File.Exists(item.ItemInfo.FilePath) Then
                                     ' Only .ipa and .solf files are read as packages. Other files,
                                     ' or a missing file, are still marked complete but carry an
                                     ' error text.
-                                    If (i = ".ipa" OrElse i = ".solf") Then
+                                    If (ext = ".ipa" OrElse ext = ".solf") Then
                                         pkg = PackageInfoReader.GetPackageInfo(item.ItemInfo.FilePath)
                                         ' Only items with a source address are queued for link reporting.
                                         ' The cracked status is resolved first because
@@ -126,13 +126,10 @@ Partial Public Class MainForm
                                     strErr = "下载好的文件不存在"
                                 End If
                                 Me._SoftDataGridView.SuspendLayout()
-                                Dim rrow As DataGridViewRow = row
-                                rrow.Cells("m_cImageStyle").Value = rowItem.ItemInfo.Name & "[" & IIf(g.CurrentLength <= 0, "", Utility.FormatFileSize(g.ResourceSize))
-                                SetDownloadRowStatus(rrow, Status.Complete, -1, "", "", strErr)
-                                rrow = Nothing
+                                row.Cells("m_cImageStyle").Value = rowItem.ItemInfo.Name & "[" & IIf(e.CurrentLength <= 0, "", Utility.FormatFileSize(e.ResourceSize))
+                                SetDownloadRowStatus(row, Status.Complete, -1, "", "", strErr)
                                 Me._SoftDataGridView.ResumeLayout()
-                                Dim bolSoundValue As Boolean = IniSetting.GetSoundValue
-                                If bolSoundValue Then
+                                If IniSetting.GetSoundValue Then
                                     ' While a sound thread is still running, further completions
                                     ' play no extra sound.
                                     If Me._DownloadCompleteSoundThread Is Nothing OrElse (Me._DownloadCompleteSoundThread.ThreadState And System.Threading.ThreadState.Stopped) = System.Threading.ThreadState.Stopped Then
@@ -141,8 +138,7 @@ Partial Public Class MainForm
                                         Me._DownloadCompleteSoundThread.Start()
                                     End If
                                 End If
-                                Dim bolFormValue As Boolean = IniSetting.GetFormValue
-                                If bolFormValue Then
+                                If IniSetting.GetFormValue Then
                                     ' Only one popup is shown at a time. When one is already open,
                                     ' its content is replaced instead.
                                     If Common.CheckFormExist(GetType(DownloadNotifyForm)) Is Nothing Then
@@ -162,7 +158,7 @@ Partial Public Class MainForm
                                 End If
                                 If Not pkg Is Nothing Then
                                     Me.AddPackage(pkg)
-                                    If Not Me.m_downloadDeviceChange Is Nothing Then
+                                    If Not Me.m_downloadDevice Is Nothing Then
                                         Dim bolNeedInstall As Boolean = False
                                         If IniSetting.GetAutoInstallValue() Then
                                             bolNeedInstall = True
@@ -172,19 +168,19 @@ Partial Public Class MainForm
                                             ' connected device; only that device's task is deleted,
                                             ' as the install goes only there.
                                             Dim alIPhoneIdentifier As List(Of String) = Database.Get_InstallTask_PhoneIdentifier_ByFilePath(pkg.PackagePath)
-                                            If alIPhoneIdentifier.Contains(Me.m_downloadDeviceChange.DeviceIdentifier) Then 'bolFromInstallTask
+                                            If alIPhoneIdentifier.Contains(Me.m_downloadDevice.DeviceIdentifier) Then 'bolFromInstallTask
                                                 bolNeedInstall = True
-                                                Database.Delete_InstallTask(pkg.Identifier, Me.m_downloadDeviceChange.DeviceIdentifier)
+                                                Database.Delete_InstallTask(pkg.Identifier, Me.m_downloadDevice.DeviceIdentifier)
                                             End If
                                         End If
                                         If bolNeedInstall Then
                                             ' The indexer throws when no helper exists for this
                                             ' device. That exception is caught and logged below,
                                             ' and any remaining steps are skipped.
-                                            Dim iih As iPhoneInstallHelper = _dicInstallHelper(Me.m_downloadDeviceChange.DeviceIdentifier)
+                                            Dim iih As iPhoneInstallHelper = _dicInstallHelper(Me.m_downloadDevice.DeviceIdentifier)
                                             Dim al As New List(Of FileSharingPackageInfo)
                                             al.Add(pkg)
-                                            row.Cells("m_cDevice").Tag = Me.m_downloadDeviceChange
+                                            row.Cells("m_cDevice").Tag = Me.m_downloadDevice
                                             iih.StartToInstallApp(al)
                                         End If
 
@@ -193,13 +189,11 @@ Partial Public Class MainForm
                                 End If
                             Else
                                 Me._SoftDataGridView.SuspendLayout()
-                                Dim rrow As DataGridViewRow = row
-                                If Not g.ExceptionCancle Then
-                                    SetDownloadRowStatus(rrow, Status.Fail, g.Progress, "", "", "")
+                                If Not e.ExceptionCancle Then
+                                    SetDownloadRowStatus(row, Status.Fail, e.Progress, "", "", "")
                                 Else
-                                    SetDownloadRowStatus(rrow, Status.Pause, g.Progress, "", "", "")
+                                    SetDownloadRowStatus(row, Status.Pause, e.Progress, "", "", "")
                                 End If
-                                rrow = Nothing
                                 Me._SoftDataGridView.ResumeLayout()
                             End If
                         End If
@@ -240,16 +234,16 @@ Partial Public Class MainForm
     ''' </summary>
     Private Sub DoInstallQueue()
         Do
-            Dim i As KeyValuePair(Of MultiThreadDownloadItem, FileSharingPackageInfo)
+            Dim entry As KeyValuePair(Of MultiThreadDownloadItem, FileSharingPackageInfo)
             SyncLock _CanInstallQueue
                 If _CanInstallQueue.Count = 0 Then
                     _InstallAppThread = Nothing
                     Exit Do
                 End If
-                i = _CanInstallQueue.Dequeue
+                entry = _CanInstallQueue.Dequeue
             End SyncLock
             Try
-                Dim item As MultiThreadDownloadItem = i.Key
+                Dim item As MultiThreadDownloadItem = entry.Key
                 Dim url As String = item.ItemInfo.Url
                 Dim realurl As String = item.ItemInfo.SourceUrl
                 ' The source address replaces the download address only when it is recognised as a
@@ -265,7 +259,7 @@ Partial Public Class MainForm
                 If url.Contains("url_filter_2") Then Continue Do
                 If url.Contains("url_filter_3") Then Continue Do
                 If url.Contains("url_filter_4") Then Continue Do
-                Dim pkg As FileSharingPackageInfo = i.Value
+                Dim pkg As FileSharingPackageInfo = entry.Value
                 If pkg Is Nothing Then Continue Do
                 ' Only packages with a non-empty identifier and CrackedInfo None are reported.
                 If pkg.Identifier.Length > 0 AndAlso pkg.CrackedInfo = CrakedInfo.None Then

@@ -34,15 +34,15 @@ Partial Public Class MainForm
     Private Sub InitGridView()
         dgvSoft = m_sftDLGridView
         dgvSoftMirror = m_sftDLGridView
-        m_SelectShouQuanDevice = m_sftDLGridView
+        m_shownSoftList = m_sftDLGridView
         _softMenu = New ContextMenuStrip()
         _softMenu.Items.Add("Select all", Nothing, AddressOf btnSelectAll_Click)
         _softMenu.Items.Add("Invert selection", Nothing, AddressOf btnReverseSelect_Click)
         _softMenu.Items.Add("Install", Nothing, Sub(s, e) _AppList.StartToInstallApp(SelectedPackages(_AppList)))
         _softMenu.Items.Add("Delete", Nothing, Sub(s, e) DeleteSoftware(_AppList.SelectedRows.Cast(Of DataGridViewRow).ToList(), True))
         JoinSoftGrid(m_sftDLGridView)
-        If m_downloadDeviceChange IsNot Nothing AndAlso _dicInstallHelper.ContainsKey(m_downloadDeviceChange.Identifier) Then
-            m_sftDLGridView.SetInstallHelper(_dicInstallHelper(m_downloadDeviceChange.Identifier))
+        If m_downloadDevice IsNot Nothing AndAlso _dicInstallHelper.ContainsKey(m_downloadDevice.Identifier) Then
+            m_sftDLGridView.SetInstallHelper(_dicInstallHelper(m_downloadDevice.Identifier))
         End If
         Dim dic As New Dictionary(Of String, FileSharingPackageInfo)
         Try
@@ -103,9 +103,9 @@ Partial Public Class MainForm
         If m_sftDLGridView Is Nothing Then Return
         If name.Length = 0 Then name = m_sftDLGridView.Name
         SelectAppList(name)
-        m_SelectShouQuanDevice = _AppList
+        m_shownSoftList = _AppList
         If _AppList Is m_sftDLGridView Then
-            currentDevice = Nothing
+            currentDeviceList = Nothing
             btnSelectDevice.Text = ""
             btnSelectDevice.tbIconImage = Nothing
             UpdateSoftNum(dgvSoft, EventArgs.Empty)
@@ -117,7 +117,7 @@ Partial Public Class MainForm
         If id = "PC" Then
             CloseGridView("")
         ElseIf _dicSoftDgvEX.ContainsKey(id) Then
-            currentDevice = _dicSoftDgvEX(id)
+            currentDeviceList = _dicSoftDgvEX(id)
             CloseGridView(id)
         End If
     End Sub
@@ -128,14 +128,14 @@ Partial Public Class MainForm
 
     ''' <summary>Forgets a device that went: its list, and the soft list's installs onto it.</summary>
     Private Sub ClearDeviceInfo(device As iPhoneDevice)
-        If currentDevice IsNot Nothing AndAlso currentDevice._Device IsNot Nothing AndAlso currentDevice._Device.Identifier = device.Identifier Then
-            currentDevice = Nothing
+        If currentDeviceList IsNot Nothing AndAlso currentDeviceList._Device IsNot Nothing AndAlso currentDeviceList._Device.Identifier = device.Identifier Then
+            currentDeviceList = Nothing
             btnSelectDevice.Text = ""
             btnSelectDevice.tbIconImage = Nothing
         End If
         If m_sftDLGridView IsNot Nothing Then
             Dim helper As iPhoneInstallHelper = Nothing
-            If m_downloadDeviceChange IsNot Nothing AndAlso _dicInstallHelper.ContainsKey(m_downloadDeviceChange.Identifier) Then helper = _dicInstallHelper(m_downloadDeviceChange.Identifier)
+            If m_downloadDevice IsNot Nothing AndAlso _dicInstallHelper.ContainsKey(m_downloadDevice.Identifier) Then helper = _dicInstallHelper(m_downloadDevice.Identifier)
             m_sftDLGridView.SetInstallHelper(helper)
         End If
     End Sub
@@ -162,7 +162,7 @@ Partial Public Class MainForm
         pnlSoft.Controls.Add(grid)
         _dicSoftDgvEX(device.Identifier) = grid
         JoinSoftGrid(grid)
-        currentDevice = grid
+        currentDeviceList = grid
         dgvSoftMirror = grid
     End Sub
 
@@ -172,8 +172,8 @@ Partial Public Class MainForm
             Me.Invoke(New ThreadStart(AddressOf LoadPnlSoft))
             Return
         End If
-        SelectAppList(currentDevice.Name)
-        m_SelectShouQuanDevice = currentDevice
+        SelectAppList(currentDeviceList.Name)
+        m_shownSoftList = currentDeviceList
         UpdateBtnSelectDeviceText()
         picLoading.Visible = False
     End Sub
@@ -215,8 +215,8 @@ Partial Public Class MainForm
 
     ''' <summary>A download row's install button: install onto the download device, or stop.</summary>
     Private Sub UpdateStateChanged(state As InstallState, e As Object, item As Object)
-        If m_downloadDeviceChange Is Nothing OrElse Not _dicInstallHelper.ContainsKey(m_downloadDeviceChange.Identifier) Then Return
-        Dim helper As iPhoneInstallHelper = _dicInstallHelper(m_downloadDeviceChange.Identifier)
+        If m_downloadDevice Is Nothing OrElse Not _dicInstallHelper.ContainsKey(m_downloadDevice.Identifier) Then Return
+        Dim helper As iPhoneInstallHelper = _dicInstallHelper(m_downloadDevice.Identifier)
         Dim pkg As FileSharingPackageInfo = PackageInfoReader.GetPackageInfo(CType(item, MultiThreadDownloadItem).ItemInfo.FilePath)
         Select Case state
             Case InstallState.Installing
@@ -251,7 +251,7 @@ Partial Public Class MainForm
         If Me.IsDisposed OrElse Not Me.IsHandleCreated Then Return
         Me.BeginInvoke(New Action(Sub()
                                       txtStatus.Text = "Finished."
-                                      If currentDevice IsNot Nothing AndAlso currentDevice Is _AppList Then UpdateBtnSelectDeviceText()
+                                      If currentDeviceList IsNot Nothing AndAlso currentDeviceList Is _AppList Then UpdateBtnSelectDeviceText()
                                   End Sub))
     End Sub
 

@@ -26,7 +26,7 @@ Partial Public Class MainForm
     Dim blLockCallBack As Boolean
 #End Region
 
-    Private Sub btnClearSuccessDownloadOffline_MouseDownExecute(ByVal sender As Object, ByVal e As System.EventArgs) Handles lblClearDownloaded.Click
+    Private Sub lblClearDownloaded_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles lblClearDownloaded.Click
 
         ' The confirmation appears only when the grid has rows. An empty grid clears with no
         ' prompt, and the loop below finds nothing.
@@ -93,14 +93,14 @@ Partial Public Class MainForm
 
             ' Device entries are listed only when several devices are connected or none has been
             ' picked yet. With one device already picked, the menu opens with no items.
-            If _deviceManager.ConnectedDevices.Count > 1 OrElse m_downloadDeviceChange Is Nothing Then
+            If _deviceManager.ConnectedDevices.Count > 1 OrElse m_downloadDevice Is Nothing Then
 
                 For Each device As iPhoneDevice In _deviceManager.ConnectedDevices
 
                     ' Devices with an empty identifier are left out of the menu.
                     If Len(device.Identifier) = 0 Then Continue For
 
-                    Dim its As New ToolStripMenuItem(device.DeviceName, GetDeviceIcon(device), New EventHandler(AddressOf btnSelecDevice_Click))
+                    Dim its As New ToolStripMenuItem(device.DeviceName, GetDeviceIcon(device), New EventHandler(AddressOf ChangeDownloadDevice))
 
                     its.Tag = device
 
@@ -146,7 +146,7 @@ Partial Public Class MainForm
 
     End Function
 
-    Private Sub btnSelecDevice_Click(ByVal sender As Object, ByVal e As EventArgs)
+    Private Sub ChangeDownloadDevice(ByVal sender As Object, ByVal e As EventArgs)
         Dim its As ToolStripMenuItem = CType(sender, ToolStripMenuItem)
 
         Dim device As iPhoneDevice = CType(its.Tag, iPhoneDevice)
@@ -155,7 +155,7 @@ Partial Public Class MainForm
 
         btnSelectDeviceDownload.tbIconImage = its.Image
 
-        m_downloadDeviceChange = device
+        m_downloadDevice = device
         If m_sftDLGridView IsNot Nothing Then m_sftDLGridView.SetInstallHelper(_dicInstallHelper(device.Identifier))
 
         ' With zero devices the flag keeps its previous value.
@@ -173,13 +173,13 @@ Partial Public Class MainForm
 #End Region
 
 
-    Private Sub TbTextBox2_KeyDown(ByVal sender As Object, ByVal e As System.Windows.Forms.KeyEventArgs) Handles tbSearchOut.KeyDown
+    Private Sub tbSearchOut_KeyDown(ByVal sender As Object, ByVal e As System.Windows.Forms.KeyEventArgs) Handles tbSearchOut.KeyDown
 
         Dim str As String
 
         If e.KeyCode = Keys.Enter Then
 
-            str = CStr(tbSearchOut.Text).Trim
+            str = tbSearchOut.Text.Trim
 
             SearchByString(str)
 
@@ -193,7 +193,7 @@ Partial Public Class MainForm
         ' Callers trim the text, so blank or whitespace-only input opens no page.
         If str.Length > 0 Then
 
-            Dim downLevel As Integer = BuildMenuSelectDeviceDown()
+            Dim downLevel As Integer = GetDownLevel()
 
             ' The level fills the path and the query is URL-encoded. For example, level 1 with "a
             ' b" gives ".../pages/1/index?q=a+b".
@@ -205,7 +205,7 @@ Partial Public Class MainForm
 
     End Sub
 
-    Private Sub txtTemp_KeyDown(ByVal sender As Object, ByVal e As System.Windows.Forms.KeyEventArgs) Handles txtSearchOut.KeyDown
+    Private Sub txtSearchOut_KeyDown(ByVal sender As Object, ByVal e As System.Windows.Forms.KeyEventArgs) Handles txtSearchOut.KeyDown
 
         Dim strSearchKeyWord As String
 
@@ -213,7 +213,7 @@ Partial Public Class MainForm
 
             Case Keys.Enter
 
-                strSearchKeyWord = CStr(txtSearchOut.Text).Trim
+                strSearchKeyWord = txtSearchOut.Text.Trim
 
                 SearchByString(strSearchKeyWord)
 
@@ -221,9 +221,9 @@ Partial Public Class MainForm
 
     End Sub
 
-    Private Sub ts_tridacna_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles btnSearchOut.Click
+    Private Sub btnSearchOut_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles btnSearchOut.Click
 
-        Dim strSearchKeyWord As String = CStr(txtSearchOut.Text).Trim
+        Dim strSearchKeyWord As String = txtSearchOut.Text.Trim
 
         SearchByString(strSearchKeyWord)
 
@@ -234,14 +234,14 @@ Partial Public Class MainForm
     ''' Returns 0 when no device is connected or phones and iPads are mixed, 1 for phones only and 2
     ''' for iPads only. One iPad plus one iPhone gives 0.
     ''' </summary>
-    Private Function BuildMenuSelectDeviceDown() As Integer
+    Private Function GetDownLevel() As Integer
         Dim downLevel As Integer = 0
 
         If _deviceManager.ConnectedDevices.Count = 1 Then
 
             Dim device As iPhoneDevice = _deviceManager.ConnectedDevices(0)
 
-            If CStr(device.ProductType).StartsWith("iPad") Then
+            If device.ProductType.StartsWith("iPad") Then
                 downLevel = 2
             Else
                 downLevel = 1
@@ -255,7 +255,7 @@ Partial Public Class MainForm
 
             For Each device As iPhoneDevice In _deviceManager.ConnectedDevices
 
-                If CStr(device.ProductType).StartsWith("iPad") Then
+                If device.ProductType.StartsWith("iPad") Then
                     bIsIPad = True
                 Else
                     bIsIPhone = True
@@ -281,7 +281,7 @@ Partial Public Class MainForm
     ''' <summary>
     ''' Only selected rows are handled, and only paused or failed ones are restarted.
     ''' </summary>
-    Private Sub ClearStoppedDownload(ByVal sender As Object, ByVal e As System.EventArgs) Handles menuItemRedownload.Click
+    Private Sub menuItemRedownload_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles menuItemRedownload.Click
         '停止的也是等待下载
         For Each row As DataGridViewRow In tbDownloadOffline.SelectedRows
 
@@ -294,33 +294,33 @@ Partial Public Class MainForm
 
     End Sub
 
-    Private Sub StartDownload(ByVal e As MultiThreadDownloadItem)
+    Private Sub StartDownload(ByVal item As MultiThreadDownloadItem)
 
         Try
-            Dim b As Boolean = False
-            If e Is Nothing Then Exit Sub
+            Dim isDownloading As Boolean = False
+            If item Is Nothing Then Exit Sub
 
             ' Items the manager already has waiting or downloading are skipped.
-            If _DownManage.IsWaitingOrDownloading(e, b) Then Exit Sub
+            If _DownManage.IsWaitingOrDownloading(item, isDownloading) Then Exit Sub
 
-            Dim source As NetDiskSource = Utility.CheckUrlIsNetDisk(e.ItemInfo.SourceUrl)
+            Dim source As NetDiskSource = Utility.CheckUrlIsNetDisk(item.ItemInfo.SourceUrl)
 
             ' Direct links, and links of no net disk, start at once and never enter the pending queue.
             If source = NetDiskSource.Direct OrElse source = NetDiskSource.Other Then
-                _DownManage.Start(e)
+                _DownManage.Start(item)
                 Exit Sub
             End If
 
             ' Tasks listed in lstAutoStartDown are not queued again.
-            If lstAutoStartDown.Contains(e.ItemInfo.TaskID) Then Exit Sub
+            If lstAutoStartDown.Contains(item.ItemInfo.TaskID) Then Exit Sub
 
             ' The Contains check keeps an item from being queued twice. A newly queued item's row
             ' is shown as waiting.
-            If Not PendingDownloadQueue.Contains(e) Then
-                PendingDownloadQueue.Enqueue(e)
+            If Not PendingDownloadQueue.Contains(item) Then
+                PendingDownloadQueue.Enqueue(item)
 
-                Dim row As DataGridViewRow = GetDownloadRowByFilePath(e.ItemInfo.FilePath)
-                SetDownloadRowStatus(row, Status.DownloadWaiting, e.ItemInfo.Progress, "", "", "")
+                Dim row As DataGridViewRow = GetDownloadRowByFilePath(item.ItemInfo.FilePath)
+                SetDownloadRowStatus(row, Status.DownloadWaiting, item.ItemInfo.Progress, "", "", "")
             End If
 
             ' While blLockCallBack is set, queued items stay in the queue.

@@ -94,8 +94,7 @@ Partial Public Class MainForm
 				download115Url_TaskIDList.Remove(item.ItemInfo.TaskID)
 			End If
 			Dim msg As String = ""
-			Dim f As Object = sender
-			With f
+			With sender
 				' On success the resolved address replaces the item's URL and is passed as a
 				' single-entry list, and the item starts; without one nothing is downloaded.
 				If .CompleteAsyncAnalyseUrl() = True Then
@@ -132,16 +131,16 @@ Partial Public Class MainForm
 	End Sub
 	
 	Private Sub menuItemStop_Click(sender As Object, e As EventArgs) Handles menuItemStop.Click
-		Dim b As Boolean = False
-		' b becomes True if any selected row is Complete.
+		Dim hasCompleted As Boolean = False
+		' hasCompleted becomes True if any selected row is Complete.
 		For Each r As tbDataGridViewRow In dgvTransfer.SelectedRows
 			Dim img As tbDataGridViewImageCellEX = DirectCast(r.Cells("m_cImageStyle"), tbDataGridViewImageCellEX)
 			If img.tbImageStyle = Status.Complete Then
-				b = True
+				hasCompleted = True
 				Exit For
 			End If
 		Next
-		MenuStateChange(dgvTransfer.SelectedRows, b)
+		StopTasks(dgvTransfer.SelectedRows, hasCompleted)
 	End Sub
 	
 	''' <summary>
@@ -187,7 +186,7 @@ Partial Public Class MainForm
 	''' </summary>
 	''' <param name="sender"></param>
 	''' <param name="e"></param>
-	Private Sub cmsTransfer_Opening(sender As Object, e As CancelEventArgs) Handles menuDownload.Opening
+	Private Sub menuDownload_Opening(sender As Object, e As CancelEventArgs) Handles menuDownload.Opening
 		If dgvTransfer.Rows.Count > 0 Then
 			SetMenuItemState()
 		Else

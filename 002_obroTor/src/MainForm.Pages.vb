@@ -15,7 +15,7 @@ Partial Public Class MainForm
 
     Private m_loadSoftData As Boolean
 
-    Private m_SelectShouQuanDevice As tbDataGridViewEX
+    Private m_shownSoftList As tbDataGridViewEX
 
     Private m_sizMainFormSize As System.Drawing.Size    '主窗口的大小
     Private m_isFormReady As Boolean
@@ -23,7 +23,7 @@ Partial Public Class MainForm
 #End Region
 
 #Region "软件下载"
-    Private m_downloadDeviceChange As iPhoneDevice
+    Private m_downloadDevice As iPhoneDevice
     Private m_loadDownloadData As Boolean
 #End Region
 
@@ -41,7 +41,7 @@ Partial Public Class MainForm
 #Region "方法"
 
 #Region "事件"
-    Private Sub btnSoftDownload_OnClick(ByVal sender As Object, ByVal e As EventArgs) Handles rbtnSoft.CheckedChanged
+    Private Sub rbtnSoft_CheckedChanged(ByVal sender As Object, ByVal e As EventArgs) Handles rbtnSoft.CheckedChanged
         Dim radio As tbRadioButton = CType(sender, tbRadioButton)
 
         If radio.Checked Then
@@ -60,7 +60,7 @@ Partial Public Class MainForm
         End If
     End Sub
 
-    Private Sub btnDownload_OnClick(ByVal sender As Object, ByVal e As EventArgs) Handles rbtnDownload.CheckedChanged
+    Private Sub rbtnDownload_CheckedChanged(ByVal sender As Object, ByVal e As EventArgs) Handles rbtnDownload.CheckedChanged
         Dim radio As tbRadioButton = CType(sender, tbRadioButton)
 
         If radio.Checked Then
@@ -72,7 +72,7 @@ Partial Public Class MainForm
         End If
     End Sub
 
-    Private Sub btnJiaoBenSyncSoft_OnClick(ByVal sender As Object, ByVal e As EventArgs) Handles rbtnJailbreak.CheckedChanged
+    Private Sub rbtnJailbreak_CheckedChanged(ByVal sender As Object, ByVal e As EventArgs) Handles rbtnJailbreak.CheckedChanged
         If Not m_isLoadJailbreak Then
             m_isLoadJailbreak = True
             LoadJailbreakData()
@@ -81,7 +81,7 @@ Partial Public Class MainForm
         ResetDeviceStatus()
     End Sub
 
-    Private Sub btnSystemBackUpConfirm_OnClick(ByVal sender As Object, ByVal e As EventArgs) Handles rbtnFileSharing.CheckedChanged
+    Private Sub rbtnFileSharing_CheckedChanged(ByVal sender As Object, ByVal e As EventArgs) Handles rbtnFileSharing.CheckedChanged
         Dim radio As tbRadioButton = CType(sender, tbRadioButton)
 
         If Not radio.Checked Then
@@ -106,7 +106,7 @@ Partial Public Class MainForm
         End If
     End Sub
 
-    Private Sub btn_CurrentPastClick(ByVal sender As Object, ByVal e As EventArgs) Handles rbtnRecommend.CheckedChanged
+    Private Sub rbtnRecommend_CheckedChanged(ByVal sender As Object, ByVal e As EventArgs) Handles rbtnRecommend.CheckedChanged
         If Not m_isLoadFeature Then
             m_isLoadFeature = True
             wbsRecommend.Navigate("")
@@ -189,10 +189,10 @@ Partial Public Class MainForm
 
                 ' Only the first device to connect while nothing is selected becomes the download
                 ' target. Later devices leave the selection as it is.
-                If m_downloadDeviceChange Is Nothing Then
+                If m_downloadDevice Is Nothing Then
                     btnSelectDeviceDownload.tbButtonText = GetDeviceShortName(e.Device.DeviceName, btnSelectDeviceDownload.Font)
                     btnSelectDeviceDownload.tbIconImage = GetDeviceIcon(e.Device)
-                    m_downloadDeviceChange = e.Device
+                    m_downloadDevice = e.Device
                 End If
 
                 ' With a count of zero, neither branch runs and tbIconMore keeps its previous
@@ -219,7 +219,7 @@ Partial Public Class MainForm
                     _dicInstallHelper.Remove(e.Device.Identifier)
                 End If
                 If m_loadSoftData Then
-                    If m_SelectShouQuanDevice.Name = e.Device.Identifier Then
+                    If m_shownSoftList.Name = e.Device.Identifier Then
                         CloseGridView("")
                     End If
                 End If
@@ -227,14 +227,14 @@ Partial Public Class MainForm
 
                 ' Disconnecting the device used as the download target clears that selection. The
                 ' next device to connect then fills it.
-                If m_downloadDeviceChange IsNot Nothing AndAlso m_downloadDeviceChange.Identifier = e.Device.Identifier Then
+                If m_downloadDevice IsNot Nothing AndAlso m_downloadDevice.Identifier = e.Device.Identifier Then
                     btnSelectDeviceDownload.tbIconMore = True
                     If _deviceManager.ConnectedDevices.Count = 1 Then
                         btnSelectDeviceDownload.tbIconMore = False
                     End If
                     btnSelectDeviceDownload.tbButtonText = ""
                     btnSelectDeviceDownload.tbIconImage = Nothing
-                    m_downloadDeviceChange = Nothing
+                    m_downloadDevice = Nothing
                 ElseIf _deviceManager.ConnectedDevices.Count = 1 Then
                     btnSelectDeviceDownload.tbIconMore = False
                 End If

@@ -28,7 +28,7 @@ Partial Public Class MainForm
 
     Private m_frmupgrader As LiveUpdateForm
 
-    Private m_iframeupfolder As String
+    Private m_upgradePackage As String
 
     ''' <summary>
     ''' 更新文件夹
@@ -50,7 +50,7 @@ Partial Public Class MainForm
     ''' Does check upgrade in other thread.
     ''' </summary>
     ''' <remarks></remarks>
-    Private Sub bgwCheckUpgrade_DoWork(ByVal sender As Object, ByVal e As System.ComponentModel.DoWorkEventArgs) Handles bgwCheckUpdate.DoWork
+    Private Sub bgwCheckUpdate_DoWork(ByVal sender As Object, ByVal e As System.ComponentModel.DoWorkEventArgs) Handles bgwCheckUpdate.DoWork
         Try
             InitializeDir()
 
@@ -68,7 +68,7 @@ Partial Public Class MainForm
             End If
 
             'Notify User
-            doNotify(hints, CType(Language.GetString(""), String))
+            doNotify(hints, Language.GetString(""))
 
             Try
                 If (Directory.Exists(m_iupfolder)) Then
@@ -84,12 +84,12 @@ Partial Public Class MainForm
 
                 Dim http As New Http
 
-                Dim tmpUrl As String = m_iframeupfolder & "LU.exe"
+                Dim tmpPackage As String = m_upgradePackage & "LU.exe"
 
-                If File.Exists(m_iframeupfolder) Then
+                If File.Exists(m_upgradePackage) Then
 
                     Try
-                        Dim fileI As New FileInfo(m_iframeupfolder)
+                        Dim fileI As New FileInfo(m_upgradePackage)
 
                         Dim filelen As Long = fileI.Length
 
@@ -107,33 +107,33 @@ Partial Public Class MainForm
                 doNotify(hints, Language.GetString(""))
 
                 Try
-                    If File.Exists(tmpUrl) Then
+                    If File.Exists(tmpPackage) Then
                         ' Delete file if it exists
-                        File.Delete(tmpUrl)
+                        File.Delete(tmpPackage)
                     End If
 
                 Catch ex As Exception
                 End Try
 
-                If http.DownLoadFile(newversion, tmpUrl) Then
+                If http.DownLoadFile(newversion, tmpPackage) Then
                     ' If file has downloada done, then do move file at this thread.
                     Try
 
-                        If File.Exists(m_iframeupfolder) Then
-                            File.Delete(m_iframeupfolder)
+                        If File.Exists(m_upgradePackage) Then
+                            File.Delete(m_upgradePackage)
                         End If
-                        File.Move(tmpUrl, m_iframeupfolder)
+                        File.Move(tmpPackage, m_upgradePackage)
                     Catch ex As Exception
                         _CheckUpgrade = False
-                        doNotify(hints, CType(Language.GetString(""), String))
+                        doNotify(hints, Language.GetString(""))
 
                         Exit Sub
                     End Try
                 End If
             Else
                 ' Currently Welmero is the latest version.
-                If File.Exists(m_iframeupfolder) Then
-                    File.Delete(m_iframeupfolder)
+                If File.Exists(m_upgradePackage) Then
+                    File.Delete(m_upgradePackage)
                 End If
 
                 ExistNew = CheckMobileClientUpgrade()
@@ -151,12 +151,12 @@ gnotify:
 
     End Sub
 
-    Private Sub bgwCheckUpgrade_RunWorkerCompleted(ByVal sender As Object, ByVal e As System.ComponentModel.RunWorkerCompletedEventArgs) Handles bgwCheckUpdate.RunWorkerCompleted
+    Private Sub bgwCheckUpdate_RunWorkerCompleted(ByVal sender As Object, ByVal e As System.ComponentModel.RunWorkerCompletedEventArgs) Handles bgwCheckUpdate.RunWorkerCompleted
 
-        If File.Exists(m_iframeupfolder) Then
+        If File.Exists(m_upgradePackage) Then
             Dim liveUpdatePath As String = Path.Combine(m_iupfolder, "")
-            LiveUpdateHelper.ExtractFiles(m_iframeupfolder, m_iupfolder, New String() {""})
-            m_frmupgrader = New LiveUpdateForm(Application.ExecutablePath, m_downversion, liveUpdatePath, m_iframeupfolder, m_iupfolder, Language)
+            LiveUpdateHelper.ExtractFiles(m_upgradePackage, m_iupfolder, New String() {""})
+            m_frmupgrader = New LiveUpdateForm(Application.ExecutablePath, m_downversion, liveUpdatePath, m_upgradePackage, m_iupfolder, Language)
 
             If Common.CheckFormExist(m_frmupgrader.GetType) Is Nothing Then
                 m_frmupgrader.BringToFront()
@@ -164,13 +164,13 @@ gnotify:
             End If
 
         ElseIf (ExistNew) Then
-            Dim resulr As DialogResult = MessageBox.Show(CStr(Language.GetString("")), Language.GetString(""), MessageBoxButtons.YesNo, MessageBoxIcon.Question, MessageBoxDefaultButton.Button2)
+            Dim result As DialogResult = MessageBox.Show(Language.GetString(""), Language.GetString(""), MessageBoxButtons.YesNo, MessageBoxIcon.Question, MessageBoxDefaultButton.Button2)
 
-            If resulr = Windows.Forms.DialogResult.Yes Then
+            If result = Windows.Forms.DialogResult.Yes Then
                 _IsClose = True
                 Me.Close()
 
-                Dim exePath As String = CStr(Folder.AppFolder & "")
+                Dim exePath As String = Folder.AppFolder & ""
 
                 If File.Exists(exePath) Then
                     Dim proc As New Process
@@ -245,8 +245,8 @@ gnotify:
 
     Private Sub InitializeDir()
 
-        m_iframeupfolder = Path.Combine(Directory.GetCurrentDirectory, "")
-        m_iupfolder = Path.Combine(CStr(Folder.UpgradeFolder), "")
+        m_upgradePackage = Path.Combine(Directory.GetCurrentDirectory, "")
+        m_iupfolder = Path.Combine(Folder.UpgradeFolder, "")
     End Sub
 
     Private Function GetUpgradeUrl(ByVal version As String, ByRef newVersion As String) As String
@@ -254,7 +254,7 @@ gnotify:
         Dim content As String
         Dim downUrl As String = ""
 
-        ' The version service's address is a setting (WebUrl); the code's own text is blank.
+        ' The version service's address is a setting (WebUrl).
         Dim url As String = WebUrl.CheckUpgrade & ""
         content = Common.GetContentStringFromUrl(url & version, System.Text.Encoding.UTF8, 40000)
 
@@ -279,7 +279,7 @@ gnotify:
 
         InitializeDir()
 
-        If Not File.Exists(m_iframeupfolder) Then
+        If Not File.Exists(m_upgradePackage) Then
             Exit Sub
         End If
 
@@ -299,13 +299,13 @@ gnotify:
             End Try
 
             Try
-                File.Delete(m_iframeupfolder)
+                File.Delete(m_upgradePackage)
             Catch ex As Exception
             End Try
 
         Else
 
-            LiveUpdateHelper.StartLiveUpdateExe(m_iframeupfolder, m_iupfolder, CStr(GetParentProcess()), "")
+            LiveUpdateHelper.StartLiveUpdateExe(m_upgradePackage, m_iupfolder, CStr(GetParentProcess()), "")
 
         End If
 
@@ -332,12 +332,10 @@ gnotify:
                 Exit Sub
             End If
 
-            Dim mainNotify As NotifyIcon = mNotifyIcon
 
-            mainNotify.BalloonTipIcon = ToolTipIcon.None
-            mainNotify.BalloonTipText = strText
-            mainNotify.ShowBalloonTip(If(timeOut > 0, timeOut * 1000, 2000))
-            mainNotify = Nothing
+            mNotifyIcon.BalloonTipIcon = ToolTipIcon.None
+            mNotifyIcon.BalloonTipText = strText
+            mNotifyIcon.ShowBalloonTip(If(timeOut > 0, timeOut * 1000, 2000))
         Catch ex As Exception
         End Try
     End Sub
