@@ -332,7 +332,6 @@ gnotify:
                 Exit Sub
             End If
 
-
             mNotifyIcon.BalloonTipIcon = ToolTipIcon.None
             mNotifyIcon.BalloonTipText = strText
             mNotifyIcon.ShowBalloonTip(If(timeOut > 0, timeOut * 1000, 2000))
