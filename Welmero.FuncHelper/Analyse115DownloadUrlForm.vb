@@ -212,7 +212,7 @@ Partial Public Class Analyse115DownloadUrlForm
                     FinishAnalyse()
                 ElseIf _hasCompleteHandler AndAlso Not String.IsNullOrEmpty(_urlLastDownload) Then
                     Dim mainUrl As String = ""
-                    ' Tries the URL-decoded message first and falls back to the raw text if
+                    ' Tries the URL-decoded address first and falls back to the raw text if
                     ' parsing the decoded one throws.
                     Try
                         mainUrl = New UrlArgs(HttpUtility.UrlDecode(_urlLastDownload)).MainUrl
